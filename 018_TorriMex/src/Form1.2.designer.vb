@@ -1,0 +1,51 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Private WithEvents Timer_Snapshot As System.Windows.Forms.Timer
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TLP_Main As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel_Multidok As Panel
+    Friend WithEvents ToolStripStatusLabel4 As ToolStripStatusLabel
+    Friend WithEvents PrintDocument1 As Printing.PrintDocument
+    Friend WithEvents LV_Favourites As System.Windows.Forms.ListView
+    Friend WithEvents TLP_Preview_and_ScanButton As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TLP_Sidebar As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents LV_Print_and_Email As System.Windows.Forms.ListView
+    Friend WithEvents TLP_FavButtons As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Button_AddFav As System.Windows.Forms.Button
+    Friend WithEvents Button_DeleteFav As System.Windows.Forms.Button
+    Friend WithEvents Button_EditFav As System.Windows.Forms.Button
+    Friend WithEvents ImgList_Form As System.Windows.Forms.ImageList
+    Friend WithEvents ImgList_Fav As System.Windows.Forms.ImageList
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Button_Twain_Barcode As AutoScanRibbonButton
+    Friend WithEvents Button_Twain_Transfer As AutoScanRibbonButton
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ContextMenuStrip_LV_Favourites As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents CtxMenu_Fav_Edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Ctx_Menu_Fav_Delete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CtxMenu_Fav_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CtxMenu_Fav_OpenInExplorer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Ctx_Menu_Fav_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_LicRefWarning As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Button_Twain_Print As AutoScanRibbonButton
+    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Panel_Multidok_And_ThumbPreview As System.Windows.Forms.Panel
+    Friend WithEvents PBox_ThumbPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
+    Friend WithEvents RB_Bright_1 As RadioButton
+    Friend WithEvents RB_Bright_2 As RadioButton
+    Friend WithEvents RB_Bright_3 As RadioButton
+End Class

@@ -1,0 +1,49 @@
+Partial Class MyAutoscanRibbon
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents TLP_Sceye As TableLayoutPanel
+    Friend WithEvents Label_AutoModes As Label
+    Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents MainTLP As TableLayoutPanel
+    Friend WithEvents Label_Tab_Sceye As Label
+    Friend WithEvents Label_Tab_Docs As Label
+    Friend WithEvents TLP_Docs As TableLayoutPanel
+    Friend WithEvents Label_Docs_Edit As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents TLP_Pages As TableLayoutPanel
+    Friend WithEvents Label_Tab_Pages As Label
+    Friend WithEvents Label_Edit As Label
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
+    Friend WithEvents TBox_Sceye_Autoname As TextBox
+    Friend WithEvents TLP_ScanSettings As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel5 As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel6 As TableLayoutPanel
+    Friend WithEvents CBox_Sceye_Resolution As ComboBox
+    Friend WithEvents CBox_Sceye_Filter As ComboBox
+    Friend WithEvents Label_ScanSettings As Label
+    Friend WithEvents Label_DeviceSettings As Label
+    Friend WithEvents TLP_DeviceSettings As TableLayoutPanel
+    Friend WithEvents TableLayoutPanel7 As TableLayoutPanel
+    Friend WithEvents ARTButton_Sceye_AutoScan As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_AutoGroup As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_AutoSave As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_AutoCrop As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_Colormode_Color As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_Colormode_Grayscale As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_Colormode_BlackWhite As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Sceye_Light As AutoScanRibbonToggleButtonMulti
+    Friend WithEvents ARTButton_Sceye_Laser As AutoScanRibbonToggleButton
+    Friend WithEvents TLP_Docs_Edit As TableLayoutPanel
+    Friend WithEvents RButton_Docs_Rename As AutoScanRibbonButton
+    Friend WithEvents RButton_Docs_Split As AutoScanRibbonButton
+    Friend WithEvents RButton_Docs_Merge As AutoScanRibbonButton
+    Friend WithEvents RButton_Docs_Delete As AutoScanRibbonButton
+    Friend WithEvents TLP_Docs_ThumbnailSize As TableLayoutPanel
+    Friend WithEvents TBar_Docs_ThumbnailSize As TrackBar
+    Friend WithEvents Label_Docs_ThumbnailSize As Label
+    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
+    Friend WithEvents ARTButton_Pages_Cut As AutoScanRibbonToggleButton
+    Friend WithEvents ARTButton_Pages_Copy As AutoScanRibbonToggleButton
+End Class

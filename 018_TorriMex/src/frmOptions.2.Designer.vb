@@ -1,0 +1,54 @@
+Partial Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TP_General As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_GeneralSettings_Language As System.Windows.Forms.GroupBox
+    Friend WithEvents CBox_GeneralSettings_OCRLanguage As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CBox_GeneralSettings_ApplicationLanguage As System.Windows.Forms.ComboBox
+    Friend WithEvents TP_Scan As System.Windows.Forms.TabPage
+    Friend WithEvents TP_DocsPages As System.Windows.Forms.TabPage
+    Friend WithEvents CBox_GeneralSettings_PowerFrequency As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Btn_OK As System.Windows.Forms.Button
+    Friend WithEvents Btn_Cancel As System.Windows.Forms.Button
+    Friend WithEvents TLP_ScanSettings_TimeScanInterval As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ScanSettings_TBar_TimescanInterval As System.Windows.Forms.TrackBar
+    Friend WithEvents ScanSettings_TimescanInterval_Title_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_TimescanInterval_Low_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_TimescanInterval_High_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_TimescanInterval_CurrentValue_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_CheckBox_ScanSound As System.Windows.Forms.CheckBox
+    Friend WithEvents ScanSettings_CheckBox_AlwaysA4 As System.Windows.Forms.CheckBox
+    Friend WithEvents TLP_ScanSettings_AutoSnapshotDelay As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ScanSettings_TBar_AutoSnapshotDelay As System.Windows.Forms.TrackBar
+    Friend WithEvents ScanSettings_AutoSnapshotDelay_Title As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoSnapshotDelay_low_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoSnapshotDelay_high_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoSnapshotDelay_CurrentValue_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_CheckBox_AutoWhiteBalance As System.Windows.Forms.CheckBox
+    Friend WithEvents CtrlMultiSelection1 As TorriMex.ctrlMultiSelection
+    Friend WithEvents CtrlMultiSelection2 As TorriMex.ctrlMultiSelection
+    Friend WithEvents CtrlMultiSelection3 As TorriMex.ctrlMultiSelection
+    Friend WithEvents CtrlCompressionSetting2 As TorriMex.ctrlCompressionSetting
+    Friend WithEvents CtrlCompressionSetting1 As TorriMex.ctrlCompressionSetting
+    Friend WithEvents CtrlCompressionSetting3 As TorriMex.ctrlCompressionSetting
+    Friend WithEvents CtrlLandatorLicense1 As TorriMex.ctrlLandatorLicense
+    Friend WithEvents TP_Barcodes As System.Windows.Forms.TabPage
+    Friend WithEvents TLP_ScanSettings As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TLP_ScanSettings_AutoExportDelay As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ScanSettings_TBar_AutoExportDelay As System.Windows.Forms.TrackBar
+    Friend WithEvents ScanSettings_AutoExportDelay_Title As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoExportDelay_low_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoExportDelay_high_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_AutoExportDelay_CurrentValue_Label As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CBox_Enable_Barcodes As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button_Configure_Barcode As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_GeneralSettings_MailClient As System.Windows.Forms.GroupBox
+    Friend WithEvents RButton_GeneralSettings_MailClient_Outlook As System.Windows.Forms.RadioButton
+    Friend WithEvents RButton_GeneralSettings_MailClient_MAPI As System.Windows.Forms.RadioButton
+    Friend WithEvents TableLayoutPanel6 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CBox_MailAttachment_zip As System.Windows.Forms.CheckBox
+    Friend WithEvents RButton_MailAttachment_pdf As System.Windows.Forms.RadioButton
+    Friend WithEvents RButton_MailAttachment_tif As System.Windows.Forms.RadioButton
+    Friend WithEvents TableLayoutPanel7 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label_MailAttachmentSettings As System.Windows.Forms.Label
+    Friend WithEvents TLP_ScanSettings_BrightnessBoost As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ScanSettings_BrightnessBoost_low_label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_BrightnessBoost_high_label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_TBar_BrightnessBoost As System.Windows.Forms.TrackBar
+    Friend WithEvents ScanSettings_BrightnessBoost_Title As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_BrightnessBoost_CurrentValue_Label As System.Windows.Forms.Label
+    Friend WithEvents ScanSettings_CheckBox_SinglePageDocuments As System.Windows.Forms.CheckBox
+    Friend WithEvents ScanSettings_Checkbox_ExportMode As System.Windows.Forms.CheckBox
+    Friend WithEvents ScanSettings_Checkbox_OptimizedWhite As System.Windows.Forms.CheckBox
+    Friend WithEvents CBox_DocsAndPages_MultiDocumentSupport As System.Windows.Forms.CheckBox
+    Friend WithEvents TP_AutiStaSettings As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel9 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel8 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents CBox_AutistaTwainCapacityShowWarnMessage As System.Windows.Forms.CheckBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TBar_AutistaTwainCapacity As System.Windows.Forms.TrackBar
+    Friend WithEvents CBox_AutistaTwainCapacityEnabled As System.Windows.Forms.CheckBox
+    Friend WithEvents TableLayoutPanel10 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CBox_AutistaTwainSessionTimeEnabled As System.Windows.Forms.CheckBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TBar_AutistaTwainSessionTime As System.Windows.Forms.TrackBar
+    Friend WithEvents lbl_AutistaTwainSessionTime As System.Windows.Forms.Label
+    Friend WithEvents lbl_AutistaTwainWarningLevel As System.Windows.Forms.Label
+    Friend WithEvents CBox_TWAINParameterPriority As System.Windows.Forms.CheckBox
+    Friend WithEvents CBox_AmbientOption As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel11 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents CBox_TransferV_Einbetten As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel12 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TBox_TransferV_AG_Name As System.Windows.Forms.TextBox
+    Friend WithEvents TBox_TransferV_AG_Strasse As System.Windows.Forms.TextBox
+    Friend WithEvents TBox_TransferV_AG_Ort As System.Windows.Forms.TextBox
+    Friend WithEvents TBox_TransferV_AG_PLZ As System.Windows.Forms.TextBox
+    Friend WithEvents TBox_TransferV_AG_OrgEinheit As System.Windows.Forms.TextBox
+End Class
