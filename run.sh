@@ -13,6 +13,8 @@ export TEMP=$base/Temp TMP=$base/Temp USERPROFILE=$base/User
 export WINDIR=$base/Windows SYSTEMROOT=$base/Windows
 mkdir -p "$APPDATA" "$LOCALAPPDATA" "$PROGRAMDATA" "$TEMP" "$USERPROFILE" "$WINDIR"
 export MONO_IOMAP=all
+# Mono keeps the registry (HKCU, HKLM) as files: one registry per base
+export MONO_REGISTRY_PATH=$base/registry
 if [ "${BASH_SOURCE[0]}" != "$0" ]; then return 0; fi
 [ $# -ge 1 ] || { echo "usage: $0 <Program> [arguments]" >&2; exit 2; }
 prog=$1; shift
