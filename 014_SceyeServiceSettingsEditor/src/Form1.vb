@@ -88,8 +88,9 @@ Public Class Form1
         sJson = BuildSettingCommand(oRow.Cells(0).Value, oRow.Cells(1).Value)
         iRet = -1
         m_Server.SetJsonCommand(sJson, iRet)
-        ' Reloads so the grid shows the values as the service reports them after the change.
-        RefreshDatagridView()
+        ' Reloads so the grid shows the values as the service reports them after the change; deferred
+        ' until the grid has finished its own event, as clearing its rows inside it crashes.
+        BeginInvoke(New MethodInvoker(AddressOf RefreshDatagridView))
     End Sub
 
     Private Function BuildSettingCommand(ByVal oName As Object, ByVal oValue As Object) As String

@@ -49,8 +49,9 @@ Public Class Wrapper
 
         ' Loading each module by full path pins it to the application folder. Later loads by bare
         ' file name, from the DllImport below or from the import tables of other modules, reuse
-        ' the module already in the process instead of searching the path.
-        If Directory.Exists(strAppFolder) Then
+        ' the module already in the process instead of searching the path. Only on Windows: elsewhere
+        ' there is no kernel32, and the DllImport finds the library beside the assembly.
+        If Directory.Exists(strAppFolder) AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
             Dim strDll_jpeg62 = strAppFolder + "\jpeg62.dll"
             Dim strDll_sceyejpeg = strAppFolder + "\LandatorJpeg.dll"
             Dim strDll_opencv_1 = strAppFolder + "\opencv_core249.dll"

@@ -459,7 +459,7 @@ Friend Class clsImageProcessing
                 If m_wrapper.GetRotatedMediumImage(strKey, CUInt(iPageIndex), dRotationAngle, CUInt(iRowStride)) >= 0 Then
                     bmpResult = New Bitmap(iWidth, iHeight, Imaging.PixelFormat.Format24bppRgb)
                     If CopyBitmap(hMap, lpMemory, bmpResult) Then
-                        bmpResult.SetResolution(iXPercent, iXPercent)
+                        bmpResult.SetResolution(iYPercent, iYPercent)
                     End If
                 End If
                 ReleaseSharedMemory(hMap, lpMemory)
@@ -488,7 +488,7 @@ Friend Class clsImageProcessing
                 If m_wrapper.GetFullImage(strKey, CUInt(iPageIndex), CUInt(iRowStride)) >= 0 Then
                     bmpResult = New Bitmap(iWidth, iHeight, Imaging.PixelFormat.Format24bppRgb)
                     If CopyBitmap(hMap, lpMemory, bmpResult) Then
-                        bmpResult.SetResolution(iXPercent, iXPercent)
+                        bmpResult.SetResolution(iYPercent, iYPercent)
                     End If
                 End If
                 ReleaseSharedMemory(hMap, lpMemory)

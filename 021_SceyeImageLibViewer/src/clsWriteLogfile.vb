@@ -49,7 +49,7 @@ Public Class clsWriteLogfile
             End If
         End If
 
-        Dim timerDelegate As New TimerCallback(AddressOf Me.WriteToDisk)
+        Dim timerDelegate As New TimerCallback(Sub(o) WriteToDisk())
         Dim state As New AutoResetEvent(False)
         ' First write after 1000 ms, then every 500 ms on a thread pool thread, which is why the
         ' entry list is locked.
