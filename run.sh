@@ -15,6 +15,9 @@ mkdir -p "$APPDATA" "$LOCALAPPDATA" "$PROGRAMDATA" "$TEMP" "$USERPROFILE" "$WIND
 export MONO_IOMAP=all
 # Mono keeps the registry (HKCU, HKLM) as files: one registry per base
 export MONO_REGISTRY_PATH=$base/registry
+# Web requests go to the XML-RPC server stand-in on this machine (./run.sh XmlRpcServer), never to
+# the fixed hosts and addresses that the code names.
+export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015}
 if [ "${BASH_SOURCE[0]}" != "$0" ]; then return 0; fi
 [ $# -ge 1 ] || { echo "usage: $0 <Program> [arguments]" >&2; exit 2; }
 prog=$1; shift

@@ -3,10 +3,10 @@
 # under Xvfb with the start script's environment. Ends with the line "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")"
+dotnet build ScanSuite.sln -nologo -v:minimal || exit 1
 export SUITE_BASE=${SUITE_BASE:-$PWD/run/test}
 rm -rf "$SUITE_BASE"
 . ./run.sh
-dotnet build ScanSuite.sln -nologo -v:minimal || exit 1
 log=$(mktemp)
 xvfb-run -a -s "-screen 0 1280x1024x24" \
   dotnet test ScanSuite.sln --no-build -nologo --blame-hang-timeout 5m 2>&1 | tee "$log"
