@@ -709,7 +709,7 @@ Public Class SceyeILViewer
     ''' <summary>
     ''' Selects the page that moved into the deleted slot, or the last page when the last one was
     ''' removed. For example, deleting index 4 of 5 pages leaves 4 pages and selects index 3. With
-    ''' no pages left, the main image is disposed and repainted instead.
+    ''' no pages left, the main image is disposed, removed and repainted instead.
     ''' </summary>
     Private Sub SelectNextPageAfterDelete(ByVal iPageIndex As Integer)
 
@@ -734,6 +734,7 @@ Public Class SceyeILViewer
         Else
             If ImageBox1.Image IsNot Nothing Then
                 ImageBox1.Image.Dispose()
+                ImageBox1.Image = Nothing
                 ImageBox1.Refresh()
             End If
         End If

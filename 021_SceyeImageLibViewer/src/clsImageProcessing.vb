@@ -265,7 +265,7 @@ Friend Class clsImageProcessing
                     If m_wrapper.GetResizedImage(CUInt(iNewResizePercent), strKey, CUInt(iPageIndex), iRowStride) >= 0 Then
                         Using bmpThumb As New Bitmap(CInt(iWidth), CInt(iHeight), Imaging.PixelFormat.Format24bppRgb)
                             If CopyBitmap(hMap, lpMemory, bmpThumb) Then
-                                Clipboard.SetImage(bmpThumb)
+                                Clipboard.SetImage(New Bitmap(bmpThumb)) ' a copy: Mono's clipboard reads the image later
 
                                 iRetValue = 0
                             End If
