@@ -76,8 +76,13 @@ Public Class Form1
         End If
 
         ' The file exists only if the save succeeded, so nothing is opened when the camera was not
-        ' ready.
-        If System.IO.File.Exists(m_strFilePath) Then System.Diagnostics.Process.Start(m_strFilePath)
+        ' ready. Where no program can show it (Mono hands no document to the desktop), it stays saved.
+        If System.IO.File.Exists(m_strFilePath) Then
+            Try
+                System.Diagnostics.Process.Start(m_strFilePath)
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
+        End If
 
         ' Closing the main form ends the application.
         Me.Close()

@@ -314,7 +314,7 @@ Partial Class CamControl
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        For i As Integer = 1 To 45 : Me.ImageList1.Images.Add(New System.Drawing.Bitmap(16, 16)) : Next
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "apps_48x48.png")
         Me.ImageList1.Images.SetKeyName(1, "docs_48x48.png")

@@ -648,11 +648,11 @@ Friend Class CamMenuSettings
             Me.SetRegPath()
         End If
 
-        Me.m_RegAccess.SetValue("Colormode", Me.Colormode, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Resolution", Me.Resolution, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Filter", Me.Filter, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Laser", Me.Laser, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Light", Me.Light, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Colormode", CStr(Me.Colormode), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Resolution", CStr(Me.Resolution), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Filter", CStr(Me.Filter), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Laser", CStr(Me.Laser), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Light", CStr(Me.Light), Microsoft.Win32.RegistryValueKind.String)
 
         ' AutoCrop is stored only as on or off: 2, 3 and 4 are saved as "1" and load back as 1.
         If Me.AutoCrop > 0 Then
@@ -661,22 +661,22 @@ Friend Class CamMenuSettings
             Me.m_RegAccess.SetValue("Autocrop", "0", Microsoft.Win32.RegistryValueKind.String)
         End If
 
-        Me.m_RegAccess.SetValue("Brightness", Me.Brightness, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Contrast", Me.Contrast, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Orientation", Me.Orientation, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Brightness", CStr(Me.Brightness), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Contrast", CStr(Me.Contrast), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Orientation", CStr(Me.Orientation), Microsoft.Win32.RegistryValueKind.String)
 
-        Me.m_RegAccess.SetValue("Sound", Me.Sound, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Sound", CStr(Me.Sound), Microsoft.Win32.RegistryValueKind.String)
 
-        Me.m_RegAccess.SetValue("Compression", Me.Compression, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Compression", CStr(Me.Compression), Microsoft.Win32.RegistryValueKind.String)
 
-        Me.m_RegAccess.SetValue("Bookmode_CutOff", Me.Bookmode_Cutoff, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Bookmode_CutOff", CStr(Me.Bookmode_Cutoff), Microsoft.Win32.RegistryValueKind.String)
         ' Region fields are written straight from the fields. LoadFromReg does not read them back.
-        Me.m_RegAccess.SetValue("Bookmode_left", Me.m_iBookmode_Left, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Bookmode_top", Me.m_iBookmode_Top, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Bookmode_width", Me.m_iBookmode_Width, Microsoft.Win32.RegistryValueKind.String)
-        Me.m_RegAccess.SetValue("Bookmode_height", Me.m_iBookmode_Height, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Bookmode_left", CStr(Me.m_iBookmode_Left), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Bookmode_top", CStr(Me.m_iBookmode_Top), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Bookmode_width", CStr(Me.m_iBookmode_Width), Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("Bookmode_height", CStr(Me.m_iBookmode_Height), Microsoft.Win32.RegistryValueKind.String)
 
-        Me.m_RegAccess.SetValue("WhiteBalance", Me.m_iWhiteBalance, Microsoft.Win32.RegistryValueKind.String)
+        Me.m_RegAccess.SetValue("WhiteBalance", CStr(Me.m_iWhiteBalance), Microsoft.Win32.RegistryValueKind.String)
 
 
         Return True
