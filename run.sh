@@ -13,8 +13,9 @@ export TEMP=$base/Temp TMP=$base/Temp USERPROFILE=$base/User
 export WINDIR=$base/Windows SYSTEMROOT=$base/Windows
 mkdir -p "$APPDATA" "$LOCALAPPDATA" "$PROGRAMDATA" "$TEMP" "$USERPROFILE" "$WINDIR"
 export MONO_IOMAP=all
-# Mono keeps the registry (HKCU, HKLM) as files: one registry per base
-export MONO_REGISTRY_PATH=$base/registry
+# Mono keeps the registry as files: HKLM under MONO_REGISTRY_PATH, HKCU under $HOME/.mono, so the
+# user's home is the base's user folder too (one registry per base)
+export MONO_REGISTRY_PATH=$base/registry HOME=$USERPROFILE
 # Web requests go to the XML-RPC server stand-in on this machine (./run.sh XmlRpcServer), never to
 # the fixed hosts and addresses that the code names.
 export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015}
