@@ -18,7 +18,8 @@ export MONO_IOMAP=all
 export MONO_REGISTRY_PATH=$base/registry HOME=$USERPROFILE
 # Web requests go to the XML-RPC server stand-in on this machine (./run.sh XmlRpcServer), never to
 # the fixed hosts and addresses that the code names.
-export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015}
+# the NuGet registry stays reachable for builds started with this environment
+export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015} no_proxy=api.nuget.org
 if [ "${BASH_SOURCE[0]}" != "$0" ]; then return 0; fi
 [ $# -ge 1 ] || { echo "usage: $0 <Program> [arguments]" >&2; exit 2; }
 prog=$1; shift
