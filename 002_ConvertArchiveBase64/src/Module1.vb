@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Module Module1
+Public Module Module1
 
     Sub Main()
         Dim hArgs As Integer

@@ -68,6 +68,11 @@ Public Class MainForm
 
         Dim config_path As String = path + "\config.xml"
 
+        ' Language, settings panel and config come first: a camera that connects inside
+        ' InitCameraExt runs PerformSettings, which uses all three, as does ReloadConfig.
+        mLng = New Telratro.ClsLanguage(path)
+        MainControl1.LoadControl(mSceyeEvent, mSaveTargetEvent)
+
         ' Without a config the user must pick one. If the user cancels, the application is told to
         ' exit.
         If Not File.Exists(config_path) Then
@@ -75,18 +80,15 @@ Public Class MainForm
                 Application.Exit()
             End If
         End If
+        LoadConfigFile()
 
         CamControl.InitCameraExt("sceye-explorer-3rd", "YOUR_LICENSE_KEY")
         CamControl.SetSpecialFeatures(9, 1)
-        MainControl1.LoadControl(mSceyeEvent, mSaveTargetEvent)
-        LoadConfigFile()
         m_input_manager.Activate()
 
         ' This marks the initial Normal state as set by the program, so the first Resize is not
         ' recorded as a user restore.
         Me.mMin.progNorm = 1 '' set program normal since we start normal
-
-        mLng = New Telratro.ClsLanguage(path)
 
         ' This is a one-shot timer: HandleAutoSaveTimerTick is not involved, and
         ' HandlePostLoadInit disables it on its first tick, 500 ms after Load.
@@ -258,7 +260,7 @@ Public Class MainForm
     Private Sub GeneratePDfFromTempFolderAndCopy(_target_path As String)
         Dim T As New clsPdfTask
 
-        For Each filename As String In Directory.GetFiles(mTempFolderPath)
+        For Each filename As String In Directory.GetFiles(mTempFolderPath).OrderBy(Function(f) f, StringComparer.Ordinal)
             T.AddFile(filename)
         Next
         ' The buffer is emptied and the stored path erased only when GeneratePdfIntern returns 0.
@@ -368,7 +370,11 @@ Public Class MainForm
         Dim myEncoderParameters As EncoderParameters = New EncoderParameters(1)
         myEncoderParameters.Param(0) = myEncoderParameter
         Try
-            _bmp.Save(_path, myEncoderInfo, myEncoderParameters)
+            ' Saved through a stream: the file is opened as every other file here (GDI+ itself
+            ' would take a "\" path literally under Mono).
+            Using fs As New FileStream(_path, FileMode.Create)
+                _bmp.Save(fs, myEncoderInfo, myEncoderParameters)
+            End Using
         Catch ex As Exception
             Throw New Exception("An exception has occurred.")
         End Try
@@ -504,8 +510,8 @@ Public Class MainForm
         'get filetype from colormode
         Dim live As Integer = Me.mGlobalSceyeConfig.color_mode
 
-        ' In colour modes 1 and 2 the extension follows the file type, and unlisted types, BMP
-        ' included, get .jpg here. Other modes produce only .pdf or .tiff, matching what
+        ' In colour modes 1 and 2 the extension follows the file type, and unlisted types get
+        ' .jpg here. Other modes produce only .pdf or .tiff, matching what
         ' NotifyImageReadyOnMemory2 writes for mode 3.
         Select Case live
             Case 1, 2
@@ -518,6 +524,8 @@ Public Class MainForm
                         res = foldername + "\" + timestamp + ".png"
                     Case "TIFF"
                         res = foldername + "\" + timestamp + ".tiff"
+                    Case "BMP"
+                        res = foldername + "\" + timestamp + ".bmp"
                     Case Else
                         res = foldername + "\" + timestamp + ".jpg"
                 End Select
@@ -645,16 +653,17 @@ Public Class MainForm
         Dim filepath As String = ""
 
         Try
-            For Each filename As String In Directory.GetFiles(mTempFolderPath)
+            For Each filename As String In Directory.GetFiles(mTempFolderPath).OrderBy(Function(f) f, StringComparer.Ordinal)
                 ' Pages are named base_N plus the ending, counting from 0. With base "report" they
-                ' become report_0.jpg, report_1.jpg and so on, in the order Directory.GetFiles
-                ' returns the buffered files.
+                ' become report_0.jpg, report_1.jpg and so on, in the name order of the
+                ' buffered files (page order).
                 filepath = _target_path + "\" + name2 + "_" + CType(filecounter, String) + strEnding
                 filecounter += 1
                 If copy Then
                     File.Copy(filename, filepath)
                 Else
-                    Dim bmp As New Bitmap(filename)
+                    ' Read through a stream: GDI+ itself would take a "\" in the path literally under Mono.
+                    Dim bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(filename)))
                     SaveBmpWithQuality(bmp, filepath, format, mCurrentScanTargetConfig.quality)
                     bmp.Dispose()
                     bmp = Nothing
@@ -1586,7 +1595,7 @@ Public Class MainForm
             If mTempFolderPath.Trim.Length = 0 Then
                 Return
             End If
-            For Each filename As String In Directory.GetFiles(mTempFolderPath)
+            For Each filename As String In Directory.GetFiles(mTempFolderPath).OrderBy(Function(f) f, StringComparer.Ordinal)
                 Dim item As Manina.Windows.Forms.ImageListViewItem
                 item = New Manina.Windows.Forms.ImageListViewItem(filename)
                 mImageList.Items.Add(item)
@@ -1655,8 +1664,9 @@ Public Class MainForm
         Dim filename As String = ""
         Dim filetype As String = "TIFF"
 
-        ' Names continue from the buffer's file count. With 3 files the next page is js_scan_3.
-        filename = "js_scan_" + CType(mMultipageScanCounter, String)
+        ' Names continue from the buffer's file count. With 3 files the next page is js_scan_0003
+        ' (padded, so name order is page order).
+        filename = "js_scan_" + mMultipageScanCounter.ToString("D4")
         mMultipageScanCounter += 1
 
         foldername = mTempFolderPath
@@ -1795,7 +1805,7 @@ Public Class MainForm
         If mTempFolderPath.Trim.Length = 0 Then
             Return
         End If
-        For Each filename As String In Directory.GetFiles(mTempFolderPath)
+        For Each filename As String In Directory.GetFiles(mTempFolderPath).OrderBy(Function(f) f, StringComparer.Ordinal)
             item = New Manina.Windows.Forms.ImageListViewItem(filename)
             mImageList.Items.Add(item)
             filecounter += 1

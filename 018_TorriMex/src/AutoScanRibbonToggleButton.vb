@@ -9,6 +9,10 @@ Public Class AutoScanRibbonToggleButton
         Disabled
         NotActivated
         Activated
+        ' States of the light button (AutoScanRibbonToggleButtonMulti.ButtonState, an Integer):
+        ' 1 = light on with boost (setting BoostMode 1), 2 = light on as flash (BoostMode 0).
+        BoostClickFunction = 1
+        FlashFunction = 2
     End Enum
 
     ''' <summary>

@@ -209,4 +209,12 @@ Public Class FavData
     Private m_iVirtualSubFolders As Integer
 #End Region
 
+    ''' <summary>Export file type of a favourite; the values are those of MultiDok.ExportFormat.</summary>
+    Public Enum E_FAVTYPE
+        FavTiff = 0
+        FavPdf = 1
+        FavPdfPlus = 2
+        FavJpg = 3
+    End Enum
+
 End Class

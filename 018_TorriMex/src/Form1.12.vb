@@ -65,7 +65,7 @@ Partial Public Class Form1
     ''' differs. The current version is written only when bSetVersion is True. A missing key is
     ''' created first.
     ''' </summary>
-    Private Function CheckFirstStart(ByVal bSetVersion As Boolean) As Boolean
+    Private Function CheckFirstStart(Optional ByVal bSetVersion As Boolean = False) As Boolean
 
         Dim bReturnValue As Boolean
         bReturnValue = False

@@ -210,7 +210,7 @@ Partial Public Class Form1
             tmpFrmFavourite.SetLanguage(m_clsLanguage)
             ' Without the PDFP feature for the connected camera's serial, RButton_PdfPlus is
             ' disabled.
-            If CheckLandatorFeature("PDFP", CamControl1.GetSerialNum) = False Then tmpFrmFavourite.RButton_PdfPlus.Enabled = False
+            If CheckSceyeFeature("PDFP", CamControl1.GetSerialNum) = False Then tmpFrmFavourite.RButton_PdfPlus.Enabled = False
 
             tmpFrmFavourite.TBox_FilenameGeneration.Text = tmpFavData.NamingScheme
             ' Shows the counter padded to six digits, so 42 becomes "000042".
@@ -770,9 +770,9 @@ Partial Public Class Form1
         ' the previous profile.
         If LV_Favourites.SelectedItems.Count = 1 Then
             m_AutoExportProfile = LV_Favourites.SelectedItems(0).Tag
-            MyAutoscanRibbon1.ARTButton_Landator_AutoSave.ToggleButtonTextSecondLine = m_AutoExportProfile.FavName
-            MyAutoscanRibbon1.ARTButton_Landator_AutoSave.UpdateButton()
-            MyAutoscanRibbon1.ARTButton_Landator_AutoSave.AdditionalData = LV_Favourites.SelectedItems(0).Tag
+            MyAutoscanRibbon1.ARTButton_Sceye_AutoSave.ToggleButtonTextSecondLine = m_AutoExportProfile.FavName
+            MyAutoscanRibbon1.ARTButton_Sceye_AutoSave.UpdateButton()
+            MyAutoscanRibbon1.ARTButton_Sceye_AutoSave.AdditionalData = LV_Favourites.SelectedItems(0).Tag
         End If
     End Sub
 

@@ -255,7 +255,7 @@ Partial Public Class Form1
 
                 'Only Autodetection
 
-                If MyAutoscanRibbon1.ARTButton_Landator_AutoCrop.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated Then
+                If MyAutoscanRibbon1.ARTButton_Sceye_AutoCrop.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated Then
                     SetAutoDetection(2) 'set sensitive mode
                 Else
                     SetAutoDetection(0) 'set off
@@ -654,7 +654,7 @@ Partial Public Class Form1
                 'Multiple documents
             ElseIf Me.m_MultiDok.GetDocCount() >= 2 Then
                 ' >= 3 because Document count >= 3 (<Add a new Scan>, <Document1>, <Document2>, ...)
-                Dim aListSelectedDocumentIndices As List(Of Integer) = Me.m_MultiDok.GetDocumentSelectionList()
+                Dim aListSelectedDocumentIndices As List(Of String) = Me.m_MultiDok.GetDocumentSelectionList()
                 Dim iNumberSelectedDocuments As Integer = aListSelectedDocumentIndices.Count
 
                 'User selected all documents inside the current document selection.

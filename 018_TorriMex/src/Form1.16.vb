@@ -16,8 +16,6 @@ Partial Public Class Form1
     ' ============================================================================
 
 
-    Private Property m_EasyGUI As clsEasyGUI
-    Private Property m_MultiDok As MultiDok
 
 
 
@@ -127,8 +125,8 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub m_bgWorker_StartLandatorMonitor_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_bgWorker_StartLandatorMonitor.DoWork
-        StartLandatorMonitorIfNotRunning()
+    Private Sub m_bgWorker_StartSceyeMonitor_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles m_bgWorker_StartSceyeMonitor.DoWork
+        StartSceyeMonitorIfNotRunning()
     End Sub
 
     Private Sub SplitContainer2_SplitterMoved(sender As Object, e As SplitterEventArgs) Handles SplitContainer2.SplitterMoved
@@ -264,7 +262,7 @@ Partial Public Class Form1
                 If File.Exists(My.Application.Info.DirectoryPath & "\GlobalLicenseFolder.txt") Then
                     Dim bHasLic As Boolean = False
 
-                    If Not CheckLandatorFeature("ASCN", iSn) Then
+                    If Not CheckSceyeFeature("ASCN", iSn) Then
                         Dim strPath_2 As String = ""
 
                         Try
@@ -318,7 +316,7 @@ Partial Public Class Form1
                             CopyAllLicFilesToProgramData()
 
                             'Lastly, check if we should do AutoScanning and CalibColorCorrections again
-                            If CheckLandatorFeature("ASCN", iSn) Then
+                            If CheckSceyeFeature("ASCN", iSn) Then
                                 HandleUserRegistration_AutoScanAndColCalibCorr(1)
                             End If
                         End If

@@ -94,12 +94,6 @@ Partial Public Class Form1
 
 
 
-    Private Sub CamControl1_CamClosed(sender As Object, e As EventArgs) Handles CamControl1.CamClosed
-    End Sub
-    Private Sub CamControl1_CamOpen(sender As Object, e As EventArgs) Handles CamControl1.CamOpen
-    End Sub
-    Private Sub CamControl1_CaptureProgress(sender As Object, e As AxSC_MVCAM1Lib._DSC_MVCam1Events_CaptureProgressEvent) Handles CamControl1.CaptureProgress
-    End Sub
 #Region "Foto per Bild"
     Private Sub m_FavManager_QueryLng(ByVal strIdentifier As String, ByVal strDefaultString As String, ByRef aResult As String) Handles m_FavManager.QueryLng
         Try

@@ -122,36 +122,14 @@ End Structure
 Public Module Win32Api
 
     ''' <summary>
-    ''' These are GetDeviceCaps indexes for logical pixels per inch, horizontal and vertical.
+    ''' Logical pixels per inch of the screen, read through GDI+ (the user32/gdi32 calls GetDC and
+    ''' GetDeviceCaps do not exist under Mono). Only positive values count as success.
     ''' </summary>
-    Const LOGPIXELSX = 88
-    Const LOGPIXELSY = 90
-
-    Private Declare Function GetDC Lib "user32.dll" (ByVal hWnd As IntPtr) As IntPtr
-    Private Declare Function GetDeviceCaps Lib "gdi32.dll" (ByVal hDC As IntPtr, ByVal nIndex As Integer) As Integer
-    Private Declare Function ReleaseDC Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
-
     Public Function GetScreenResolution(ByRef x As Integer, ByRef y As Integer) As Boolean
-        ' Passing a null window handle gets the device context of the whole screen. It is released
-        ' with the same null handle below.
-        Dim hDC As IntPtr = GetDC(IntPtr.Zero)
-        If (hDC.Equals(IntPtr.Zero) = False) Then
-            x = GetDeviceCaps(hDC, LOGPIXELSX)
-            y = GetDeviceCaps(hDC, LOGPIXELSY)
-            ' Only positive values count as success, but x and y are already overwritten even when
-            ' False is returned.
-            If (x > 0 AndAlso y > 0) Then
-                ' ReleaseDC returns 0 when it fails. That is reported as False even though x and y
-                ' hold valid values.
-                If (ReleaseDC(IntPtr.Zero, hDC) = 0) Then
-                    Return False
-                Else
-                    Return True
-                End If
-            Else
-                Return False
-            End If
-        End If
-        Return False
+        Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+            x = CInt(g.DpiX)
+            y = CInt(g.DpiY)
+        End Using
+        Return x > 0 AndAlso y > 0
     End Function
 End Module

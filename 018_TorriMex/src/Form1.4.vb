@@ -2,7 +2,6 @@ Option Strict Off
 Imports LandatorSphereToolboxNET
 Imports System.Drawing.Imaging
 Imports System.IO
-Imports Cyotek
 Imports System.Net.Mail
 Imports Newtonsoft.Json
 Imports System.Runtime.InteropServices
@@ -352,7 +351,7 @@ Partial Public Class Form1
         Else
             ' Feature "ASCN" is checked against the connected camera's serial number; only a
             ' positive result registers the auto scan feature.
-            If CheckLandatorFeature("ASCN", CamControl1.GetSerialNum()) Then
+            If CheckSceyeFeature("ASCN", CamControl1.GetSerialNum()) Then
                 HandleUserRegistration_AutoScanAndColCalibCorr(1)
             End If
 
@@ -368,13 +367,13 @@ Partial Public Class Form1
         End If
         ApplyOptimizedWhite()
 
-        Dim strBriberenFile As String = My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION"
+        Dim strAutistaFile As String = My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION"
         ' The hint is shown once per installation that has the marker file. The setting is cleared
         ' before the dialog opens, so it is not repeated even if the dialog is not closed
         ' normally.
-        If System.IO.File.Exists(strBriberenFile) Then
-            If m_toolboxHelper.GetSetting("BriberenFirstStart", "1") = "1" Then
-                m_toolboxHelper.SetSetting("BriberenFirstStart", "0")
+        If System.IO.File.Exists(strAutistaFile) Then
+            If m_toolboxHelper.GetSetting("AutistaFirstStart", "1") = "1" Then
+                m_toolboxHelper.SetSetting("AutistaFirstStart", "0")
                 Dim frmSimpleMessage1 As New frmSimpleMessage
                 frmSimpleMessage1.Label1.Text = "Um beste Scanergebnisse zu erzielen," & vbCrLf &
                     "sollte Ihr Scanner kalibriert werden." & vbCrLf &
@@ -437,9 +436,9 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Builds "LICFILE|&lt;serial&gt;|&lt;feature&gt;", e.g. "LICFILE|S1|ASCN". True if the query
-    ''' returns nonzero or the first "|" field of the first info string is "OK" or "PENDING".
+    ''' returns a positive code (error codes are negative) or the first "|" field of the first info string is "OK" or "PENDING".
     ''' </summary>
-    Private Function CheckLandatorFeature(ByVal strFeature As String, ByVal strSerialNumber As String) As Boolean
+    Private Function CheckSceyeFeature(ByVal strFeature As String, ByVal strSerialNumber As String) As Boolean
 
         Dim strQuery As String = "LICFILE" & "|" & strSerialNumber & "|" & strFeature
         Dim bRetVal As Boolean = False
@@ -447,7 +446,7 @@ Partial Public Class Form1
         Dim strLicInfo2 As String = ""
         Dim strLicInfo3 As String = ""
 
-        If m_toolboxHelper.License_Query(strQuery, strLicInfo1, strLicInfo2, strLicInfo3) <> 0 Then bRetVal = True
+        If m_toolboxHelper.License_Query(strQuery, strLicInfo1, strLicInfo2, strLicInfo3) > 0 Then bRetVal = True
 
 
         Dim XXX = strLicInfo1.Split("|"c)
@@ -465,7 +464,7 @@ Partial Public Class Form1
     ''' Fills the object in place. Without status 3, every hardware field is reset to 0 and the
     ''' serial number to empty, so values from an earlier connection do not remain.
     ''' </summary>
-    Private Sub GetLandatorDataObject(ByRef aLandatorDataObject As clsLandatorDataObject, _conn_status As Int32)
+    Private Sub GetSceyeDataObject(ByRef aLandatorDataObject As clsSceyeDataObject, _conn_status As Int32)
 
         aLandatorDataObject.ConnectionState = _conn_status
 
@@ -513,7 +512,7 @@ Partial Public Class Form1
         m_MultiDok.CreateOrHighlightEmptyDocument(True)
         ResetRibbonButtons()
 
-        MyAutoscanRibbon1.TogglePagesTab(False, MyAutoscanRibbon.AutoscanRibbonTab.Landator)
+        MyAutoscanRibbon1.TogglePagesTab(False, MyAutoscanRibbon.AutoscanRibbonTab.Sceye)
         Btn_Scan.FlatAppearance.BorderSize = 0
         Btn_Scan.FlatStyle = FlatStyle.Flat
         Btn_Scan.BackColor = m_LabelLineColor
@@ -550,8 +549,8 @@ Partial Public Class Form1
         ' set to 0. Otherwise the intro dialog is shown. Default scan settings follow one second
         ' later.
         If CheckFirstStart(True) Then
-            Dim strBriberenFile As String = My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION"
-            If System.IO.File.Exists(strBriberenFile) Then
+            Dim strAutistaFile As String = My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION"
+            If System.IO.File.Exists(strAutistaFile) Then
                 m_toolboxHelper.SetSetting("Contrast", "0")
             Else
                 m_ApplicationIntroForm.ShowDialog()
@@ -591,9 +590,9 @@ Partial Public Class Form1
 
         ' Two-stage light mode is on only while boost is disabled ("0", the default).
         If m_toolboxHelper.GetSetting("IsBoostEnabled", "0") = "0" Then
-            MyAutoscanRibbon1.ARTButton_Landator_Light.TwoStageMode = True
+            MyAutoscanRibbon1.ARTButton_Sceye_Light.TwoStageMode = True
         Else
-            MyAutoscanRibbon1.ARTButton_Landator_Light.TwoStageMode = False
+            MyAutoscanRibbon1.ARTButton_Sceye_Light.TwoStageMode = False
         End If
         gLog.Info("PostLoad 4d")
 
@@ -640,7 +639,7 @@ Partial Public Class Form1
         gLog.Info("PostLoad 10")
         ' The first white balance entry is selected only if the list has items, which avoids an
         ' out-of-range index.
-        If MyAutoscanRibbon1.CBox_Landator_AutoWhiteBalance.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Landator_AutoWhiteBalance.SelectedIndex = 0
+        If MyAutoscanRibbon1.CBox_Sceye_AutoWhiteBalance.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Sceye_AutoWhiteBalance.SelectedIndex = 0
         gLog.Info("PostLoad 11")
 
         CamControl1.Visible = True
@@ -736,18 +735,18 @@ Partial Public Class Form1
         CamControl1.SetColorMode(CInt(m_toolboxHelper.GetSetting("Colormode", "1")))
         CamControl1.SetSaveColorMode(CInt(m_toolboxHelper.GetSetting("Colormode", "1")))
 
-        MyAutoscanRibbon1.ARTButton_Landator_Light.ButtonState = 2
-        MyAutoscanRibbon1.ARTButton_Landator_Light.ToggleButtonText = "LED-Blitz"
-        MyAutoscanRibbon1.ARTButton_Landator_Laser.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated
+        MyAutoscanRibbon1.ARTButton_Sceye_Light.ButtonState = 2
+        MyAutoscanRibbon1.ARTButton_Sceye_Light.ToggleButtonText = "LED-Blitz"
+        MyAutoscanRibbon1.ARTButton_Sceye_Laser.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated
 
-        If MyAutoscanRibbon1.CBox_Landator_Filter.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Landator_Filter.SelectedIndex = 0
+        If MyAutoscanRibbon1.CBox_Sceye_Filter.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Sceye_Filter.SelectedIndex = 0
         ' Selects the last resolution entry and the first filter entry, if the lists have items.
-        If MyAutoscanRibbon1.CBox_Landator_Resolution.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Landator_Resolution.SelectedIndex = MyAutoscanRibbon1.CBox_Landator_Resolution.Items.Count - 1
+        If MyAutoscanRibbon1.CBox_Sceye_Resolution.Items.Count > 0 Then MyAutoscanRibbon1.CBox_Sceye_Resolution.SelectedIndex = MyAutoscanRibbon1.CBox_Sceye_Resolution.Items.Count - 1
 
 
-        MyAutoscanRibbon1.ARTButton_Landator_Colormode_Color.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated
-        MyAutoscanRibbon1.ARTButton_Landator_Colormode_Grayscale.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        MyAutoscanRibbon1.ARTButton_Landator_Colormode_BlackWhite.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        MyAutoscanRibbon1.ARTButton_Sceye_Colormode_Color.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated
+        MyAutoscanRibbon1.ARTButton_Sceye_Colormode_Grayscale.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        MyAutoscanRibbon1.ARTButton_Sceye_Colormode_BlackWhite.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
         MyAutoscanRibbon1.ResetButtonColors()
 
     End Sub

@@ -271,7 +271,7 @@ Partial Public Class Form1
 			Dim strFilename As String = dialog.Dateiname
 			m_strDateiName = strFilename
 			m_toolboxHelper.SetSetting("Autoname", m_strDateiName)
-			Me.MyAutoscanRibbon1.TBox_Landator_Autoname.Text = m_strDateiName
+			Me.MyAutoscanRibbon1.TBox_Sceye_Autoname.Text = m_strDateiName
 		End If
 
 		If (dialog IsNot Nothing) Then
@@ -554,7 +554,7 @@ Partial Public Class Form1
 				sdlg.FileName = strCurrentFilename
 			End If
 
-			If CheckLandatorFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) Then
+			If CheckSceyeFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) Then
 				' The filter order defines the index-to-format mapping below. With PDFP, PDF+ is
 				' index 3 and JPG/PNG move to 4 and 5. Without it, JPG is 3 and PNG is 4.
 				sdlg.Filter = "Tif-File (*.tif)|*.tif*|Pdf-File(*.pdf)|*.pdf|PdfPlus-File(*.pdf)|*.pdf|Jpg-File(*.jpg)|*.jpg|Png-File(*.png)|*.png"
@@ -611,7 +611,7 @@ Partial Public Class Form1
 
 				' These index mappings must match the filter strings set above for the same
 				' feature check.
-				If CheckLandatorFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) Then
+				If CheckSceyeFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) Then
 					Select Case sdlg.FilterIndex
 						Case 1
 							exportForm = MultiDok.ExportFormat.TIF
@@ -650,7 +650,7 @@ Partial Public Class Form1
 
 				' PDFPlus is only kept when the PDFP feature is present. Otherwise it is
 				' downgraded to plain PDF.
-				If CheckLandatorFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) = False And exportForm = MultiDok.ExportFormat.PDFPlus Then
+				If CheckSceyeFeature("PDFP", CStr(Me.CamControl1.GetSerialNum())) = False And exportForm = MultiDok.ExportFormat.PDFPlus Then
 					exportForm = MultiDok.ExportFormat.PDF
 				End If
 

@@ -201,8 +201,8 @@ Partial Public Class Form1
 
         gLog.Info("Phase 0 - 5")
 
-        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
-            If m_toolboxHelper.GetSetting("BriberenFirstStart", "1") = "1" Then
+        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
+            If m_toolboxHelper.GetSetting("AutistaFirstStart", "1") = "1" Then
                 m_toolboxHelper.SetSetting("ApplicationLanguage", "german")
                 m_toolboxHelper.SetSetting("OCRLanguage", "de")
 
@@ -339,7 +339,7 @@ Partial Public Class Form1
 
         gLog.Info("init MultiDok 1")
         ' The multi-document setting is passed as the raw string, with "0" when it is absent.
-        m_MultiDok = New MultiDok(Me, Panel_Multidok, m_toolboxHelper, m_clsLanguage, MultiDokType.Normal, m_bAutoFeedGUI, m_toolboxHelper.GetSetting("TwainMultiDocumentSupport", "0"), m_EasyGUI)
+        m_MultiDok = New MultiDok(Me, Panel_Multidok, m_toolboxHelper, m_clsLanguage, MultiDokType.Archive, m_bAutoFeedGUI, m_toolboxHelper.GetSetting("TwainMultiDocumentSupport", "0"), m_EasyGUI)
         gLog.Info("init MultiDok 2")
 
         m_TimingManager.CreateEndEntry(105, strTimingKey105)
@@ -379,8 +379,8 @@ Partial Public Class Form1
                 Button_Twain_Print.Visible = False
             End If
 
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
-                ' In a Briberen installation the barcode row is collapsed and its button hidden,
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
+                ' In a Autista installation the barcode row is collapsed and its button hidden,
                 ' but the button is still enabled and toggled.
                 TableLayoutPanel2.RowStyles(2).Height = 0
                 Button_Twain_Barcode.Visible = False
@@ -393,7 +393,7 @@ Partial Public Class Form1
                 TableLayoutPanel2.RowStyles(3).Height = 20
             End If
 
-            ToggleTwainButtons(False)
+            ToggleTwainButtons(False, False)
 
         Else
             TLP_Main.ColumnStyles(0).Width = 3
@@ -454,59 +454,59 @@ Partial Public Class Form1
         m_tmrExportProgress.Enabled = True
         m_TimingManager.CreateEndEntry(101, strStartEntryKey)
 
-        ' Progress bar and session labels are shown only for an auto-feed Briberen installation
+        ' Progress bar and session labels are shown only for an auto-feed Autista installation
         ' with the matching option set to a value other than 0. In every other case they are
         ' hidden.
         If m_bAutoFeedGUI Then
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
-                If m_Options.BriberenTwainTransferLimitEnabled = 0 Then
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
+                If m_Options.AutistaTwainTransferLimitEnabled = 0 Then
                     ScColoredProgressBar1.Visible = False
-                    lblBriberenTwainTransferCapacity.Visible = False
+                    lblAutistaTwainTransferCapacity.Visible = False
                 Else
                     ScColoredProgressBar1.Visible = True
-                    lblBriberenTwainTransferCapacity.Visible = True
+                    lblAutistaTwainTransferCapacity.Visible = True
                     UpdateSCColoredProgressbarValue()
                 End If
-                If m_Options.BriberenTwainSessionTimeEnabled = 0 Then
-                    lblBriberenSessionTime.Visible = False
-                    lblBriberenSessionTimeRemainingSeconds.Visible = False
+                If m_Options.AutistaTwainSessionTimeEnabled = 0 Then
+                    lblAutistaSessionTime.Visible = False
+                    lblAutistaSessionTimeRemainingSeconds.Visible = False
                 Else
-                    lblBriberenSessionTime.Visible = True
-                    lblBriberenSessionTimeRemainingSeconds.Visible = True
-                    UpdateBriberenSessionTime()
+                    lblAutistaSessionTime.Visible = True
+                    lblAutistaSessionTimeRemainingSeconds.Visible = True
+                    UpdateAutistaSessionTime()
                 End If
             Else
                 ScColoredProgressBar1.Visible = False
-                lblBriberenTwainTransferCapacity.Visible = False
-                lblBriberenSessionTime.Visible = False
-                lblBriberenSessionTimeRemainingSeconds.Visible = False
+                lblAutistaTwainTransferCapacity.Visible = False
+                lblAutistaSessionTime.Visible = False
+                lblAutistaSessionTimeRemainingSeconds.Visible = False
             End If
         Else
             ScColoredProgressBar1.Visible = False
-            lblBriberenTwainTransferCapacity.Visible = False
-            lblBriberenSessionTime.Visible = False
-            lblBriberenSessionTimeRemainingSeconds.Visible = False
+            lblAutistaTwainTransferCapacity.Visible = False
+            lblAutistaSessionTime.Visible = False
+            lblAutistaSessionTimeRemainingSeconds.Visible = False
         End If
 
         gLog.Info("Phase 0 - 12")
     End Sub
 
-    Private Function GetBriberenSessionTimeRemainingSeconds() As Integer
+    Private Function GetAutistaSessionTimeRemainingSeconds() As Integer
         ' The result becomes negative once the limit has passed. CInt rounds to the nearest
         ' second. Example: a limit of 600 with 125 seconds passed gives 475.
         Dim du As TimeSpan = Date.Now - m_dtStartTimestamp
         Dim iPassedSeconds As Integer = CInt(du.TotalSeconds)
-        Return (m_Options.BriberenTwainSessionTimeLimitSeconds - iPassedSeconds)
+        Return (m_Options.AutistaTwainSessionTimeLimitSeconds - iPassedSeconds)
     End Function
 
-    Private Function GetBriberenSessionTimeUsedPercent() As Integer
+    Private Function GetAutistaSessionTimeUsedPercent() As Integer
         'Returns values from 0 to 100
         'Important: Negative Values have to be eliminated
         Dim du As TimeSpan = Date.Now - m_dtStartTimestamp
         ' The session limit must be above zero: with 0 the division yields Infinity or NaN and
         ' CInt throws an OverflowException. Example: 90 seconds passed of a 600 second limit gives
         ' 15.
-        Dim iDiffPercent As Integer = CInt(CInt(du.TotalSeconds) / CDbl(m_Options.BriberenTwainSessionTimeLimitSeconds) * 100)
+        Dim iDiffPercent As Integer = CInt(CInt(du.TotalSeconds) / CDbl(m_Options.AutistaTwainSessionTimeLimitSeconds) * 100)
         If iDiffPercent > 100 Then
             iDiffPercent = 100
         ElseIf iDiffPercent < 0 Then
@@ -515,23 +515,23 @@ Partial Public Class Form1
         Return iDiffPercent
     End Function
 
-    Private Sub UpdateBriberenSessionTime()
+    Private Sub UpdateAutistaSessionTime()
         If m_bAutoFeedGUI Then
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
                 If Not m_Options Is Nothing Then
-                    If m_Options.BriberenTwainSessionTimeEnabled = 1 Then
+                    If m_Options.AutistaTwainSessionTimeEnabled = 1 Then
                         ' Dock, anchor and width are set only when the label turns visible, so the
                         ' label is 12 px narrower than the progress bar.
-                        If lblBriberenSessionTime.Visible = False Then
-                            lblBriberenSessionTime.Visible = True
-                            lblBriberenSessionTimeRemainingSeconds.Visible = True
+                        If lblAutistaSessionTime.Visible = False Then
+                            lblAutistaSessionTime.Visible = True
+                            lblAutistaSessionTimeRemainingSeconds.Visible = True
 
-                            lblBriberenSessionTimeRemainingSeconds.Dock = DockStyle.None
-                            lblBriberenSessionTimeRemainingSeconds.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom
-                            lblBriberenSessionTimeRemainingSeconds.Width = ScColoredProgressBar1.Width - 12
+                            lblAutistaSessionTimeRemainingSeconds.Dock = DockStyle.None
+                            lblAutistaSessionTimeRemainingSeconds.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom
+                            lblAutistaSessionTimeRemainingSeconds.Width = ScColoredProgressBar1.Width - 12
 
                         End If
-                        Dim iRemainingSeconds As Integer = GetBriberenSessionTimeRemainingSeconds()
+                        Dim iRemainingSeconds As Integer = GetAutistaSessionTimeRemainingSeconds()
                         ' A negative remainder leaves the label's last text and colour unchanged.
                         If iRemainingSeconds >= 0 Then
                             Dim iMinutes As Integer = iRemainingSeconds \ 60
@@ -539,38 +539,38 @@ Partial Public Class Form1
                             ' Example: 475 seconds gives "07:55". Minutes are not capped, so 6000
                             ' seconds shows "100:00".
                             Dim strNewTimeInfo As String = iMinutes.ToString.PadLeft(2, "0"c) & ":" & iSeconds.ToString.PadLeft(2, "0"c)
-                            lblBriberenSessionTimeRemainingSeconds.Text = strNewTimeInfo
+                            lblAutistaSessionTimeRemainingSeconds.Text = strNewTimeInfo
                             ' The percent is clamped to 0..100, so the colour lookup only receives
                             ' values in that range.
-                            lblBriberenSessionTimeRemainingSeconds.BackColor = m_clsWarnColor(GetBriberenSessionTimeUsedPercent)
-                            lblBriberenSessionTimeRemainingSeconds.ForeColor = Color.Black
+                            lblAutistaSessionTimeRemainingSeconds.BackColor = m_clsWarnColor(GetAutistaSessionTimeUsedPercent)
+                            lblAutistaSessionTimeRemainingSeconds.ForeColor = Color.Black
                             Exit Sub
                         End If
                     Else
-                        If lblBriberenSessionTime.Visible = True Then
-                            lblBriberenSessionTime.Visible = False
-                            lblBriberenSessionTimeRemainingSeconds.Visible = False
+                        If lblAutistaSessionTime.Visible = True Then
+                            lblAutistaSessionTime.Visible = False
+                            lblAutistaSessionTimeRemainingSeconds.Visible = False
 
                         End If
                     End If
                 Else
-                    If lblBriberenSessionTime.Visible = True Then
-                        lblBriberenSessionTime.Visible = False
-                        lblBriberenSessionTimeRemainingSeconds.Visible = False
+                    If lblAutistaSessionTime.Visible = True Then
+                        lblAutistaSessionTime.Visible = False
+                        lblAutistaSessionTimeRemainingSeconds.Visible = False
 
                     End If
                 End If
             Else
-                If lblBriberenSessionTime.Visible = True Then
-                    lblBriberenSessionTime.Visible = False
-                    lblBriberenSessionTimeRemainingSeconds.Visible = False
+                If lblAutistaSessionTime.Visible = True Then
+                    lblAutistaSessionTime.Visible = False
+                    lblAutistaSessionTimeRemainingSeconds.Visible = False
 
                 End If
             End If
         Else
-            If lblBriberenSessionTime.Visible = True Then
-                lblBriberenSessionTime.Visible = False
-                lblBriberenSessionTimeRemainingSeconds.Visible = False
+            If lblAutistaSessionTime.Visible = True Then
+                lblAutistaSessionTime.Visible = False
+                lblAutistaSessionTimeRemainingSeconds.Visible = False
 
             End If
         End If
@@ -578,14 +578,14 @@ Partial Public Class Form1
 
     Private Sub UpdateSCColoredProgressbarValue()
         If m_bAutoFeedGUI Then
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
-                ' Unlike the session time, a missing m_Options or a non-Briberen install leaves
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
+                ' Unlike the session time, a missing m_Options or a non-Autista install leaves
                 ' the bar's visibility unchanged here.
                 If Not m_Options Is Nothing Then
-                    If m_Options.BriberenTwainTransferLimitEnabled = 1 Then
+                    If m_Options.AutistaTwainTransferLimitEnabled = 1 Then
                         If Me.ScColoredProgressBar1.Visible = False Then
                             Me.ScColoredProgressBar1.Visible = True
-                            lblBriberenTwainTransferCapacity.Visible = True
+                            lblAutistaTwainTransferCapacity.Visible = True
                         End If
                         Dim uTotalRAM As UInteger =
                           CUInt(Me.m_MultiDok.CalculateCurrentMultiDokTransferSize(False) / 1024)
@@ -610,13 +610,13 @@ Partial Public Class Form1
                                                                          iRamUsagePercentSelected))
                         ScColoredProgressBar1.Value2 = Math.Max(0, Math.Min(100,
                                                                          iRamUsagePercentTotal))
-                        lblBriberenTwainTransferCapacity.ForeColor =
+                        lblAutistaTwainTransferCapacity.ForeColor =
                           Me.Button_Twain_Transfer.GetTextColor
 
                     Else
                         If Me.ScColoredProgressBar1.Visible = True Then
                             Me.ScColoredProgressBar1.Visible = False
-                            lblBriberenTwainTransferCapacity.Visible = False
+                            lblAutistaTwainTransferCapacity.Visible = False
                         End If
                     End If
                 End If
@@ -634,9 +634,9 @@ Partial Public Class Form1
 
         If m_bAutoFeedGUI Then
             'We need to show this about the limitation only with briberen
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
-                If m_Options.BriberenTwainTransferLimitEnabled = 1 Then
-                    If m_Options.BriberenTwainTransferLimitWarnMessageEnabled = 1 Then
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
+                If m_Options.AutistaTwainTransferLimitEnabled = 1 Then
+                    If m_Options.AutistaTwainTransferLimitWarnMessageEnabled = 1 Then
                         bShow = True
                     End If
                 End If
@@ -645,7 +645,7 @@ Partial Public Class Form1
         Return bShow
     End Function
 
-    Private Sub ShowBriberenTransferWarnMessage()
+    Private Sub ShowAutistaTransferWarnMessage()
 
         If CheckShowTransferWarnMessage() Then
             ' The dialog appears only at 100 or more, and not at all once the user has ticked the
@@ -654,7 +654,7 @@ Partial Public Class Form1
                 ' Note:
                 ' at the moment we show ALWAYS the warning "You reached the WARNING Threshold for the limitation buffer"
                 ' We should show "You reached the CRITICAL/ERROR Threshold for the limitation buffer" if ScColoredProgressBar.Value1 >=100
-                If Not m_bDontShowBriberenTransferSizeWarnMessageAgain Then
+                If Not m_bDontShowAutistaTransferSizeWarnMessageAgain Then
                     Dim frmTransferWarn As New frmSimpleMessage2
                     frmTransferWarn.Label1.Text = "ACHTUNG:" & vbCrLf & vbCrLf & "Sie haben die Warnschwelle für die Puffer-Auslastung" & vbCrLf &
                       "Ihres Systems erreicht." & vbCrLf & vbCrLf &
@@ -673,7 +673,7 @@ Partial Public Class Form1
                     ' The suppression flag is read only after ShowDialog returns, and the form is
                     ' disposed only after that read.
                     If frmTransferWarn.CheckBox1.Checked = True Then
-                        m_bDontShowBriberenTransferSizeWarnMessageAgain = True
+                        m_bDontShowAutistaTransferSizeWarnMessageAgain = True
                     End If
                     frmTransferWarn.Hide()
                     frmTransferWarn.Close()

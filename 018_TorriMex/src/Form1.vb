@@ -173,20 +173,6 @@ Partial Public Class Form1
 
 #Region "MainForm-Variables"
 
-    ''' <summary>
-    ''' Each mirrored value is its base direction plus 4, for example Top 2 becomes Top_Mirror 6 and
-    ''' Right 1 becomes Right_Mirror 5. Keep that offset if the values are ever renumbered.
-    ''' </summary>
-    Private Enum CamOrientation
-        Left = 0
-        Right = 1
-        Top = 2
-        Bottom = 3
-        Left_Mirror = 4
-        Right_Mirror = 5
-        Top_Mirror = 6
-        Bottom_Mirror = 7
-    End Enum
 
 
     Private m_LastCamOrientation As CamOrientation

@@ -487,13 +487,13 @@ Public Class clsTimingRegistryManager
             Exit Sub
         End If
         If enabled Then
-            m_RegKey_Main.SetValue("TC_Enabled", 1, RegistryValueKind.String)
+            m_RegKey_Main.SetValue("TC_Enabled", "1", RegistryValueKind.String)
             ' Writing a fresh heartbeat here lets the next status check find the monitor alive;
             ' otherwise the stored value could be 0 or older than 10 s. The cached status is not
             ' reset, so Is_TC_Active can report the old state for up to 0.2 s.
             TC_Heartbeat_Update()
         Else
-            m_RegKey_Main.SetValue("TC_Enabled", 0, RegistryValueKind.String)
+            m_RegKey_Main.SetValue("TC_Enabled", "0", RegistryValueKind.String)
         End If
         m_RegKey_Main.Close()
     End Sub
@@ -512,7 +512,7 @@ Public Class clsTimingRegistryManager
         End If
         Dim CT As Long = (Now.Ticks)
         ' Stored as text; CheckTCStatus parses it back with CLng.
-        m_RegKey_Main.SetValue("TC_Heartbeat", CT, RegistryValueKind.String)
+        m_RegKey_Main.SetValue("TC_Heartbeat", CStr(CT), RegistryValueKind.String)
         m_RegKey_Main.Close()
     End Sub
 
@@ -531,10 +531,10 @@ Public Class clsTimingRegistryManager
             End If
         End If
         If m_RegKey.GetValue("TC_Enabled") Is Nothing Then
-            m_RegKey.SetValue("TC_Enabled", 0, RegistryValueKind.String)
+            m_RegKey.SetValue("TC_Enabled", "0", RegistryValueKind.String)
         End If
         If m_RegKey.GetValue("TC_Heartbeat") Is Nothing Then
-            m_RegKey.SetValue("TC_Heartbeat", 0, RegistryValueKind.String)
+            m_RegKey.SetValue("TC_Heartbeat", "0", RegistryValueKind.String)
         End If
         m_RegKey.Close()
 
@@ -582,7 +582,7 @@ error_exit:
         Dim CT As Long = DateTime.Now.Ticks
         Dim m_regkey As Microsoft.Win32.RegistryKey
         m_regkey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye6\sceye_monitor\TC_Items", True)
-        m_regkey.SetValue(key, CT, RegistryValueKind.String)
+        m_regkey.SetValue(key, CStr(CT), RegistryValueKind.String)
         m_regkey.Close()
         Return Identifier
     End Function
@@ -594,7 +594,7 @@ error_exit:
         Dim CT As Long = DateTime.Now.Ticks
         Dim m_regkey As Microsoft.Win32.RegistryKey
         m_regkey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye6\sceye_monitor\TC_Items", True)
-        m_regkey.SetValue(key, CT, RegistryValueKind.String)
+        m_regkey.SetValue(key, CStr(CT), RegistryValueKind.String)
         m_regkey.Close()
     End Sub
     Public Sub CreateDescriptionEntry(GroupID As Integer, Identifier As String, Description As String)
@@ -627,7 +627,7 @@ error_exit:
         Dim CT As Long = DateTime.Now.Ticks
         Dim m_regkey As Microsoft.Win32.RegistryKey
         m_regkey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye6\sceye_monitor\TC_Heartbeat", True)
-        m_regkey.SetValue(CStr(GroupID), CT, RegistryValueKind.String)
+        m_regkey.SetValue(CStr(GroupID), CStr(CT), RegistryValueKind.String)
         m_regkey.Close()
     End Sub
 
@@ -731,6 +731,12 @@ error_exit:
     End Sub
 
 #End Region
+
+    ''' <summary>Timing groups of the scan path (TC_Groups IDs).</summary>
+    Public Enum enumStartEntries
+        mainLoadImage = 150
+        mainAddToAutistaCreate = 151
+    End Enum
 
     Public Sub InitRegistry_Autoscan()
         Dim m_regkey As Microsoft.Win32.RegistryKey = Nothing

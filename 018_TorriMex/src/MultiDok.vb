@@ -46,7 +46,7 @@ Public Class MultiDok
     Private m_ItemFont_bold As Font
     Private m_bFadedState As Boolean
     Private m_bViewerActive As Boolean
-    Private m_clsLandatorDocViewer As clsLandatorDocViewer
+    Private m_clsSceyeDocViewer As clsSceyeDocViewer
     ''' <summary>
     ''' Last DocumentSelected time per document identifier, used to drop repeated events within 200
     ''' ms.
@@ -351,8 +351,8 @@ Public Class MultiDok
                 oItem.FullRefresh(oItem.DocumentIdentifier, oItem.DocumentName, m_toolboxHelper, m_iDocumentListHeight, False)
                 oItem.UpdateInfoLabel("")
                 ' The viewer may show a deleted page, so it is cleared.
-                If m_clsLandatorDocViewer Is Nothing = False Then
-                    m_clsLandatorDocViewer.Clear()
+                If m_clsSceyeDocViewer Is Nothing = False Then
+                    m_clsSceyeDocViewer.Clear()
                 End If
                 Exit For
             End If
@@ -431,12 +431,12 @@ Public Class MultiDok
                 RaiseEvent DocViewerStateChanged(False, True)
             Case "Cut"
                 If iEditValue = 1 Then
-                    If m_clsLandatorDocViewer Is Nothing = False Then
+                    If m_clsSceyeDocViewer Is Nothing = False Then
                         SwitchToCutRegionMode(strCurrentPageIdentifier)
                     End If
                 Else
-                    If m_clsLandatorDocViewer Is Nothing = False Then
-                        m_clsLandatorDocViewer.ToggleSelectionMode(False)
+                    If m_clsSceyeDocViewer Is Nothing = False Then
+                        m_clsSceyeDocViewer.ToggleSelectionMode(False)
                     End If
                 End If
         End Select
@@ -1319,10 +1319,10 @@ Public Class MultiDok
             ' The current page is read before closing so the selection can be restored afterwards.
             GetCurrentDocAndPageIdentifier(strCurrentDocIdentifier, strCurrentPageIdentifier, iCurrentPageIndex, strDocumentName)
             CloseDocViewer(strCurrentDocIdentifier, strCurrentPageIdentifier, iCurrentPageIndex)
-            If m_clsLandatorDocViewer Is Nothing = False Then
-                m_clsLandatorDocViewer.Clear()
+            If m_clsSceyeDocViewer Is Nothing = False Then
+                m_clsSceyeDocViewer.Clear()
             End If
-            m_clsLandatorDocViewer = Nothing
+            m_clsSceyeDocViewer = Nothing
             RaiseEvent DocViewerStateChanged(False, bWithChangeTabNotification)
         End If
     End Sub
@@ -1371,10 +1371,10 @@ Public Class MultiDok
                 End If
             Next
 
-            If m_clsLandatorDocViewer Is Nothing = False Then
-                m_clsLandatorDocViewer.Clear()
+            If m_clsSceyeDocViewer Is Nothing = False Then
+                m_clsSceyeDocViewer.Clear()
             End If
-            m_clsLandatorDocViewer = Nothing
+            m_clsSceyeDocViewer = Nothing
         End If
     End Sub
 
@@ -1425,16 +1425,16 @@ Public Class MultiDok
         Dim bViewerLoadedOK As Boolean = False
         If iFirstSelectedDocIndex >= 0 Then
             Dim oItem As MultiDokItem = m_lstDocuments(iFirstSelectedDocIndex)
-            m_clsLandatorDocViewer = New clsLandatorDocViewer(m_frmParent, m_MultiDokType, m_toolboxHelper, oItem.DocumentIdentifier, oItem.ImageList1, m_clsLang, 64)
-            AddHandler m_clsLandatorDocViewer.PageEditCommand, AddressOf Handler_Viewer_PageCommand
-            AddHandler m_clsLandatorDocViewer.PageEditCut_Rectangle, AddressOf Handler_Viewer_PageEdit_Cut_Rectangle
-            AddHandler m_clsLandatorDocViewer.QueryPageImportStatus, AddressOf Handler_Viewer_QueryPageImportStatus
+            m_clsSceyeDocViewer = New clsSceyeDocViewer(m_frmParent, m_MultiDokType, m_toolboxHelper, oItem.DocumentIdentifier, oItem.ImageList1, m_clsLang, 64)
+            AddHandler m_clsSceyeDocViewer.PageEditCommand, AddressOf Handler_Viewer_PageCommand
+            AddHandler m_clsSceyeDocViewer.PageEditCut_Rectangle, AddressOf Handler_Viewer_PageEdit_Cut_Rectangle
+            AddHandler m_clsSceyeDocViewer.QueryPageImportStatus, AddressOf Handler_Viewer_QueryPageImportStatus
             If oItem.ListView1.SelectedIndices.Count = 0 Then
                 ' The viewer is hosted in the spacer panel at row 2i, directly above the focused
                 ' document's item row.
-                m_clsLandatorDocViewer.ViewDocument(0, CType(m_tlp.GetControlFromPosition(0, iFirstSelectedDocIndex * 2), Panel))
+                m_clsSceyeDocViewer.ViewDocument(0, CType(m_tlp.GetControlFromPosition(0, iFirstSelectedDocIndex * 2), Panel))
             Else
-                m_clsLandatorDocViewer.ViewDocument(oItem.ListView1.SelectedIndices(0), CType(m_tlp.GetControlFromPosition(0, iFirstSelectedDocIndex * 2), Panel))
+                m_clsSceyeDocViewer.ViewDocument(oItem.ListView1.SelectedIndices(0), CType(m_tlp.GetControlFromPosition(0, iFirstSelectedDocIndex * 2), Panel))
             End If
             ' The viewer works on one page at a time. CloseDocViewer turns multi-select back on.
             oItem.ListView1.MultiSelect = False
@@ -1475,14 +1475,14 @@ Public Class MultiDok
     End Function
 
     Public Sub ToggleEditMode(ByVal strPageIdentifier As String, ByVal bEnabled As Boolean)
-        If m_clsLandatorDocViewer Is Nothing = True Then
+        If m_clsSceyeDocViewer Is Nothing = True Then
             Exit Sub
         End If
 
         If bEnabled = True Then
-            m_clsLandatorDocViewer.ToggleSelectionMode(True)
+            m_clsSceyeDocViewer.ToggleSelectionMode(True)
         Else
-            m_clsLandatorDocViewer.ToggleSelectionMode(False)
+            m_clsSceyeDocViewer.ToggleSelectionMode(False)
         End If
     End Sub
 
@@ -1761,7 +1761,7 @@ Public Class MultiDok
     Private Sub HandleMultiDokItem_PageSelectionChanged(strDocIdentifier As String, aPageInfo As PageInformation)
         ' The open viewer follows the page selected in the list.
         If m_bViewerActive = True Then
-            m_clsLandatorDocViewer.RefreshCurrentPageView(aPageInfo.strPageIdentifier)
+            m_clsSceyeDocViewer.RefreshCurrentPageView(aPageInfo.strPageIdentifier)
         End If
 
         Dim iCurrentBorderRemoval As Integer = 0
@@ -2661,8 +2661,8 @@ Public Class MultiDok
 
                     Dim oPageInfo As PageInformation = oItem.ListView1.SelectedItems(0).Tag
                     If m_bViewerActive = True Then
-                        m_clsLandatorDocViewer.AppendItem(oPageInfo.strPageIdentifier)
-                        m_clsLandatorDocViewer.RefreshCurrentPageView(oPageInfo.strPageIdentifier)
+                        m_clsSceyeDocViewer.AppendItem(oPageInfo.strPageIdentifier)
+                        m_clsSceyeDocViewer.RefreshCurrentPageView(oPageInfo.strPageIdentifier)
                     End If
                 End If
                 RaiseEvent ScanProgress()
@@ -2909,7 +2909,7 @@ Public Class MultiDok
 
             UpdateViewer(strCurrentDocIdentifier, strCurrentPageIdentifier)
         Else
-            m_clsLandatorDocViewer.PageCommand(strCommand, iValue)
+            m_clsSceyeDocViewer.PageCommand(strCommand, iValue)
         End If
     End Sub
 
@@ -3167,7 +3167,7 @@ Public Class MultiDok
                 m_LastSelectedItem = oItem
                 oItem.Refresh()
                 If m_bViewerActive = True Then
-                    m_clsLandatorDocViewer.AddPrescanImage(aBitmap)
+                    m_clsSceyeDocViewer.AddPrescanImage(aBitmap)
                 End If
                 Exit For
             End If

@@ -685,8 +685,8 @@ Public Class MultiDokItem
         HideTextbox()
         ' Constructing a Bitmap from a path throws if the file is missing, so construction fails
         ' without these icon files.
-        SplitToolStripMenuItem.Image = CType(New Bitmap(My.Application.Info.DirectoryPath + "\icons\new icons\copy_48x48.png"), Image)
-        DeleteSelectedPagesToolStripMenuItem.Image = CType(New Bitmap(My.Application.Info.DirectoryPath + "\icons\new icons\remov_48x48.png"), Image)
+        SplitToolStripMenuItem.Image = CType(New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "copy_48x48.png")), Image)
+        DeleteSelectedPagesToolStripMenuItem.Image = CType(New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "remov_48x48.png")), Image)
 
         ' This starts far in the past, so the very first MouseDown always measures a large gap and
         ' is never taken as the second half of a quick pair.
@@ -811,7 +811,7 @@ Public Class MultiDokItem
         Dim i As Integer = 1
         For Each aPageInfo As PageInformation In alstPages
             ' The item text is the 1-based position; the image is looked up by page identifier.
-            Dim tmp As ListViewItem = ListView1.Items.Add(i, aPageInfo.strPageIdentifier)
+            Dim tmp As ListViewItem = ListView1.Items.Add(CStr(i), aPageInfo.strPageIdentifier)
             tmp.ImageKey = aPageInfo.strPageIdentifier
             tmp.Tag = aPageInfo
 
@@ -922,7 +922,7 @@ Public Class MultiDokItem
                 ImageList1.Images.Add(aPageInfo.strPageIdentifier, aBitmap.Clone)
             End Using
 
-            ListView1.Items.Add(i, aPageInfo.strPageIdentifier).Tag = aPageInfo
+            ListView1.Items.Add(CStr(i), aPageInfo.strPageIdentifier).Tag = aPageInfo
             i += 1
         Next
         st_start.Stop()

@@ -53,7 +53,7 @@ Partial Public Class MyAutoscanRibbon
         End If
     End Sub
 
-    Public Sub UpdateResolution(ByRef LngObj As TorriMex.Telratro.ClsLanguage, ByVal bIsA3Cam As Boolean, ByVal bIs_S_CamType As Boolean, Optional ByVal iTwainParamValue As Integer = -1)
+    Public Sub UpdateResolution(ByRef LngObj As Telratro.ClsLanguage, ByVal bIsA3Cam As Boolean, ByVal bIs_S_CamType As Boolean, Optional ByVal iTwainParamValue As Integer = -1)
         ' Read the selection before Clear, because clearing the items resets SelectedIndex to -1.
         Dim iPrevSel As Integer = CBox_Sceye_Resolution.SelectedIndex
 

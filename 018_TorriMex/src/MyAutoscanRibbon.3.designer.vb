@@ -24,7 +24,6 @@ Partial Class MyAutoscanRibbon
     Friend WithEvents Btn_Pages_BorderRemoval_Plus As System.Windows.Forms.Button
     Friend WithEvents Btn_Pages_RotateLeft As System.Windows.Forms.Button
     Friend WithEvents Btn_Pages_RotateRight As System.Windows.Forms.Button
-    Friend WithEvents Label_Landator_Autoname As System.Windows.Forms.Label
     Friend WithEvents RButton_Pages_ShowPages As TorriMex.AutoScanRibbonButton
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents ButtonEN As System.Windows.Forms.Button
@@ -39,10 +38,5 @@ Partial Class MyAutoscanRibbon
     Friend WithEvents RButton_Extras_Multiscan As TorriMex.AutoScanRibbonButton
     Friend WithEvents RButton_Extras_Timescan As TorriMex.AutoScanRibbonButton
     Friend WithEvents TLP_ScanSettings_Brightness As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents Btn_Landator_BrightnessPlus As System.Windows.Forms.Button
-    Friend WithEvents Btn_Landator_Brightness_Minus As System.Windows.Forms.Button
-    Friend WithEvents Btn_Landator_BrightnessAuto As System.Windows.Forms.Button
-    Friend WithEvents Label_Landator_Brightness As System.Windows.Forms.Label
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents CBox_Landator_AutoWhiteBalance As System.Windows.Forms.ComboBox
 End Class

@@ -29,6 +29,11 @@ Partial Public Class MyAutoscanRibbon
 
         Dim iWidth As Integer = aTableLayouPanel.Width
         Dim iHeight As Integer = aTableLayouPanel.Height
+        ' A panel squeezed to nothing by a narrow window gets no background: a bitmap needs a size.
+        If iWidth < 1 OrElse iHeight < 1 Then
+            aTableLayouPanel.ResumeLayout()
+            Return
+        End If
 
         aTableLayouPanel.BackgroundImage = New Bitmap(iWidth, iHeight, Imaging.PixelFormat.Format24bppRgb)
 

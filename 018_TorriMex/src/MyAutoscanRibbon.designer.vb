@@ -8,42 +8,42 @@ Partial Class MyAutoscanRibbon
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MyAutoscanRibbon))
-        Me.TLP_Landator = New System.Windows.Forms.TableLayoutPanel()
+        Me.TLP_Sceye = New System.Windows.Forms.TableLayoutPanel()
         Me.Label_AutoModes = New System.Windows.Forms.Label()
         Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel3 = New System.Windows.Forms.TableLayoutPanel()
-        Me.ARTButton_Landator_AutoScan = New TorriMex.AutoScanRibbonToggleButton()
-        Me.ARTButton_Landator_AutoGroup = New TorriMex.AutoScanRibbonToggleButton()
-        Me.ARTButton_Landator_AutoSave = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_AutoScan = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_AutoGroup = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_AutoSave = New TorriMex.AutoScanRibbonToggleButton()
         Me.TableLayoutPanel4 = New System.Windows.Forms.TableLayoutPanel()
-        Me.TBox_Landator_Autoname = New System.Windows.Forms.TextBox()
-        Me.ARTButton_Landator_AutoCrop = New TorriMex.AutoScanRibbonToggleButton()
-        Me.Label_Landator_Autoname = New System.Windows.Forms.Label()
+        Me.TBox_Sceye_Autoname = New System.Windows.Forms.TextBox()
+        Me.ARTButton_Sceye_AutoCrop = New TorriMex.AutoScanRibbonToggleButton()
+        Me.Label_Sceye_Autoname = New System.Windows.Forms.Label()
         Me.TLP_ScanSettings_Brightness = New System.Windows.Forms.TableLayoutPanel()
-        Me.Btn_Landator_BrightnessPlus = New System.Windows.Forms.Button()
-        Me.Btn_Landator_Brightness_Minus = New System.Windows.Forms.Button()
-        Me.Btn_Landator_BrightnessAuto = New System.Windows.Forms.Button()
+        Me.Btn_Sceye_BrightnessPlus = New System.Windows.Forms.Button()
+        Me.Btn_Sceye_Brightness_Minus = New System.Windows.Forms.Button()
+        Me.Btn_Sceye_BrightnessAuto = New System.Windows.Forms.Button()
         Me.Label9 = New System.Windows.Forms.Label()
         Me.TLP_ScanSettings = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel5 = New System.Windows.Forms.TableLayoutPanel()
-        Me.ARTButton_Landator_Colormode_Color = New TorriMex.AutoScanRibbonToggleButton()
-        Me.ARTButton_Landator_Colormode_Grayscale = New TorriMex.AutoScanRibbonToggleButton()
-        Me.ARTButton_Landator_Colormode_BlackWhite = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_Colormode_Color = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_Colormode_Grayscale = New TorriMex.AutoScanRibbonToggleButton()
+        Me.ARTButton_Sceye_Colormode_BlackWhite = New TorriMex.AutoScanRibbonToggleButton()
         Me.TableLayoutPanel6 = New System.Windows.Forms.TableLayoutPanel()
-        Me.CBox_Landator_Filter = New System.Windows.Forms.ComboBox()
-        Me.CBox_Landator_AutoWhiteBalance = New System.Windows.Forms.ComboBox()
+        Me.CBox_Sceye_Filter = New System.Windows.Forms.ComboBox()
+        Me.CBox_Sceye_AutoWhiteBalance = New System.Windows.Forms.ComboBox()
         Me.Panel_Resolution = New System.Windows.Forms.Panel()
-        Me.CBox_Landator_Resolution = New System.Windows.Forms.ComboBox()
+        Me.CBox_Sceye_Resolution = New System.Windows.Forms.ComboBox()
         Me.Panel_ColormodeMarker = New System.Windows.Forms.Panel()
         Me.Label_ScanSettings = New System.Windows.Forms.Label()
         Me.Label_DeviceSettings = New System.Windows.Forms.Label()
         Me.TLP_DeviceSettings = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel7 = New System.Windows.Forms.TableLayoutPanel()
-        Me.ARTButton_Landator_Light = New TorriMex.AutoScanRibbonToggleButtonMulti()
-        Me.ARTButton_Landator_Laser = New TorriMex.AutoScanRibbonToggleButton()
-        Me.Label_Landator_Brightness = New System.Windows.Forms.Label()
-        Me.Btn_Landator_SizeCalibration = New System.Windows.Forms.Button()
-        Me.Label_Landator_SizeCalibration = New System.Windows.Forms.Label()
+        Me.ARTButton_Sceye_Light = New TorriMex.AutoScanRibbonToggleButtonMulti()
+        Me.ARTButton_Sceye_Laser = New TorriMex.AutoScanRibbonToggleButton()
+        Me.Label_Sceye_Brightness = New System.Windows.Forms.Label()
+        Me.Btn_Sceye_SizeCalibration = New System.Windows.Forms.Button()
+        Me.Label_Sceye_SizeCalibration = New System.Windows.Forms.Label()
         Me.MainTLP = New System.Windows.Forms.TableLayoutPanel()
         Me.TLP_Docs = New System.Windows.Forms.TableLayoutPanel()
         Me.Label_Docs_Edit = New System.Windows.Forms.Label()
@@ -58,7 +58,7 @@ Partial Class MyAutoscanRibbon
         Me.Label_Docs_Fill = New System.Windows.Forms.Label()
         Me.RButton_Docs_Trashbox = New TorriMex.AutoScanRibbonButton()
         Me.Label_Docs_Trashbox = New System.Windows.Forms.Label()
-        Me.Label_Tab_Landator = New System.Windows.Forms.Label()
+        Me.Label_Tab_Sceye = New System.Windows.Forms.Label()
         Me.Label_Tab_Docs = New System.Windows.Forms.Label()
         Me.TLP_Pages = New System.Windows.Forms.TableLayoutPanel()
         Me.Label_Edit = New System.Windows.Forms.Label()
@@ -102,7 +102,7 @@ Partial Class MyAutoscanRibbon
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.WhiteBalanceTooltipMultiline = New System.Windows.Forms.ToolTip(Me.components)
-        Me.TLP_Landator.SuspendLayout()
+        Me.TLP_Sceye.SuspendLayout()
         Me.TableLayoutPanel2.SuspendLayout()
         Me.TableLayoutPanel3.SuspendLayout()
         Me.TableLayoutPanel4.SuspendLayout()
@@ -131,37 +131,37 @@ Partial Class MyAutoscanRibbon
         Me.Panel1.SuspendLayout()
         Me.TLP_Extras.SuspendLayout()
         Me.SuspendLayout()
-        'TLP_Landator
-        Me.TLP_Landator.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.TLP_Landator.ColumnCount = 7
-        Me.MainTLP.SetColumnSpan(Me.TLP_Landator, 5)
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 296.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 532.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
-        Me.TLP_Landator.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 200.0!))
-        Me.TLP_Landator.Controls.Add(Me.Label_AutoModes, 0, 1)
-        Me.TLP_Landator.Controls.Add(Me.TableLayoutPanel2, 0, 0)
-        Me.TLP_Landator.Controls.Add(Me.TLP_ScanSettings_Brightness, 2, 0)
-        Me.TLP_Landator.Controls.Add(Me.Label9, 4, 1)
-        Me.TLP_Landator.Controls.Add(Me.TLP_ScanSettings, 1, 0)
-        Me.TLP_Landator.Controls.Add(Me.Label_ScanSettings, 1, 1)
-        Me.TLP_Landator.Controls.Add(Me.Label_DeviceSettings, 3, 1)
-        Me.TLP_Landator.Controls.Add(Me.TLP_DeviceSettings, 3, 0)
-        Me.TLP_Landator.Controls.Add(Me.Label_Landator_Brightness, 2, 1)
-        Me.TLP_Landator.Controls.Add(Me.Btn_Landator_SizeCalibration, 6, 0)
-        Me.TLP_Landator.Controls.Add(Me.Label_Landator_SizeCalibration, 6, 1)
-        Me.TLP_Landator.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TLP_Landator.Location = New System.Drawing.Point(0, 30)
-        Me.TLP_Landator.Margin = New System.Windows.Forms.Padding(0)
-        Me.TLP_Landator.Name = "TLP_Landator"
-        Me.TLP_Landator.RowCount = 2
-        Me.TLP_Landator.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TLP_Landator.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
-        Me.TLP_Landator.Size = New System.Drawing.Size(1864, 130)
-        Me.TLP_Landator.TabIndex = 0
+        'TLP_Sceye
+        Me.TLP_Sceye.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.TLP_Sceye.ColumnCount = 7
+        Me.MainTLP.SetColumnSpan(Me.TLP_Sceye, 5)
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 296.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 532.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.TLP_Sceye.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 200.0!))
+        Me.TLP_Sceye.Controls.Add(Me.Label_AutoModes, 0, 1)
+        Me.TLP_Sceye.Controls.Add(Me.TableLayoutPanel2, 0, 0)
+        Me.TLP_Sceye.Controls.Add(Me.TLP_ScanSettings_Brightness, 2, 0)
+        Me.TLP_Sceye.Controls.Add(Me.Label9, 4, 1)
+        Me.TLP_Sceye.Controls.Add(Me.TLP_ScanSettings, 1, 0)
+        Me.TLP_Sceye.Controls.Add(Me.Label_ScanSettings, 1, 1)
+        Me.TLP_Sceye.Controls.Add(Me.Label_DeviceSettings, 3, 1)
+        Me.TLP_Sceye.Controls.Add(Me.TLP_DeviceSettings, 3, 0)
+        Me.TLP_Sceye.Controls.Add(Me.Label_Sceye_Brightness, 2, 1)
+        Me.TLP_Sceye.Controls.Add(Me.Btn_Sceye_SizeCalibration, 6, 0)
+        Me.TLP_Sceye.Controls.Add(Me.Label_Sceye_SizeCalibration, 6, 1)
+        Me.TLP_Sceye.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TLP_Sceye.Location = New System.Drawing.Point(0, 30)
+        Me.TLP_Sceye.Margin = New System.Windows.Forms.Padding(0)
+        Me.TLP_Sceye.Name = "TLP_Sceye"
+        Me.TLP_Sceye.RowCount = 2
+        Me.TLP_Sceye.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.TLP_Sceye.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.TLP_Sceye.Size = New System.Drawing.Size(1864, 130)
+        Me.TLP_Sceye.TabIndex = 0
         'Label_AutoModes
         Me.Label_AutoModes.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Label_AutoModes.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -192,9 +192,9 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel3.BackColor = System.Drawing.Color.Transparent
         Me.TableLayoutPanel3.ColumnCount = 1
         Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Landator_AutoScan, 0, 0)
-        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Landator_AutoGroup, 0, 1)
-        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Landator_AutoSave, 0, 2)
+        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Sceye_AutoScan, 0, 0)
+        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Sceye_AutoGroup, 0, 1)
+        Me.TableLayoutPanel3.Controls.Add(Me.ARTButton_Sceye_AutoSave, 0, 2)
         Me.TableLayoutPanel3.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel3.Location = New System.Drawing.Point(0, 5)
         Me.TableLayoutPanel3.Margin = New System.Windows.Forms.Padding(0, 5, 0, 0)
@@ -205,50 +205,50 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel3.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayoutPanel3.Size = New System.Drawing.Size(150, 105)
         Me.TableLayoutPanel3.TabIndex = 1
-        'ARTButton_Landator_AutoScan
-        Me.ARTButton_Landator_AutoScan.AdditionalData = Nothing
-        Me.ARTButton_Landator_AutoScan.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_AutoScan.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_AutoScan.Location = New System.Drawing.Point(0, 0)
-        Me.ARTButton_Landator_AutoScan.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_AutoScan.Name = "ARTButton_Landator_AutoScan"
-        Me.ARTButton_Landator_AutoScan.Size = New System.Drawing.Size(135, 32)
-        Me.ARTButton_Landator_AutoScan.TabIndex = 2
-        Me.ARTButton_Landator_AutoScan.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_AutoScan.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_AutoScan.ToggleButtonTextSecondLine = ""
-        'ARTButton_Landator_AutoGroup
-        Me.ARTButton_Landator_AutoGroup.AdditionalData = Nothing
-        Me.ARTButton_Landator_AutoGroup.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Disabled
-        Me.ARTButton_Landator_AutoGroup.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_AutoGroup.Location = New System.Drawing.Point(0, 32)
-        Me.ARTButton_Landator_AutoGroup.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_AutoGroup.Name = "ARTButton_Landator_AutoGroup"
-        Me.ARTButton_Landator_AutoGroup.Size = New System.Drawing.Size(135, 32)
-        Me.ARTButton_Landator_AutoGroup.TabIndex = 3
-        Me.ARTButton_Landator_AutoGroup.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_AutoGroup.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_AutoGroup.ToggleButtonTextSecondLine = ""
-        'ARTButton_Landator_AutoSave
-        Me.ARTButton_Landator_AutoSave.AdditionalData = Nothing
-        Me.ARTButton_Landator_AutoSave.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        'ARTButton_Sceye_AutoScan
+        Me.ARTButton_Sceye_AutoScan.AdditionalData = Nothing
+        Me.ARTButton_Sceye_AutoScan.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_AutoScan.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_AutoScan.Location = New System.Drawing.Point(0, 0)
+        Me.ARTButton_Sceye_AutoScan.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_AutoScan.Name = "ARTButton_Sceye_AutoScan"
+        Me.ARTButton_Sceye_AutoScan.Size = New System.Drawing.Size(135, 32)
+        Me.ARTButton_Sceye_AutoScan.TabIndex = 2
+        Me.ARTButton_Sceye_AutoScan.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_AutoScan.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_AutoScan.ToggleButtonTextSecondLine = ""
+        'ARTButton_Sceye_AutoGroup
+        Me.ARTButton_Sceye_AutoGroup.AdditionalData = Nothing
+        Me.ARTButton_Sceye_AutoGroup.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Disabled
+        Me.ARTButton_Sceye_AutoGroup.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_AutoGroup.Location = New System.Drawing.Point(0, 32)
+        Me.ARTButton_Sceye_AutoGroup.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_AutoGroup.Name = "ARTButton_Sceye_AutoGroup"
+        Me.ARTButton_Sceye_AutoGroup.Size = New System.Drawing.Size(135, 32)
+        Me.ARTButton_Sceye_AutoGroup.TabIndex = 3
+        Me.ARTButton_Sceye_AutoGroup.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_AutoGroup.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_AutoGroup.ToggleButtonTextSecondLine = ""
+        'ARTButton_Sceye_AutoSave
+        Me.ARTButton_Sceye_AutoSave.AdditionalData = Nothing
+        Me.ARTButton_Sceye_AutoSave.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.ARTButton_Landator_AutoSave.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_AutoSave.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_AutoSave.Location = New System.Drawing.Point(0, 64)
-        Me.ARTButton_Landator_AutoSave.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_AutoSave.Name = "ARTButton_Landator_AutoSave"
-        Me.ARTButton_Landator_AutoSave.Size = New System.Drawing.Size(135, 41)
-        Me.ARTButton_Landator_AutoSave.TabIndex = 4
-        Me.ARTButton_Landator_AutoSave.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_AutoSave.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_AutoSave.ToggleButtonTextSecondLine = ""
+        Me.ARTButton_Sceye_AutoSave.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_AutoSave.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_AutoSave.Location = New System.Drawing.Point(0, 64)
+        Me.ARTButton_Sceye_AutoSave.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_AutoSave.Name = "ARTButton_Sceye_AutoSave"
+        Me.ARTButton_Sceye_AutoSave.Size = New System.Drawing.Size(135, 41)
+        Me.ARTButton_Sceye_AutoSave.TabIndex = 4
+        Me.ARTButton_Sceye_AutoSave.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_AutoSave.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_AutoSave.ToggleButtonTextSecondLine = ""
         'TableLayoutPanel4
         Me.TableLayoutPanel4.ColumnCount = 1
         Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel4.Controls.Add(Me.TBox_Landator_Autoname, 0, 3)
-        Me.TableLayoutPanel4.Controls.Add(Me.ARTButton_Landator_AutoCrop, 0, 0)
-        Me.TableLayoutPanel4.Controls.Add(Me.Label_Landator_Autoname, 0, 2)
+        Me.TableLayoutPanel4.Controls.Add(Me.TBox_Sceye_Autoname, 0, 3)
+        Me.TableLayoutPanel4.Controls.Add(Me.ARTButton_Sceye_AutoCrop, 0, 0)
+        Me.TableLayoutPanel4.Controls.Add(Me.Label_Sceye_Autoname, 0, 2)
         Me.TableLayoutPanel4.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel4.Location = New System.Drawing.Point(150, 5)
         Me.TableLayoutPanel4.Margin = New System.Windows.Forms.Padding(0, 5, 0, 0)
@@ -261,45 +261,45 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel4.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.TableLayoutPanel4.Size = New System.Drawing.Size(146, 105)
         Me.TableLayoutPanel4.TabIndex = 3
-        'TBox_Landator_Autoname
-        Me.TBox_Landator_Autoname.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        'TBox_Sceye_Autoname
+        Me.TBox_Sceye_Autoname.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TBox_Landator_Autoname.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.TBox_Landator_Autoname.Font = New System.Drawing.Font("Segoe UI", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TBox_Landator_Autoname.Location = New System.Drawing.Point(5, 74)
-        Me.TBox_Landator_Autoname.Margin = New System.Windows.Forms.Padding(5, 0, 10, 0)
-        Me.TBox_Landator_Autoname.Name = "TBox_Landator_Autoname"
-        Me.TBox_Landator_Autoname.ReadOnly = True
-        Me.TBox_Landator_Autoname.Size = New System.Drawing.Size(131, 20)
-        Me.TBox_Landator_Autoname.TabIndex = 2
-        'ARTButton_Landator_AutoCrop
-        Me.ARTButton_Landator_AutoCrop.AdditionalData = Nothing
-        Me.ARTButton_Landator_AutoCrop.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_AutoCrop.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_AutoCrop.Location = New System.Drawing.Point(0, 0)
-        Me.ARTButton_Landator_AutoCrop.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_AutoCrop.Name = "ARTButton_Landator_AutoCrop"
-        Me.ARTButton_Landator_AutoCrop.Size = New System.Drawing.Size(135, 32)
-        Me.ARTButton_Landator_AutoCrop.TabIndex = 3
-        Me.ARTButton_Landator_AutoCrop.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_AutoCrop.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_AutoCrop.ToggleButtonTextSecondLine = ""
-        'Label_Landator_Autoname
-        Me.Label_Landator_Autoname.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.TBox_Sceye_Autoname.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.TBox_Sceye_Autoname.Font = New System.Drawing.Font("Segoe UI", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TBox_Sceye_Autoname.Location = New System.Drawing.Point(5, 74)
+        Me.TBox_Sceye_Autoname.Margin = New System.Windows.Forms.Padding(5, 0, 10, 0)
+        Me.TBox_Sceye_Autoname.Name = "TBox_Sceye_Autoname"
+        Me.TBox_Sceye_Autoname.ReadOnly = True
+        Me.TBox_Sceye_Autoname.Size = New System.Drawing.Size(131, 20)
+        Me.TBox_Sceye_Autoname.TabIndex = 2
+        'ARTButton_Sceye_AutoCrop
+        Me.ARTButton_Sceye_AutoCrop.AdditionalData = Nothing
+        Me.ARTButton_Sceye_AutoCrop.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_AutoCrop.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_AutoCrop.Location = New System.Drawing.Point(0, 0)
+        Me.ARTButton_Sceye_AutoCrop.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_AutoCrop.Name = "ARTButton_Sceye_AutoCrop"
+        Me.ARTButton_Sceye_AutoCrop.Size = New System.Drawing.Size(135, 32)
+        Me.ARTButton_Sceye_AutoCrop.TabIndex = 3
+        Me.ARTButton_Sceye_AutoCrop.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_AutoCrop.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_AutoCrop.ToggleButtonTextSecondLine = ""
+        'Label_Sceye_Autoname
+        Me.Label_Sceye_Autoname.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label_Landator_Autoname.Location = New System.Drawing.Point(3, 51)
-        Me.Label_Landator_Autoname.Name = "Label_Landator_Autoname"
-        Me.Label_Landator_Autoname.Size = New System.Drawing.Size(140, 23)
-        Me.Label_Landator_Autoname.TabIndex = 4
-        Me.Label_Landator_Autoname.Text = "Autoname:"
-        Me.Label_Landator_Autoname.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.Label_Sceye_Autoname.Location = New System.Drawing.Point(3, 51)
+        Me.Label_Sceye_Autoname.Name = "Label_Sceye_Autoname"
+        Me.Label_Sceye_Autoname.Size = New System.Drawing.Size(140, 23)
+        Me.Label_Sceye_Autoname.TabIndex = 4
+        Me.Label_Sceye_Autoname.Text = "Autoname:"
+        Me.Label_Sceye_Autoname.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         'TLP_ScanSettings_Brightness
         Me.TLP_ScanSettings_Brightness.ColumnCount = 2
         Me.TLP_ScanSettings_Brightness.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 87.0!))
         Me.TLP_ScanSettings_Brightness.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Landator_BrightnessPlus, 1, 0)
-        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Landator_Brightness_Minus, 1, 1)
-        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Landator_BrightnessAuto, 0, 0)
+        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Sceye_BrightnessPlus, 1, 0)
+        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Sceye_Brightness_Minus, 1, 1)
+        Me.TLP_ScanSettings_Brightness.Controls.Add(Me.Btn_Sceye_BrightnessAuto, 0, 0)
         Me.TLP_ScanSettings_Brightness.Location = New System.Drawing.Point(828, 0)
         Me.TLP_ScanSettings_Brightness.Margin = New System.Windows.Forms.Padding(0)
         Me.TLP_ScanSettings_Brightness.Name = "TLP_ScanSettings_Brightness"
@@ -308,41 +308,41 @@ Partial Class MyAutoscanRibbon
         Me.TLP_ScanSettings_Brightness.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
         Me.TLP_ScanSettings_Brightness.Size = New System.Drawing.Size(150, 104)
         Me.TLP_ScanSettings_Brightness.TabIndex = 2
-        'Btn_Landator_BrightnessPlus
-        Me.Btn_Landator_BrightnessPlus.Anchor = System.Windows.Forms.AnchorStyles.Bottom
-        Me.Btn_Landator_BrightnessPlus.BackgroundImage = My.Resources.Resources.brightness_plus_32
-        Me.Btn_Landator_BrightnessPlus.FlatAppearance.BorderSize = 0
-        Me.Btn_Landator_BrightnessPlus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Btn_Landator_BrightnessPlus.Location = New System.Drawing.Point(94, 17)
-        Me.Btn_Landator_BrightnessPlus.Margin = New System.Windows.Forms.Padding(3, 3, 20, 3)
-        Me.Btn_Landator_BrightnessPlus.Name = "Btn_Landator_BrightnessPlus"
-        Me.Btn_Landator_BrightnessPlus.Size = New System.Drawing.Size(32, 32)
-        Me.Btn_Landator_BrightnessPlus.TabIndex = 3
-        Me.Btn_Landator_BrightnessPlus.UseVisualStyleBackColor = True
-        'Btn_Landator_Brightness_Minus
-        Me.Btn_Landator_Brightness_Minus.Anchor = System.Windows.Forms.AnchorStyles.Top
-        Me.Btn_Landator_Brightness_Minus.BackgroundImage = My.Resources.Resources.brightness_minus_32
-        Me.Btn_Landator_Brightness_Minus.FlatAppearance.BorderSize = 0
-        Me.Btn_Landator_Brightness_Minus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Btn_Landator_Brightness_Minus.Location = New System.Drawing.Point(94, 55)
-        Me.Btn_Landator_Brightness_Minus.Margin = New System.Windows.Forms.Padding(3, 3, 20, 3)
-        Me.Btn_Landator_Brightness_Minus.Name = "Btn_Landator_Brightness_Minus"
-        Me.Btn_Landator_Brightness_Minus.Size = New System.Drawing.Size(32, 32)
-        Me.Btn_Landator_Brightness_Minus.TabIndex = 4
-        Me.Btn_Landator_Brightness_Minus.UseVisualStyleBackColor = True
-        'Btn_Landator_BrightnessAuto
-        Me.Btn_Landator_BrightnessAuto.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.Btn_Landator_BrightnessAuto.BackgroundImage = My.Resources.Resources.Autobrightness
-        Me.Btn_Landator_BrightnessAuto.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.Btn_Landator_BrightnessAuto.FlatAppearance.BorderSize = 0
-        Me.Btn_Landator_BrightnessAuto.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Btn_Landator_BrightnessAuto.Location = New System.Drawing.Point(12, 17)
-        Me.Btn_Landator_BrightnessAuto.Margin = New System.Windows.Forms.Padding(10, 3, 3, 3)
-        Me.Btn_Landator_BrightnessAuto.Name = "Btn_Landator_BrightnessAuto"
-        Me.TLP_ScanSettings_Brightness.SetRowSpan(Me.Btn_Landator_BrightnessAuto, 2)
-        Me.Btn_Landator_BrightnessAuto.Size = New System.Drawing.Size(70, 70)
-        Me.Btn_Landator_BrightnessAuto.TabIndex = 5
-        Me.Btn_Landator_BrightnessAuto.UseVisualStyleBackColor = True
+        'Btn_Sceye_BrightnessPlus
+        Me.Btn_Sceye_BrightnessPlus.Anchor = System.Windows.Forms.AnchorStyles.Bottom
+        Me.Btn_Sceye_BrightnessPlus.BackgroundImage = My.Resources.Resources.brightness_plus_32
+        Me.Btn_Sceye_BrightnessPlus.FlatAppearance.BorderSize = 0
+        Me.Btn_Sceye_BrightnessPlus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn_Sceye_BrightnessPlus.Location = New System.Drawing.Point(94, 17)
+        Me.Btn_Sceye_BrightnessPlus.Margin = New System.Windows.Forms.Padding(3, 3, 20, 3)
+        Me.Btn_Sceye_BrightnessPlus.Name = "Btn_Sceye_BrightnessPlus"
+        Me.Btn_Sceye_BrightnessPlus.Size = New System.Drawing.Size(32, 32)
+        Me.Btn_Sceye_BrightnessPlus.TabIndex = 3
+        Me.Btn_Sceye_BrightnessPlus.UseVisualStyleBackColor = True
+        'Btn_Sceye_Brightness_Minus
+        Me.Btn_Sceye_Brightness_Minus.Anchor = System.Windows.Forms.AnchorStyles.Top
+        Me.Btn_Sceye_Brightness_Minus.BackgroundImage = My.Resources.Resources.brightness_minus_32
+        Me.Btn_Sceye_Brightness_Minus.FlatAppearance.BorderSize = 0
+        Me.Btn_Sceye_Brightness_Minus.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn_Sceye_Brightness_Minus.Location = New System.Drawing.Point(94, 55)
+        Me.Btn_Sceye_Brightness_Minus.Margin = New System.Windows.Forms.Padding(3, 3, 20, 3)
+        Me.Btn_Sceye_Brightness_Minus.Name = "Btn_Sceye_Brightness_Minus"
+        Me.Btn_Sceye_Brightness_Minus.Size = New System.Drawing.Size(32, 32)
+        Me.Btn_Sceye_Brightness_Minus.TabIndex = 4
+        Me.Btn_Sceye_Brightness_Minus.UseVisualStyleBackColor = True
+        'Btn_Sceye_BrightnessAuto
+        Me.Btn_Sceye_BrightnessAuto.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Btn_Sceye_BrightnessAuto.BackgroundImage = My.Resources.Resources.Autobrightness
+        Me.Btn_Sceye_BrightnessAuto.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.Btn_Sceye_BrightnessAuto.FlatAppearance.BorderSize = 0
+        Me.Btn_Sceye_BrightnessAuto.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn_Sceye_BrightnessAuto.Location = New System.Drawing.Point(12, 17)
+        Me.Btn_Sceye_BrightnessAuto.Margin = New System.Windows.Forms.Padding(10, 3, 3, 3)
+        Me.Btn_Sceye_BrightnessAuto.Name = "Btn_Sceye_BrightnessAuto"
+        Me.TLP_ScanSettings_Brightness.SetRowSpan(Me.Btn_Sceye_BrightnessAuto, 2)
+        Me.Btn_Sceye_BrightnessAuto.Size = New System.Drawing.Size(70, 70)
+        Me.Btn_Sceye_BrightnessAuto.TabIndex = 5
+        Me.Btn_Sceye_BrightnessAuto.UseVisualStyleBackColor = True
         'Label9
         Me.Label9.AutoSize = True
         Me.Label9.Dock = System.Windows.Forms.DockStyle.Fill
@@ -371,9 +371,9 @@ Partial Class MyAutoscanRibbon
         'TableLayoutPanel5
         Me.TableLayoutPanel5.ColumnCount = 1
         Me.TableLayoutPanel5.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Landator_Colormode_Color, 0, 0)
-        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Landator_Colormode_Grayscale, 0, 1)
-        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Landator_Colormode_BlackWhite, 0, 2)
+        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Sceye_Colormode_Color, 0, 0)
+        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Sceye_Colormode_Grayscale, 0, 1)
+        Me.TableLayoutPanel5.Controls.Add(Me.ARTButton_Sceye_Colormode_BlackWhite, 0, 2)
         Me.TableLayoutPanel5.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel5.Location = New System.Drawing.Point(12, 5)
         Me.TableLayoutPanel5.Margin = New System.Windows.Forms.Padding(0, 5, 5, 0)
@@ -384,47 +384,47 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel5.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 32.0!))
         Me.TableLayoutPanel5.Size = New System.Drawing.Size(155, 105)
         Me.TableLayoutPanel5.TabIndex = 0
-        'ARTButton_Landator_Colormode_Color
-        Me.ARTButton_Landator_Colormode_Color.AdditionalData = Nothing
-        Me.ARTButton_Landator_Colormode_Color.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_Colormode_Color.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_Colormode_Color.Location = New System.Drawing.Point(0, 0)
-        Me.ARTButton_Landator_Colormode_Color.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_Colormode_Color.Name = "ARTButton_Landator_Colormode_Color"
-        Me.ARTButton_Landator_Colormode_Color.Size = New System.Drawing.Size(63, 32)
-        Me.ARTButton_Landator_Colormode_Color.TabIndex = 3
-        Me.ARTButton_Landator_Colormode_Color.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_Colormode_Color.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_Colormode_Color.ToggleButtonTextSecondLine = ""
-        'ARTButton_Landator_Colormode_Grayscale
-        Me.ARTButton_Landator_Colormode_Grayscale.AdditionalData = Nothing
-        Me.ARTButton_Landator_Colormode_Grayscale.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_Colormode_Grayscale.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_Colormode_Grayscale.Location = New System.Drawing.Point(0, 32)
-        Me.ARTButton_Landator_Colormode_Grayscale.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_Colormode_Grayscale.Name = "ARTButton_Landator_Colormode_Grayscale"
-        Me.ARTButton_Landator_Colormode_Grayscale.Size = New System.Drawing.Size(63, 32)
-        Me.ARTButton_Landator_Colormode_Grayscale.TabIndex = 4
-        Me.ARTButton_Landator_Colormode_Grayscale.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_Colormode_Grayscale.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_Colormode_Grayscale.ToggleButtonTextSecondLine = ""
-        'ARTButton_Landator_Colormode_BlackWhite
-        Me.ARTButton_Landator_Colormode_BlackWhite.AdditionalData = Nothing
-        Me.ARTButton_Landator_Colormode_BlackWhite.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_Colormode_BlackWhite.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_Colormode_BlackWhite.Location = New System.Drawing.Point(0, 64)
-        Me.ARTButton_Landator_Colormode_BlackWhite.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_Colormode_BlackWhite.Name = "ARTButton_Landator_Colormode_BlackWhite"
-        Me.ARTButton_Landator_Colormode_BlackWhite.Size = New System.Drawing.Size(63, 32)
-        Me.ARTButton_Landator_Colormode_BlackWhite.TabIndex = 5
-        Me.ARTButton_Landator_Colormode_BlackWhite.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_Colormode_BlackWhite.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_Colormode_BlackWhite.ToggleButtonTextSecondLine = ""
+        'ARTButton_Sceye_Colormode_Color
+        Me.ARTButton_Sceye_Colormode_Color.AdditionalData = Nothing
+        Me.ARTButton_Sceye_Colormode_Color.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_Colormode_Color.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_Colormode_Color.Location = New System.Drawing.Point(0, 0)
+        Me.ARTButton_Sceye_Colormode_Color.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_Colormode_Color.Name = "ARTButton_Sceye_Colormode_Color"
+        Me.ARTButton_Sceye_Colormode_Color.Size = New System.Drawing.Size(63, 32)
+        Me.ARTButton_Sceye_Colormode_Color.TabIndex = 3
+        Me.ARTButton_Sceye_Colormode_Color.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_Colormode_Color.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_Colormode_Color.ToggleButtonTextSecondLine = ""
+        'ARTButton_Sceye_Colormode_Grayscale
+        Me.ARTButton_Sceye_Colormode_Grayscale.AdditionalData = Nothing
+        Me.ARTButton_Sceye_Colormode_Grayscale.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_Colormode_Grayscale.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_Colormode_Grayscale.Location = New System.Drawing.Point(0, 32)
+        Me.ARTButton_Sceye_Colormode_Grayscale.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_Colormode_Grayscale.Name = "ARTButton_Sceye_Colormode_Grayscale"
+        Me.ARTButton_Sceye_Colormode_Grayscale.Size = New System.Drawing.Size(63, 32)
+        Me.ARTButton_Sceye_Colormode_Grayscale.TabIndex = 4
+        Me.ARTButton_Sceye_Colormode_Grayscale.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_Colormode_Grayscale.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_Colormode_Grayscale.ToggleButtonTextSecondLine = ""
+        'ARTButton_Sceye_Colormode_BlackWhite
+        Me.ARTButton_Sceye_Colormode_BlackWhite.AdditionalData = Nothing
+        Me.ARTButton_Sceye_Colormode_BlackWhite.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_Colormode_BlackWhite.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_Colormode_BlackWhite.Location = New System.Drawing.Point(0, 64)
+        Me.ARTButton_Sceye_Colormode_BlackWhite.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_Colormode_BlackWhite.Name = "ARTButton_Sceye_Colormode_BlackWhite"
+        Me.ARTButton_Sceye_Colormode_BlackWhite.Size = New System.Drawing.Size(63, 32)
+        Me.ARTButton_Sceye_Colormode_BlackWhite.TabIndex = 5
+        Me.ARTButton_Sceye_Colormode_BlackWhite.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_Colormode_BlackWhite.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_Colormode_BlackWhite.ToggleButtonTextSecondLine = ""
         'TableLayoutPanel6
         Me.TableLayoutPanel6.ColumnCount = 1
         Me.TableLayoutPanel6.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel6.Controls.Add(Me.CBox_Landator_Filter, 0, 1)
-        Me.TableLayoutPanel6.Controls.Add(Me.CBox_Landator_AutoWhiteBalance, 0, 2)
+        Me.TableLayoutPanel6.Controls.Add(Me.CBox_Sceye_Filter, 0, 1)
+        Me.TableLayoutPanel6.Controls.Add(Me.CBox_Sceye_AutoWhiteBalance, 0, 2)
         Me.TableLayoutPanel6.Controls.Add(Me.Panel_Resolution, 0, 0)
         Me.TableLayoutPanel6.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel6.Location = New System.Drawing.Point(175, 3)
@@ -437,37 +437,37 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel6.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
         Me.TableLayoutPanel6.Size = New System.Drawing.Size(352, 104)
         Me.TableLayoutPanel6.TabIndex = 1
-        'CBox_Landator_Filter
-        Me.CBox_Landator_Filter.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CBox_Landator_Filter.FormattingEnabled = True
-        Me.CBox_Landator_Filter.Location = New System.Drawing.Point(3, 37)
-        Me.CBox_Landator_Filter.Name = "CBox_Landator_Filter"
-        Me.CBox_Landator_Filter.Size = New System.Drawing.Size(346, 21)
-        Me.CBox_Landator_Filter.TabIndex = 1
-        'CBox_Landator_AutoWhiteBalance
-        Me.CBox_Landator_AutoWhiteBalance.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CBox_Landator_AutoWhiteBalance.FormattingEnabled = True
-        Me.CBox_Landator_AutoWhiteBalance.Location = New System.Drawing.Point(3, 73)
-        Me.CBox_Landator_AutoWhiteBalance.Name = "CBox_Landator_AutoWhiteBalance"
-        Me.CBox_Landator_AutoWhiteBalance.Size = New System.Drawing.Size(346, 21)
-        Me.CBox_Landator_AutoWhiteBalance.TabIndex = 2
+        'CBox_Sceye_Filter
+        Me.CBox_Sceye_Filter.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CBox_Sceye_Filter.FormattingEnabled = True
+        Me.CBox_Sceye_Filter.Location = New System.Drawing.Point(3, 37)
+        Me.CBox_Sceye_Filter.Name = "CBox_Sceye_Filter"
+        Me.CBox_Sceye_Filter.Size = New System.Drawing.Size(346, 21)
+        Me.CBox_Sceye_Filter.TabIndex = 1
+        'CBox_Sceye_AutoWhiteBalance
+        Me.CBox_Sceye_AutoWhiteBalance.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CBox_Sceye_AutoWhiteBalance.FormattingEnabled = True
+        Me.CBox_Sceye_AutoWhiteBalance.Location = New System.Drawing.Point(3, 73)
+        Me.CBox_Sceye_AutoWhiteBalance.Name = "CBox_Sceye_AutoWhiteBalance"
+        Me.CBox_Sceye_AutoWhiteBalance.Size = New System.Drawing.Size(346, 21)
+        Me.CBox_Sceye_AutoWhiteBalance.TabIndex = 2
         'Panel_Resolution
         Me.Panel_Resolution.BackColor = System.Drawing.Color.Transparent
-        Me.Panel_Resolution.Controls.Add(Me.CBox_Landator_Resolution)
+        Me.Panel_Resolution.Controls.Add(Me.CBox_Sceye_Resolution)
         Me.Panel_Resolution.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel_Resolution.Location = New System.Drawing.Point(0, 0)
         Me.Panel_Resolution.Margin = New System.Windows.Forms.Padding(0)
         Me.Panel_Resolution.Name = "Panel_Resolution"
         Me.Panel_Resolution.Size = New System.Drawing.Size(352, 32)
         Me.Panel_Resolution.TabIndex = 3
-        'CBox_Landator_Resolution
-        Me.CBox_Landator_Resolution.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CBox_Landator_Resolution.BackColor = System.Drawing.SystemColors.Window
-        Me.CBox_Landator_Resolution.FormattingEnabled = True
-        Me.CBox_Landator_Resolution.Location = New System.Drawing.Point(77, 8)
-        Me.CBox_Landator_Resolution.Name = "CBox_Landator_Resolution"
-        Me.CBox_Landator_Resolution.Size = New System.Drawing.Size(206, 21)
-        Me.CBox_Landator_Resolution.TabIndex = 0
+        'CBox_Sceye_Resolution
+        Me.CBox_Sceye_Resolution.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CBox_Sceye_Resolution.BackColor = System.Drawing.SystemColors.Window
+        Me.CBox_Sceye_Resolution.FormattingEnabled = True
+        Me.CBox_Sceye_Resolution.Location = New System.Drawing.Point(77, 8)
+        Me.CBox_Sceye_Resolution.Name = "CBox_Sceye_Resolution"
+        Me.CBox_Sceye_Resolution.Size = New System.Drawing.Size(206, 21)
+        Me.CBox_Sceye_Resolution.TabIndex = 0
         'Panel_ColormodeMarker
         Me.Panel_ColormodeMarker.BackColor = System.Drawing.Color.Transparent
         Me.Panel_ColormodeMarker.Dock = System.Windows.Forms.DockStyle.Fill
@@ -511,8 +511,8 @@ Partial Class MyAutoscanRibbon
         'TableLayoutPanel7
         Me.TableLayoutPanel7.ColumnCount = 1
         Me.TableLayoutPanel7.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel7.Controls.Add(Me.ARTButton_Landator_Light, 0, 1)
-        Me.TableLayoutPanel7.Controls.Add(Me.ARTButton_Landator_Laser, 0, 3)
+        Me.TableLayoutPanel7.Controls.Add(Me.ARTButton_Sceye_Light, 0, 1)
+        Me.TableLayoutPanel7.Controls.Add(Me.ARTButton_Sceye_Laser, 0, 3)
         Me.TableLayoutPanel7.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel7.Location = New System.Drawing.Point(3, 3)
         Me.TableLayoutPanel7.Name = "TableLayoutPanel7"
@@ -524,66 +524,66 @@ Partial Class MyAutoscanRibbon
         Me.TableLayoutPanel7.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 11.0!))
         Me.TableLayoutPanel7.Size = New System.Drawing.Size(144, 104)
         Me.TableLayoutPanel7.TabIndex = 0
-        'ARTButton_Landator_Light
-        Me.ARTButton_Landator_Light.AdditionalData = Nothing
-        Me.ARTButton_Landator_Light.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.ARTButton_Landator_Light.ButtonState = 1
-        Me.ARTButton_Landator_Light.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_Light.Location = New System.Drawing.Point(12, 10)
-        Me.ARTButton_Landator_Light.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_Light.Name = "ARTButton_Landator_Light"
-        Me.ARTButton_Landator_Light.Size = New System.Drawing.Size(120, 32)
-        Me.ARTButton_Landator_Light.TabIndex = 2
-        Me.ARTButton_Landator_Light.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_Light.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_Light.ToggleButtonTextSecondLine = ""
-        Me.ARTButton_Landator_Light.TwoStageMode = False
-        'ARTButton_Landator_Laser
-        Me.ARTButton_Landator_Laser.AdditionalData = Nothing
-        Me.ARTButton_Landator_Laser.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.ARTButton_Landator_Laser.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
-        Me.ARTButton_Landator_Laser.ButtonTooltip = Nothing
-        Me.ARTButton_Landator_Laser.Location = New System.Drawing.Point(12, 53)
-        Me.ARTButton_Landator_Laser.Margin = New System.Windows.Forms.Padding(0)
-        Me.ARTButton_Landator_Laser.Name = "ARTButton_Landator_Laser"
-        Me.ARTButton_Landator_Laser.Size = New System.Drawing.Size(120, 32)
-        Me.ARTButton_Landator_Laser.TabIndex = 3
-        Me.ARTButton_Landator_Laser.ToggleButtonEnabled = True
-        Me.ARTButton_Landator_Laser.ToggleButtonText = "Button"
-        Me.ARTButton_Landator_Laser.ToggleButtonTextSecondLine = ""
-        'Label_Landator_Brightness
-        Me.Label_Landator_Brightness.AutoSize = True
-        Me.Label_Landator_Brightness.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label_Landator_Brightness.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label_Landator_Brightness.Location = New System.Drawing.Point(828, 110)
-        Me.Label_Landator_Brightness.Margin = New System.Windows.Forms.Padding(0)
-        Me.Label_Landator_Brightness.Name = "Label_Landator_Brightness"
-        Me.Label_Landator_Brightness.Size = New System.Drawing.Size(150, 20)
-        Me.Label_Landator_Brightness.TabIndex = 21
-        Me.Label_Landator_Brightness.Text = "Brightness"
-        Me.Label_Landator_Brightness.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        'Btn_Landator_SizeCalibration
-        Me.Btn_Landator_SizeCalibration.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.Btn_Landator_SizeCalibration.BackgroundImage = My.Resources.Resources.Calibration_icon_r_edit2
-        Me.Btn_Landator_SizeCalibration.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.Btn_Landator_SizeCalibration.FlatAppearance.BorderSize = 0
-        Me.Btn_Landator_SizeCalibration.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Btn_Landator_SizeCalibration.Location = New System.Drawing.Point(1729, 20)
-        Me.Btn_Landator_SizeCalibration.Name = "Btn_Landator_SizeCalibration"
-        Me.Btn_Landator_SizeCalibration.Size = New System.Drawing.Size(70, 70)
-        Me.Btn_Landator_SizeCalibration.TabIndex = 22
-        Me.Btn_Landator_SizeCalibration.UseVisualStyleBackColor = True
-        Me.Btn_Landator_SizeCalibration.Visible = False
-        'Label_Landator_SizeCalibration
-        Me.Label_Landator_SizeCalibration.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label_Landator_SizeCalibration.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label_Landator_SizeCalibration.Location = New System.Drawing.Point(1667, 110)
-        Me.Label_Landator_SizeCalibration.Name = "Label_Landator_SizeCalibration"
-        Me.Label_Landator_SizeCalibration.Size = New System.Drawing.Size(194, 20)
-        Me.Label_Landator_SizeCalibration.TabIndex = 23
-        Me.Label_Landator_SizeCalibration.Text = "Label1"
-        Me.Label_Landator_SizeCalibration.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.Label_Landator_SizeCalibration.Visible = False
+        'ARTButton_Sceye_Light
+        Me.ARTButton_Sceye_Light.AdditionalData = Nothing
+        Me.ARTButton_Sceye_Light.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.ARTButton_Sceye_Light.ButtonState = 1
+        Me.ARTButton_Sceye_Light.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_Light.Location = New System.Drawing.Point(12, 10)
+        Me.ARTButton_Sceye_Light.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_Light.Name = "ARTButton_Sceye_Light"
+        Me.ARTButton_Sceye_Light.Size = New System.Drawing.Size(120, 32)
+        Me.ARTButton_Sceye_Light.TabIndex = 2
+        Me.ARTButton_Sceye_Light.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_Light.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_Light.ToggleButtonTextSecondLine = ""
+        Me.ARTButton_Sceye_Light.TwoStageMode = False
+        'ARTButton_Sceye_Laser
+        Me.ARTButton_Sceye_Laser.AdditionalData = Nothing
+        Me.ARTButton_Sceye_Laser.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.ARTButton_Sceye_Laser.ButtonState = TorriMex.AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
+        Me.ARTButton_Sceye_Laser.ButtonTooltip = Nothing
+        Me.ARTButton_Sceye_Laser.Location = New System.Drawing.Point(12, 53)
+        Me.ARTButton_Sceye_Laser.Margin = New System.Windows.Forms.Padding(0)
+        Me.ARTButton_Sceye_Laser.Name = "ARTButton_Sceye_Laser"
+        Me.ARTButton_Sceye_Laser.Size = New System.Drawing.Size(120, 32)
+        Me.ARTButton_Sceye_Laser.TabIndex = 3
+        Me.ARTButton_Sceye_Laser.ToggleButtonEnabled = True
+        Me.ARTButton_Sceye_Laser.ToggleButtonText = "Button"
+        Me.ARTButton_Sceye_Laser.ToggleButtonTextSecondLine = ""
+        'Label_Sceye_Brightness
+        Me.Label_Sceye_Brightness.AutoSize = True
+        Me.Label_Sceye_Brightness.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label_Sceye_Brightness.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label_Sceye_Brightness.Location = New System.Drawing.Point(828, 110)
+        Me.Label_Sceye_Brightness.Margin = New System.Windows.Forms.Padding(0)
+        Me.Label_Sceye_Brightness.Name = "Label_Sceye_Brightness"
+        Me.Label_Sceye_Brightness.Size = New System.Drawing.Size(150, 20)
+        Me.Label_Sceye_Brightness.TabIndex = 21
+        Me.Label_Sceye_Brightness.Text = "Brightness"
+        Me.Label_Sceye_Brightness.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'Btn_Sceye_SizeCalibration
+        Me.Btn_Sceye_SizeCalibration.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Btn_Sceye_SizeCalibration.BackgroundImage = My.Resources.Resources.Calibration_icon_r_edit2
+        Me.Btn_Sceye_SizeCalibration.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.Btn_Sceye_SizeCalibration.FlatAppearance.BorderSize = 0
+        Me.Btn_Sceye_SizeCalibration.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn_Sceye_SizeCalibration.Location = New System.Drawing.Point(1729, 20)
+        Me.Btn_Sceye_SizeCalibration.Name = "Btn_Sceye_SizeCalibration"
+        Me.Btn_Sceye_SizeCalibration.Size = New System.Drawing.Size(70, 70)
+        Me.Btn_Sceye_SizeCalibration.TabIndex = 22
+        Me.Btn_Sceye_SizeCalibration.UseVisualStyleBackColor = True
+        Me.Btn_Sceye_SizeCalibration.Visible = False
+        'Label_Sceye_SizeCalibration
+        Me.Label_Sceye_SizeCalibration.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label_Sceye_SizeCalibration.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label_Sceye_SizeCalibration.Location = New System.Drawing.Point(1667, 110)
+        Me.Label_Sceye_SizeCalibration.Name = "Label_Sceye_SizeCalibration"
+        Me.Label_Sceye_SizeCalibration.Size = New System.Drawing.Size(194, 20)
+        Me.Label_Sceye_SizeCalibration.TabIndex = 23
+        Me.Label_Sceye_SizeCalibration.Text = "Label1"
+        Me.Label_Sceye_SizeCalibration.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.Label_Sceye_SizeCalibration.Visible = False
         'MainTLP
         Me.MainTLP.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.MainTLP.ColumnCount = 5
@@ -593,8 +593,8 @@ Partial Class MyAutoscanRibbon
         Me.MainTLP.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
         Me.MainTLP.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.MainTLP.Controls.Add(Me.TLP_Docs, 0, 2)
-        Me.MainTLP.Controls.Add(Me.TLP_Landator, 0, 1)
-        Me.MainTLP.Controls.Add(Me.Label_Tab_Landator, 0, 0)
+        Me.MainTLP.Controls.Add(Me.TLP_Sceye, 0, 1)
+        Me.MainTLP.Controls.Add(Me.Label_Tab_Sceye, 0, 0)
         Me.MainTLP.Controls.Add(Me.Label_Tab_Docs, 1, 0)
         Me.MainTLP.Controls.Add(Me.TLP_Pages, 0, 3)
         Me.MainTLP.Controls.Add(Me.Label_Tab_Pages, 2, 0)
@@ -795,17 +795,17 @@ Partial Class MyAutoscanRibbon
         Me.Label_Docs_Trashbox.TabIndex = 23
         Me.Label_Docs_Trashbox.Text = "Papierkorb"
         Me.Label_Docs_Trashbox.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        'Label_Tab_Landator
-        Me.Label_Tab_Landator.BackColor = System.Drawing.Color.White
-        Me.Label_Tab_Landator.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Label_Tab_Landator.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label_Tab_Landator.Location = New System.Drawing.Point(0, 0)
-        Me.Label_Tab_Landator.Margin = New System.Windows.Forms.Padding(0, 0, 1, 0)
-        Me.Label_Tab_Landator.Name = "Label_Tab_Landator"
-        Me.Label_Tab_Landator.Size = New System.Drawing.Size(149, 30)
-        Me.Label_Tab_Landator.TabIndex = 1
-        Me.Label_Tab_Landator.Text = "landator"
-        Me.Label_Tab_Landator.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        'Label_Tab_Sceye
+        Me.Label_Tab_Sceye.BackColor = System.Drawing.Color.White
+        Me.Label_Tab_Sceye.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Label_Tab_Sceye.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label_Tab_Sceye.Location = New System.Drawing.Point(0, 0)
+        Me.Label_Tab_Sceye.Margin = New System.Windows.Forms.Padding(0, 0, 1, 0)
+        Me.Label_Tab_Sceye.Name = "Label_Tab_Sceye"
+        Me.Label_Tab_Sceye.Size = New System.Drawing.Size(149, 30)
+        Me.Label_Tab_Sceye.TabIndex = 1
+        Me.Label_Tab_Sceye.Text = "landator"
+        Me.Label_Tab_Sceye.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         'Label_Tab_Docs
         Me.Label_Tab_Docs.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.Label_Tab_Docs.Dock = System.Windows.Forms.DockStyle.Fill
@@ -1341,8 +1341,8 @@ Partial Class MyAutoscanRibbon
         Me.Margin = New System.Windows.Forms.Padding(0)
         Me.Name = "MyAutoscanRibbon"
         Me.Size = New System.Drawing.Size(1864, 566)
-        Me.TLP_Landator.ResumeLayout(False)
-        Me.TLP_Landator.PerformLayout()
+        Me.TLP_Sceye.ResumeLayout(False)
+        Me.TLP_Sceye.PerformLayout()
         Me.TableLayoutPanel2.ResumeLayout(False)
         Me.TableLayoutPanel3.ResumeLayout(False)
         Me.TableLayoutPanel4.ResumeLayout(False)

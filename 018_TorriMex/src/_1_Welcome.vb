@@ -23,7 +23,7 @@ Public Class _1_Welcome
         ComboBox1.Items.Clear()
         For Each FileName As String In Directory.GetFiles(My.Application.Info.DirectoryPath, "*.lng")
 
-            Dim SubStr As String = FileName.Substring(FileName.LastIndexOf("\") + 1)
+            Dim SubStr As String = Path.GetFileName(FileName)
             ComboBox1.Items.Add(SubStr.Replace(".lng", ""))
         Next
     End Sub

@@ -10,7 +10,7 @@ Public Class _3_landator
     Private m_Rectangle_3 As System.Drawing.Rectangle
     Private m_Rectangle_4 As System.Drawing.Rectangle
     Private m_Rectangle_5 As System.Drawing.Rectangle
-    Private m_oLandatorDataObject As clsLandatorDataObject
+    Private m_oLandatorDataObject As clsSceyeDataObject
 
     Public Sub New()
         InitializeComponent()

@@ -42,7 +42,7 @@ Public Class clsEasyGUI
         m_str_EasyGUI_SecondPath = My.Application.Info.DirectoryPath + "\EasyGUI.xml"
         ' Load prefers this per-user file over the one beside the executable; Save only ever
         ' writes here.
-        m_str_EasyGUI_FirstPath = My.Application.GetEnvironmentVariable("appdata") + "\TorriMex\EasyGUI.xml"
+        m_str_EasyGUI_FirstPath = My.Application.GetEnvironmentVariable("APPDATA") + "\TorriMex\EasyGUI.xml"
     End Sub
 
 #End Region
@@ -99,12 +99,12 @@ Public Class clsEasyGUI
         Dim iReturnValue As Integer = -1
 
         m_data.ListOfEntries.Clear()
-        m_data.ListOfEntries.Add("landator_autogroup", "0")
-        m_data.ListOfEntries.Add("landator_autoscan", "0")
-        m_data.ListOfEntries.Add("landator_autosave", "0")
-        m_data.ListOfEntries.Add("landator_autoname", "0")
-        m_data.ListOfEntries.Add("landator_filter", "0")
-        m_data.ListOfEntries.Add("landator_autowhitebalance", "0")
+        m_data.ListOfEntries.Add("sceye_autogroup", "0")
+        m_data.ListOfEntries.Add("sceye_autoscan", "0")
+        m_data.ListOfEntries.Add("sceye_autosave", "0")
+        m_data.ListOfEntries.Add("sceye_autoname", "0")
+        m_data.ListOfEntries.Add("sceye_filter", "0")
+        m_data.ListOfEntries.Add("sceye_autowhitebalance", "0")
 
         Return iReturnValue
     End Function

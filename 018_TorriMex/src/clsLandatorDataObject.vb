@@ -2,7 +2,7 @@
 ''' Holds the state of one connected device. Unlike clsOptions, fields start at 0 and an empty
 ''' string, so an unset field cannot be told apart from one set to 0.
 ''' </summary>
-Public Class clsLandatorDataObject
+Public Class clsSceyeDataObject
     Private m_strSerialNumber As String
     Private m_iSixthGeneration As Integer
     Private m_iFlashSupport As Integer
@@ -75,11 +75,11 @@ Public Class clsLandatorDataObject
     ''' unchanged. A field added to this class must also be copied here, otherwise the copy silently
     ''' keeps the Init default.
     ''' </summary>
-    Public Function Clone() As clsLandatorDataObject
+    Public Function Clone() As clsSceyeDataObject
         ' New runs Init first, and each assignment below then overwrites that default. String
         ' fields end up sharing one instance, which is harmless because .NET strings are
         ' immutable.
-        Dim copy As New clsLandatorDataObject
+        Dim copy As New clsSceyeDataObject
         copy.SerialNumber = m_strSerialNumber
         copy.SixthGeneration = m_iSixthGeneration
         copy.FlashSupport = m_iFlashSupport

@@ -38,7 +38,7 @@ Public Class clsOptions
     Private m_iTwainParameterPriority As Integer
     Private m_iAmbientOption As Integer
     ''' <summary>
-    ''' This field is separate from clsLandatorDataObject.AmbientOption. Nothing in this class
+    ''' This field is separate from clsSceyeDataObject.AmbientOption. Nothing in this class
     ''' copies one into the other.
     ''' </summary>
     Public Property AmbientOption() As Integer
@@ -386,5 +386,13 @@ Public Class clsOptions
         m_iAutistaTwainSessionTimeLimitSeconds = Integer.MinValue
         m_iAmbientOption = Integer.MinValue
     End Sub
+
+    ''' <summary>Values of MailAttachmentFileFormat (setting of the same name).</summary>
+    Public Enum eMailAttachmentFormat
+        pdf = 0
+        tif = 1
+        zip_pdf = 2
+        zip_tif = 3
+    End Enum
 
 End Class

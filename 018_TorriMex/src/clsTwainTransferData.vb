@@ -276,10 +276,10 @@ Public Class clsTwainTransferData
                     If Not rdKey Is Nothing Then
                         ' The integer flags are stored as REG_SZ text. Load_Registry converts them
                         ' back.
-                        rdKey.SetValue("KeepAlive", m_iKeepAlive, Microsoft.Win32.RegistryValueKind.String)
-                        rdKey.SetValue("UserAbort", m_iUserAbort, Microsoft.Win32.RegistryValueKind.String)
-                        rdKey.SetValue("AbortGUI", m_iAbortGUI, Microsoft.Win32.RegistryValueKind.String)
-                        rdKey.SetValue("TransferReady", m_iTransferReady, Microsoft.Win32.RegistryValueKind.String)
+                        rdKey.SetValue("KeepAlive", CStr(m_iKeepAlive), Microsoft.Win32.RegistryValueKind.String)
+                        rdKey.SetValue("UserAbort", CStr(m_iUserAbort), Microsoft.Win32.RegistryValueKind.String)
+                        rdKey.SetValue("AbortGUI", CStr(m_iAbortGUI), Microsoft.Win32.RegistryValueKind.String)
+                        rdKey.SetValue("TransferReady", CStr(m_iTransferReady), Microsoft.Win32.RegistryValueKind.String)
                         rdKey.SetValue("TransferFolder", m_strTransferFolder, Microsoft.Win32.RegistryValueKind.String)
                         rdKey.SetValue("TransferGUIPath", m_strTransferGUIPath, Microsoft.Win32.RegistryValueKind.String)
                         ' Registry value names are case-insensitive, so this name and the

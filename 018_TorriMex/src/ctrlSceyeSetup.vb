@@ -413,9 +413,9 @@ Public Class ctrlSceyeSetup
 
         Dim bRetValue As Boolean = False
 
-        ' Any non-zero result code counts as licensed, whatever the reply says. Otherwise a first
+        ' Any positive result code counts as licensed (error codes are negative), whatever the reply says. Otherwise a first
         ' reply field of exactly "PENDING" or "OK" also counts.
-        bRetValue = (m_ToolboxHelper.License_Query(strRequest, strReply, strUsername, strOrderID) <> 0)
+        bRetValue = (m_ToolboxHelper.License_Query(strRequest, strReply, strUsername, strOrderID) > 0)
 
         strSplit = strReply.Split("|")
         If (Not (strSplit) Is Nothing) Then
@@ -644,7 +644,7 @@ Public Class ctrlSceyeSetup
 
         If (installationPath.Length > 0) Then
 
-            installationPath &= "\RegisterApp\SceyeRegisterApp.exe"
+            installationPath = Path.Combine(installationPath, "RegisterApp", "SceyeRegisterApp.exe")
 
             Dim strSceyeApp As String = installationPath
             If (File.Exists(strSceyeApp) = True) Then

@@ -2,7 +2,7 @@ Public Class frmApplicationIntro
     Private m_ToolboxHelper As ToolboxHelper
 
     Private WithEvents mLandatorWelcome As _1_Welcome
-    Private WithEvents mLandatorSetup As ctrlLandatorSetup
+    Private WithEvents mLandatorSetup As ctrlSceyeSetup
 
     Public Event UpdateLanguage(ByVal Lng As String)
     Public Event ReloadLensCorrectionFile()
@@ -74,7 +74,7 @@ Public Class frmApplicationIntro
         TP_Welcome.Controls.Add(mLandatorWelcome)
         mLandatorWelcome.Dock = DockStyle.Fill
 
-        mLandatorSetup = New ctrlLandatorSetup(LngObj, m_ToolboxHelper, False)
+        mLandatorSetup = New ctrlSceyeSetup(LngObj, m_ToolboxHelper, False)
         PanelLandatorSetupInner.Controls.Add(mLandatorSetup)
         mLandatorSetup.Dock = DockStyle.Fill
 
@@ -123,8 +123,8 @@ Public Class frmApplicationIntro
 
     End Sub
 
-    Public Sub NotifyLandator(ByVal oLandatorDataObject As clsLandatorDataObject)
-        mLandatorSetup.NotifyLandator(oLandatorDataObject)
+    Public Sub NotifySceye(ByVal oLandatorDataObject As clsSceyeDataObject)
+        mLandatorSetup.NotifySceye(oLandatorDataObject)
     End Sub
 
     Private Sub mLandatorSetup_ReloadLensCorrectionFile() Handles mLandatorSetup.ReloadLensCorrectionFile

@@ -153,7 +153,7 @@ Public Class frmCheckDataOnline
         If mSn = 0 Then Return
 
         Try
-            If CheckLandatorFeature("ASCN", CStr(mSn)) Then
+            If CheckSceyeFeature("ASCN", CStr(mSn)) Then
 
 
                 If File.Exists(System.Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\Telratro\LensCorrection" & "\" & CStr(mSn) & ".png") Then
@@ -408,7 +408,7 @@ Public Class frmCheckDataOnline
 
     End Function
 
-    Private Function CheckLandatorFeature(strFeature As String, strSerialNumber As String) As Boolean
+    Private Function CheckSceyeFeature(strFeature As String, strSerialNumber As String) As Boolean
 
         Dim strQuery As String = "LICFILE" & "|" & strSerialNumber & "|" & strFeature
 
@@ -418,7 +418,7 @@ Public Class frmCheckDataOnline
         Dim strErrorCode As String = ""
         Dim strExpirationDate As String = ""
 
-        retCode = (m_ToolboxHelper.License_Query(strQuery, strResult, strErrorCode, strExpirationDate) <> 0)
+        retCode = (m_ToolboxHelper.License_Query(strQuery, strResult, strErrorCode, strExpirationDate) > 0)
 
         Dim arr As String() = strResult.Split("|")
 
@@ -460,7 +460,7 @@ Public Class frmCheckDataOnline
             End If
         End If
 
-        If CheckLandatorFeature("ASCN", CStr(mSn)) Then
+        If CheckSceyeFeature("ASCN", CStr(mSn)) Then
             SetListViewText(0, "Autoscan", m_clsLanguage.GetText("intro_setup_landator_activated", "activated"))
             SetListViewState(0, 2)
             RaiseEvent LicenseChecked(CStr(mSn), 1)
@@ -468,7 +468,7 @@ Public Class frmCheckDataOnline
             RaiseEvent LicenseChecked(CStr(mSn), -1)
         End If
 
-        If CheckLandatorFeature("PDFP", CStr(mSn)) Then
+        If CheckSceyeFeature("PDFP", CStr(mSn)) Then
             SetListViewText(1, "PDFPlus", m_clsLanguage.GetText("intro_setup_landator_activated", "activated"))
             SetListViewState(1, 2)
         End If

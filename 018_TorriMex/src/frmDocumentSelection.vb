@@ -6,7 +6,7 @@ Public Class frmDocumentSelection
     '#######################################################################################################
     '## local variables
 
-    Private m_clsLanguage As TorriMex.Telratro.ClsLanguage
+    Private m_clsLanguage As Telratro.ClsLanguage
     ''' <summary>
     ''' The caller reads this field once the dialog is hidden. Only the button handlers change it
     ''' after construction.
@@ -16,7 +16,7 @@ Public Class frmDocumentSelection
     '#######################################################################################################
     '## constructor
 
-    Public Sub New(ByRef aClsLanguage As TorriMex.Telratro.ClsLanguage, ByVal aFrmDocumentSelectionType As FrmDocumentSelectionType)
+    Public Sub New(ByRef aClsLanguage As Telratro.ClsLanguage, ByVal aFrmDocumentSelectionType As FrmDocumentSelectionType)
         ' This call is required by the designer.
         InitializeComponent()
 

@@ -3,7 +3,7 @@ Imports System.IO
 Public Class frmFavourite
     Public m_bOK As Boolean ' Wenn true: OK-Button gedrückt. Bei false abgebrochen.
     Private m_frmFilenameGenerationHelp As frmFilenameGenerationHelp
-    Private m_clsLanguage As TorriMex.Telratro.ClsLanguage
+    Private m_clsLanguage As Telratro.ClsLanguage
     Private m_frm_icon As frmSelectIcon
     Private m_strSelectedIconPath As String
 
@@ -161,7 +161,7 @@ Public Class frmFavourite
         m_bOK = False
     End Sub
 
-    Public Sub SetLanguage(ByRef aLanguage As TorriMex.Telratro.ClsLanguage)
+    Public Sub SetLanguage(ByRef aLanguage As Telratro.ClsLanguage)
         Me.Text = aLanguage.GetText("Frm_Favourite_Title_Text", "edit/create Favourite entry")
         Me.Label_Name.Text = aLanguage.GetText("Frm_Favourite_Name_Text", "Name")
         Me.Label_Path.Text = aLanguage.GetText("Frm_Favourite_Path_Text", "Path")

@@ -40,7 +40,6 @@ Partial Class frmOptions
     Friend WithEvents CtrlCompressionSetting2 As TorriMex.ctrlCompressionSetting
     Friend WithEvents CtrlCompressionSetting1 As TorriMex.ctrlCompressionSetting
     Friend WithEvents CtrlCompressionSetting3 As TorriMex.ctrlCompressionSetting
-    Friend WithEvents CtrlLandatorLicense1 As TorriMex.ctrlLandatorLicense
     Friend WithEvents TP_Barcodes As System.Windows.Forms.TabPage
     Friend WithEvents TLP_ScanSettings As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents TLP_ScanSettings_AutoExportDelay As System.Windows.Forms.TableLayoutPanel

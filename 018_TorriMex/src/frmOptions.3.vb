@@ -35,8 +35,8 @@ Partial Public Class frmOptions
         Dim strTmp As String
         Dim strTmp2 As String
         For Each strTmp In strF
-            ' Keeps only the file name after the last backslash.
-            strTmp2 = strTmp.Substring(strTmp.LastIndexOf("\") + 1)
+            ' Keeps only the file name (after the last path separator).
+            strTmp2 = System.IO.Path.GetFileName(strTmp)
             'this file now has the format xx.lng
             'now remove .lng
             strTmp2 = strTmp2.Replace(".lng", "")

@@ -3,20 +3,6 @@ Imports TorriMex.Telratro
 Partial Public Class frmOptions
     Inherits System.Windows.Forms.Form
 
-#Region "Members"
-    'General
-
-    Private WithEvents m_ctrlLandatorLicense As ctrlLandatorLicense
-
-    Friend WithEvents CBox_BriberenTwainCapacityShowWarnMessage As System.Windows.Forms.CheckBox
-    Friend WithEvents TBar_BriberenTwainCapacity As System.Windows.Forms.TrackBar
-    Friend WithEvents CBox_BriberenTwainCapacityEnabled As System.Windows.Forms.CheckBox
-    Friend WithEvents CBox_BriberenTwainSessionTimeEnabled As System.Windows.Forms.CheckBox
-    Friend WithEvents TBar_BriberenTwainSessionTime As System.Windows.Forms.TrackBar
-    Friend WithEvents lbl_BriberenTwainSessionTime As System.Windows.Forms.Label
-    Friend WithEvents lbl_BriberenTwainWarningLevel As System.Windows.Forms.Label
-
-#End Region
 
     Public Delegate Sub BoostChangedEventHandler(iBoostValue As Integer)
     Public Delegate Sub FormCloseRequestEventHandler(iCommand As Integer)
@@ -140,34 +126,34 @@ Partial Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Notify the Landator License user control
+    ''' Notify the Sceye License user control
     ''' </summary>
-    ''' <param name="aLandatorDataObject"></param>
-    Public Sub NotifyLandator(ByVal aLandatorDataObject As clsLandatorDataObject)
+    ''' <param name="aSceyeDataObject"></param>
+    Public Sub NotifySceye(ByVal aSceyeDataObject As clsSceyeDataObject)
         ' The license control may be Nothing; the ambient selection below is updated either way.
-        ' aLandatorDataObject itself must not be Nothing.
-        If m_ctrlLandatorLicense IsNot Nothing Then
-            m_ctrlLandatorLicense.NotifyLandator(aLandatorDataObject)
+        ' aSceyeDataObject itself must not be Nothing.
+        If m_ctrlSceyeLicense IsNot Nothing Then
+            m_ctrlSceyeLicense.NotifySceye(aSceyeDataObject)
         End If
         ' Values 0 to 3 select the matching entry and anything else falls back to entry 0, so the
         ' combo box needs at least four items. Setting SelectedIndex to a different index raises
         ' SelectedValueChanged, so once init is complete the index is also written to
         ' m_NewOptions.AmbientOption.
-        If aLandatorDataObject.AmbientOption = 0 Then
+        If aSceyeDataObject.AmbientOption = 0 Then
             Me.CBox_AmbientOption.SelectedIndex = 0
-        ElseIf aLandatorDataObject.AmbientOption = 1 Then
+        ElseIf aSceyeDataObject.AmbientOption = 1 Then
             Me.CBox_AmbientOption.SelectedIndex = 1
-        ElseIf aLandatorDataObject.AmbientOption = 2 Then
+        ElseIf aSceyeDataObject.AmbientOption = 2 Then
             Me.CBox_AmbientOption.SelectedIndex = 2
-        ElseIf aLandatorDataObject.AmbientOption = 3 Then
+        ElseIf aSceyeDataObject.AmbientOption = 3 Then
             Me.CBox_AmbientOption.SelectedIndex = 3
         Else
             Me.CBox_AmbientOption.SelectedIndex = 0
         End If
     End Sub
     Public Sub UpdateTranslation(ByRef LngObj As ClsLanguage)
-        If m_ctrlLandatorLicense IsNot Nothing Then
-            m_ctrlLandatorLicense.UpdateTranslation(LngObj)
+        If m_ctrlSceyeLicense IsNot Nothing Then
+            m_ctrlSceyeLicense.UpdateTranslation(LngObj)
         End If
     End Sub
 
@@ -175,15 +161,15 @@ Partial Public Class frmOptions
     ''' This handler and the two below re-raise the license control's events unchanged, so
     ''' subscribers of this form need not reach the child control.
     ''' </summary>
-    Private Sub m_ctrlLandatorLicense_LicenseChecked(strSerialNumber As String, iCheckState As Integer) Handles m_ctrlLandatorLicense.LicenseChecked
+    Private Sub m_ctrlSceyeLicense_LicenseChecked(strSerialNumber As String, iCheckState As Integer) Handles m_ctrlSceyeLicense.LicenseChecked
         RaiseEvent LicenseChecked(strSerialNumber, iCheckState)
     End Sub
 
-    Private Sub m_ctrlLandatorLicense_RefImageChecked(strSerialNumber As String, iCheckState As Integer) Handles m_ctrlLandatorLicense.RefImageChecked
+    Private Sub m_ctrlSceyeLicense_RefImageChecked(strSerialNumber As String, iCheckState As Integer) Handles m_ctrlSceyeLicense.RefImageChecked
         RaiseEvent RefImageChecked(strSerialNumber, iCheckState)
     End Sub
 
-    Private Sub m_ctrlLandatorLicense_ReloadLensCorrectionFile() Handles m_ctrlLandatorLicense.ReloadLensCorrectionFile
+    Private Sub m_ctrlSceyeLicense_ReloadLensCorrectionFile() Handles m_ctrlSceyeLicense.ReloadLensCorrectionFile
         RaiseEvent ReloadLensCorrectionFile()
     End Sub
     ''' <summary>
@@ -199,7 +185,7 @@ Partial Public Class frmOptions
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button_Configure_Barcode.Click
         ' The configuration program is looked for next to the application. If it is missing, the
         ' click does nothing.
-        Dim exe_path As String = My.Application.Info.DirectoryPath & "\LandatorBarcodeConfiguration.exe"
+        Dim exe_path As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, "SceyeBarcodeConfiguration.exe")
 
         If System.IO.File.Exists(exe_path) Then
             Process.Start(exe_path)
@@ -333,11 +319,11 @@ Partial Public Class frmOptions
 
     ''' <summary>
     ''' There is no m_bInitCompleted check, so the label and
-    ''' m_NewOptions.BriberenTwainTransferLimitValue follow every scroll.
+    ''' m_NewOptions.AutistaTwainTransferLimitValue follow every scroll.
     ''' </summary>
-    Private Sub TBar_BriberenTwainCapacity_Scroll(sender As Object, e As EventArgs) Handles TBar_BriberenTwainCapacity.Scroll
-        lbl_BriberenTwainWarningLevel.Text = TBar_BriberenTwainCapacity.Value.ToString
-        m_NewOptions.BriberenTwainTransferLimitValue = TBar_BriberenTwainCapacity.Value
+    Private Sub TBar_AutistaTwainCapacity_Scroll(sender As Object, e As EventArgs) Handles TBar_AutistaTwainCapacity.Scroll
+        lbl_AutistaTwainWarningLevel.Text = TBar_AutistaTwainCapacity.Value.ToString
+        m_NewOptions.AutistaTwainTransferLimitValue = TBar_AutistaTwainCapacity.Value
 
     End Sub
 
@@ -347,54 +333,54 @@ Partial Public Class frmOptions
     ''' digits.
     ''' </summary>
     Private Sub UpdateSessionTimeLabel()
-        Dim iTotalMinutes As Integer = TBar_BriberenTwainSessionTime.Value
+        Dim iTotalMinutes As Integer = TBar_AutistaTwainSessionTime.Value
         Dim iHoursPart As Integer = iTotalMinutes \ 60
         Dim iMinutesPart As Integer = (iTotalMinutes - (iHoursPart * 60))
 
         Dim StringHours = iHoursPart.ToString.PadLeft(2, "0"c)
         Dim StringMinutes = iMinutesPart.ToString.PadLeft(2, "0"c)
 
-        lbl_BriberenTwainSessionTime.Text = StringHours & ":" & StringMinutes & " Minuten"
+        lbl_AutistaTwainSessionTime.Text = StringHours & ":" & StringMinutes & " Minuten"
     End Sub
 
-    Private Sub TBar_BriberenTwainSessionTime_Scroll(sender As Object, e As EventArgs) Handles TBar_BriberenTwainSessionTime.Scroll
+    Private Sub TBar_AutistaTwainSessionTime_Scroll(sender As Object, e As EventArgs) Handles TBar_AutistaTwainSessionTime.Scroll
         If m_bInitCompleted Then
             UpdateSessionTimeLabel()
             ' The same raw position that the label formats is stored, without conversion.
-            m_NewOptions.BriberenTwainSessionTimeLimitSeconds = TBar_BriberenTwainSessionTime.Value
+            m_NewOptions.AutistaTwainSessionTimeLimitSeconds = TBar_AutistaTwainSessionTime.Value
         End If
     End Sub
 
-    Private Sub CBox_BriberenTwainCapacityEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_BriberenTwainCapacityEnabled.CheckedChanged
+    Private Sub CBox_AutistaTwainCapacityEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_AutistaTwainCapacityEnabled.CheckedChanged
         If m_bInitCompleted Then
-            If CBox_BriberenTwainCapacityEnabled.Checked Then
-                m_NewOptions.BriberenTwainTransferLimitEnabled = 1
+            If CBox_AutistaTwainCapacityEnabled.Checked Then
+                m_NewOptions.AutistaTwainTransferLimitEnabled = 1
             Else
-                m_NewOptions.BriberenTwainTransferLimitEnabled = 0
+                m_NewOptions.AutistaTwainTransferLimitEnabled = 0
             End If
 
             ' The warning checkbox is only greyed out; its Checked state and the stored warning
             ' flag are kept. This runs only for changes after init, not for the starting state.
-            CBox_BriberenTwainCapacityShowWarnMessage.Enabled = CBox_BriberenTwainCapacityEnabled.Checked
+            CBox_AutistaTwainCapacityShowWarnMessage.Enabled = CBox_AutistaTwainCapacityEnabled.Checked
         End If
     End Sub
 
-    Private Sub CBox_BriberenTwainCapacityShowWarnMessage_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_BriberenTwainCapacityShowWarnMessage.CheckedChanged
+    Private Sub CBox_AutistaTwainCapacityShowWarnMessage_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_AutistaTwainCapacityShowWarnMessage.CheckedChanged
         If m_bInitCompleted Then
-            If CBox_BriberenTwainCapacityShowWarnMessage.Checked Then
-                m_NewOptions.BriberenTwainTransferLimitWarnMessageEnabled = 1
+            If CBox_AutistaTwainCapacityShowWarnMessage.Checked Then
+                m_NewOptions.AutistaTwainTransferLimitWarnMessageEnabled = 1
             Else
-                m_NewOptions.BriberenTwainTransferLimitWarnMessageEnabled = 0
+                m_NewOptions.AutistaTwainTransferLimitWarnMessageEnabled = 0
             End If
         End If
     End Sub
 
-    Private Sub CBox_BriberenTwainSessionTimeEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_BriberenTwainSessionTimeEnabled.CheckedChanged
+    Private Sub CBox_AutistaTwainSessionTimeEnabled_CheckedChanged(sender As Object, e As EventArgs) Handles CBox_AutistaTwainSessionTimeEnabled.CheckedChanged
         If m_bInitCompleted Then
-            If CBox_BriberenTwainSessionTimeEnabled.Checked Then
-                m_NewOptions.BriberenTwainSessionTimeEnabled = 1
+            If CBox_AutistaTwainSessionTimeEnabled.Checked Then
+                m_NewOptions.AutistaTwainSessionTimeEnabled = 1
             Else
-                m_NewOptions.BriberenTwainSessionTimeEnabled = 0
+                m_NewOptions.AutistaTwainSessionTimeEnabled = 0
             End If
         End If
     End Sub
@@ -415,7 +401,7 @@ Partial Public Class frmOptions
         ' application directory. While a child control has focus, the form receives this key only
         ' if KeyPreview is set.
         If e.KeyCode = Keys.X And e.Control And e.Alt Then
-            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\BRIBEREN_INSTALLATION") Then
+            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\AUTISTA_INSTALLATION") Then
                 Me.CtrlMultiSelection3.Enabled = Not Me.CtrlMultiSelection3.Enabled
             End If
         End If
@@ -424,7 +410,7 @@ Partial Public Class frmOptions
     Private Sub CBox_AmbientOption_SelectedValueChanged(sender As Object, e As EventArgs) Handles CBox_AmbientOption.SelectedValueChanged
         If m_bInitCompleted Then
             ' The index is stored as is, so the item order must match the values 0 to 3 that
-            ' NotifyLandator maps. With nothing selected the index is -1.
+            ' NotifySceye maps. With nothing selected the index is -1.
             m_NewOptions.AmbientOption = Me.CBox_AmbientOption.SelectedIndex
         End If
     End Sub

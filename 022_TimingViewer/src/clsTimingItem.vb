@@ -174,8 +174,8 @@ Public Class clsTimingItems
     Private Heartbeat_Deadlevel_Ticks As Long = 5000000
 
     ''' <summary>
-    ''' Each heartbeat name must be the ID of a loaded group, since GetGroup returns Nothing
-    ''' otherwise. A fresh heartbeat opens a start entry for its group; a dead one closes it with an
+    ''' Each heartbeat name is a group ID; a group that is not listed yet is created and loaded
+    ''' first. A fresh heartbeat opens a start entry for its group; a dead one closes it with an
     ''' end entry and is deleted.
     ''' </summary>
     Public Sub CheckForHeartbeats(ByRef TGroups As clsTimingGroups)
@@ -194,6 +194,11 @@ Public Class clsTimingItems
         For HeartBeatsChecked = 0 To AliveHBs - 1
             TimingRegistryManager.GetHeartBeat(HeartBeatsChecked, HBString, TickCount)
             Dim GroupWork As clsTimingGroup = TGroups.GetGroup(CInt(HBString))
+            If GroupWork Is Nothing Then
+                TimingRegistryManager.CreateGroup(CInt(HBString), HBString)
+                TGroups.LoadGroups()
+                GroupWork = TGroups.GetGroup(CInt(HBString))
+            End If
             ' An unset Heartbeat_ItemID is Nothing, which VB compares equal to "".
             If GroupWork.Heartbeat_ItemID = "" Then
                 'Heartbeat not open -> Check if we should

@@ -27,4 +27,16 @@ Public Interface IMapiMessages
     <System.Runtime.InteropServices.DispIdAttribute(43)> _
     Sub Send(<System.Runtime.InteropServices.In(), System.Runtime.InteropServices.Optional(), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> ByVal vDialog As Object)
 End Interface
+'''<summary>The MAPI messages control as the code uses it.</summary>
+Public Interface MAPIMessages
+    Inherits IMapiMessages
+End Interface
+'''<summary>The MAPI session control: signs on and hands its SessionID to MAPIMessages.</summary>
+Public Interface MAPISession
+    Property DownLoadMail() As Boolean
+    Property NewSession() As Boolean
+    ReadOnly Property SessionID() As System.Int32
+    Sub SignOn()
+    Sub SignOff()
+End Interface
 End Namespace

@@ -47,7 +47,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         ''' Only Source is required; Type, Position and DisplayName are optional VARIANT arguments.
         ''' </summary>
         <DispId(101)>
-        Function Add(<[In], MarshalAs(UnmanagedType.Struct)> Source As Object, <[In], MarshalAs(UnmanagedType.Struct), [Optional]> Type As Object, <[In], MarshalAs(UnmanagedType.Struct), [Optional]> Position As Object, <[In], MarshalAs(UnmanagedType.Struct), [Optional]> DisplayName As Object) As <MarshalAs(UnmanagedType.Interface)> Attachment
+        Function Add(<[In], MarshalAs(UnmanagedType.Struct)> Source As Object, <[In], MarshalAs(UnmanagedType.Struct)> Optional Type As Object = Nothing, <[In], MarshalAs(UnmanagedType.Struct)> Optional Position As Object = Nothing, <[In], MarshalAs(UnmanagedType.Struct)> Optional DisplayName As Object = Nothing) As <MarshalAs(UnmanagedType.Interface)> Attachment
 
 #End Region
 
@@ -78,6 +78,20 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         <DispId(3588)>
         Property [To]() As String
 
+    End Interface
+
+    ''' <summary>One attachment of a mail item; the code reaches it only through Attachments.</summary>
+    Public Interface Attachment
+    End Interface
+
+    ''' <summary>The mail item as the code uses it: the members of _MailItem.</summary>
+    Public Interface MailItem
+        Inherits _MailItem
+    End Interface
+
+    ''' <summary>The Outlook application object: creates the mail item.</summary>
+    Public Interface Application
+        Function CreateItem(ItemType As OlItemType) As Object
     End Interface
 
 End Namespace

@@ -1,0 +1,35 @@
+Partial Class MainForm
+
+    ''' <summary>
+    ''' The fields that handlers inside InitializeComponent already use (Resize) are made first.
+    ''' </summary>
+    Public Sub New()
+        mScanTargetConfigDict = New Dictionary(Of String, clsScanTargetConfig)
+        mOrientationList = New List(Of clsOrientation)
+        mGlobalSceyeConfig = New clsSceyeGlobalConfig
+        mMin = New clsMinimze
+        m_input_manager = New clsInputManager
+        mAutoSaveForm = New AutoSaveForm
+        mSceyeEvent = New clsSceyeEvent
+        mSaveTargetEvent = New clsSaveTargetEvent
+        mFirstResize = -1
+        mLoading = True
+        mTempFolderPath = ""
+        mAutoScanTargetGuid = ""
+        mSpaceScanTargetGuid = ""
+
+        InitializeComponent()
+
+        ' TLP_MAIN's 3 x 2 table (its count comes from the .resx; the styles can't, under Mono):
+        ' column 0 the page buffer (0 or 102 px, PerformSettings), 1 camera and targets, 2 settings;
+        ' row 0 the camera, row 1 the target tiles (80 px per tile, AddScanTargets).
+        TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 0))
+        TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+        TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 200))
+        TLP_MAIN.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
+        TLP_MAIN.RowStyles.Add(New RowStyle(SizeType.Absolute, 80))
+        ' "Load configuration" is offered on the window's context menu.
+        Me.ContextMenuStrip = ContextMenuStripMain
+    End Sub
+
+End Class
