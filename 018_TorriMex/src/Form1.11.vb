@@ -155,7 +155,7 @@ Partial Public Class Form1
         'Move the splitted files to TWAIN transfer folder
         For Each strTiff In Directory.GetFiles(strSplitTiffFolderPath)
             Try
-                File.Move(strTiff, strTwainTransferFolder & "\" & strTiff.Substring(strTiff.LastIndexOf("\")))
+                File.Move(strTiff, strTwainTransferFolder & "\" & GetFileName(strTiff))
             Catch ex As Exception
             End Try
         Next

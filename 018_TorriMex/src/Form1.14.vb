@@ -653,11 +653,9 @@ Partial Public Class Form1
                 Dim strNewFilename As String = ""
 
                 Try
-                    ' Takes the text between the last "\" and the last ".", so
-                    ' "C:\scans\page1.tif" gives "page1". With no dot at all, or a dot only in a
-                    ' folder name, the length goes negative and Substring throws. The name then
-                    ' stays empty and a generated one is used.
-                    strNewFilename = strFilename.Substring(strFilename.LastIndexOf("\") + 1, strFilename.LastIndexOf(".") - strFilename.LastIndexOf("\") - 1)
+                    ' The file name without folder and extension, so "C:\scans\page1.tif" (or
+                    ' "/scans/page1.tif") gives "page1". An empty result gets a generated name.
+                    strNewFilename = IO.Path.GetFileNameWithoutExtension(strFilename)
                 Catch ex As Exception
                 End Try
 

@@ -304,7 +304,7 @@ Partial Public Class Form1
         For Each Filename As String In TiffFiles
             ' Only the file name is kept, so the zip is flat. Two sources with the same name
             ' make File.Copy throw, because it does not overwrite.
-            File.Copy(Filename, TempDirectory & Filename.Substring(Filename.LastIndexOf("\") + 1))
+            File.Copy(Filename, TempDirectory & IO.Path.GetFileName(Filename))
         Next
         System.IO.Compression.ZipFile.CreateFromDirectory(TempDirectory, ZipFilename)
 
@@ -337,7 +337,7 @@ Partial Public Class Form1
             Dim outlookApp As Microsoft.Office.Interop.Outlook.Application
             Dim message As Microsoft.Office.Interop.Outlook.MailItem
 
-            outlookApp = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("0006F03A-0000-0000-C000-000000000046"))), Microsoft.Office.Interop.Outlook.Application)
+            outlookApp = CType(CreateObject("Outlook.Application"), Microsoft.Office.Interop.Outlook.Application)
             If Not outlookApp Is Nothing Then
                 message = CType(outlookApp.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem), Microsoft.Office.Interop.Outlook.MailItem)
                 If Not message Is Nothing Then
@@ -407,8 +407,8 @@ Partial Public Class Form1
             End If
         Next
 
-        Dim MailMessage As MSMAPI.MAPIMessages = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("20C62CAB-15DA-101B-B9A8-444553540000"))), MSMAPI.MAPIMessages)
-        Dim MailSession As MSMAPI.MAPISession = CType(Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(New Guid("20C62CA0-15DA-101B-B9A8-444553540000"))), MSMAPI.MAPISession)
+        Dim MailMessage As MSMAPI.MAPIMessages = CType(CreateObject("MSMAPI.MAPIMessages"), MSMAPI.MAPIMessages)
+        Dim MailSession As MSMAPI.MAPISession = CType(CreateObject("MSMAPI.MAPISession"), MSMAPI.MAPISession)
 
         Try
 

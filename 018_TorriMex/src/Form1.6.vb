@@ -601,7 +601,7 @@ Partial Public Class Form1
 
 			If (sdlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
 				' This keeps everything before the last backslash, which is the target folder.
-				Dim strPath As String = sdlg.FileName.Substring(0, sdlg.FileName.LastIndexOf("\"))
+				Dim strPath As String = IO.Path.GetDirectoryName(sdlg.FileName)
 				Dim exportForm As MultiDok.ExportFormat
 				Dim strExportEXT As String = ""
 				If (strPath.StartsWith("\\") = False) Then
@@ -658,7 +658,7 @@ Partial Public Class Form1
 				Dim strFileName As String = sdlg.FileName
 				' This strips the folder and the last extension, so "C:\Scans\Invoice.v2.pdf"
 				' becomes "Invoice.v2".
-				If (strFileName.Contains("\")) Then strFileName = strFileName.Substring(strFileName.LastIndexOf("\") + 1)
+				strFileName = IO.Path.GetFileName(strFileName)
 				If (strFileName.Contains(".")) Then strFileName = strFileName.Substring(0, strFileName.LastIndexOf("."))
 				Me.m_MultiDok.SetCompressionOptionForExport()
 

@@ -133,7 +133,7 @@ Public Class MultiDok
             If strFilename.Length > 0 Then
                 ' Stores the folder part of the file name. For example, "C:\scans\a.tif" stores
                 ' "C:\scans". ExportDocumentsAsync can export back to this folder.
-                m_toolboxHelper.StoreImportPathInDocumentDetails(strDocIdentifier, strFilename.Substring(0, strFilename.LastIndexOf("\")))
+                m_toolboxHelper.StoreImportPathInDocumentDetails(strDocIdentifier, IO.Path.GetDirectoryName(strFilename))
             End If
         End If
         Return iResult
@@ -1579,7 +1579,7 @@ Public Class MultiDok
                 ' The document name is the file name without folder and extension. For example,
                 ' "C:\in\scan01.tif" gives "scan01". A path without a later dot throws here, and
                 ' the name stays "".
-                strDocumentName = strImportFilename.Substring(strImportFilename.LastIndexOf("\") + 1, strImportFilename.LastIndexOf(".") - strImportFilename.LastIndexOf("\") - 1)
+                strDocumentName = IO.Path.GetFileNameWithoutExtension(strImportFilename)
             Catch ex As Exception
 
             End Try
@@ -2488,7 +2488,7 @@ Public Class MultiDok
                 If aOptions.MoveToTrashboxOnExport = 0 Then
                     ' The trash entry records the export folder. For example, "D:\out\inv.pdf"
                     ' gives "D:\out".
-                    Dim strExportedPath As String = strExportedFilename.Substring(0, strExportedFilename.LastIndexOf("\"))
+                    Dim strExportedPath As String = IO.Path.GetDirectoryName(strExportedFilename)
                     Dim strReason As String = m_clsLang.GetText("docs_delete_reason_export", "Exported")
                     If m_toolboxHelper.MoveToTrash(oItem.DocumentIdentifier, strReason, strExportedPath) >= 0 Then
                         m_lstDocuments.Remove(oItem)

@@ -292,11 +292,11 @@ Public Class clsSceyeDocViewer
         AddHandler btnBorderRemovalReset.Click, AddressOf Handler_Button5_Clicked
 
         ' A missing icon file makes the Bitmap constructor throw, so the viewer would not open.
-        btnRotate_Left.BackgroundImage = New Bitmap(My.Application.Info.DirectoryPath & "\icons\new icons\rotate-counterclockwise_48x48.png")
-        btnRotate_Right.BackgroundImage = New Bitmap(My.Application.Info.DirectoryPath & "\icons\new icons\rotate-clockwise_48x48.png")
-        btnBorderRemovalDecrement.BackgroundImage = New Bitmap(My.Application.Info.DirectoryPath & "\icons\new icons\remove_less_border_48x48.png")
-        btnBorderRemovalIncrement.BackgroundImage = New Bitmap(My.Application.Info.DirectoryPath & "\icons\new icons\remove_more_border_48x48.png")
-        btnBorderRemovalReset.BackgroundImage = New Bitmap(My.Application.Info.DirectoryPath & "\icons\new icons\remove_no_border_48x48.png")
+        btnRotate_Left.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "rotate-counterclockwise_48x48.png"))
+        btnRotate_Right.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "rotate-clockwise_48x48.png"))
+        btnBorderRemovalDecrement.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "remove_less_border_48x48.png"))
+        btnBorderRemovalIncrement.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "remove_more_border_48x48.png"))
+        btnBorderRemovalReset.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "remove_no_border_48x48.png"))
 
         btnRotate_Left.BackgroundImageLayout = ImageLayout.Zoom
         btnRotate_Right.BackgroundImageLayout = ImageLayout.Zoom

@@ -220,7 +220,7 @@ Public Class frmCheckDataOnline
         If File.Exists(m_LensCorrection_tmp_filepath) Then
             Dim bIsImageFileOK As Boolean = False
             Try
-                Using pic As Bitmap = New Bitmap(m_LensCorrection_tmp_filepath)
+                Using pic As Bitmap = New Bitmap(New MemoryStream(File.ReadAllBytes(m_LensCorrection_tmp_filepath))) ' read as bytes: GDI+ under Mono cannot open a path with "\"
                 End Using
                 bIsImageFileOK = True
             Catch ex As Exception

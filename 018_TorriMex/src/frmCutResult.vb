@@ -21,11 +21,12 @@ Public Class frmCutResult
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         m_bOK = True
-        Hide()
+        ' ends the modal dialog (under Mono, Hide leaves the main window disabled)
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         m_bOK = False
-        Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 End Class

@@ -197,21 +197,22 @@ Public Class frmFavourite
     End Sub
 
     ''' <summary>
-    ''' Hide instead of Close keeps the controls alive, so the caller can still read them through
+    ''' Ending the dialog instead of Close keeps the controls alive, so the caller can still read them through
     ''' GetFavourite. m_bOK tells OK from cancel.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_OK.Click
         ' Button 2: Hide. Aufrufer: Abfrage, ob Wert in Settings übernehmen. Ggf. GetFavourite aufrufen.
         m_bOK = True
-        Me.Hide()
+        ' ends the modal dialog without closing it (under Mono, Hide leaves the main window disabled)
+        DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
-    ''' Hidden, not closed, for the same reason as OK. m_bOK = False marks the edit as discarded.
+    ''' Ended, not closed, for the same reason as OK. m_bOK = False marks the edit as discarded.
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Cancel.Click
         Me.m_bOK = False
-        Me.Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 
     ''' <summary>

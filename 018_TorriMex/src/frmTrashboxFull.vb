@@ -10,15 +10,16 @@ Public Class frmTrashboxFull
     End Sub
 
     ''' <summary>
-    ''' Both buttons only hide the form; m_bOK keeps the choice afterwards.
+    ''' Both buttons only end the dialog (under Mono, hiding it instead leaves the main window
+    ''' disabled); m_bOK keeps the choice afterwards.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         m_bOK = True
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         m_bOK = False
-        Me.Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 End Class

@@ -69,7 +69,8 @@ Public Class frmTrashboxRestore
         m_ToolboxHelper.RestoreDocumentsFromTrashbox(lSelectedDocumentsList, strDocumentIdentifier)
         m_bDocumentsRestored = True
         m_strLastRestoredDocIdentifier = strDocumentIdentifier
-        Me.Hide()
+        ' ends the modal dialog (under Mono, hiding it instead leaves the main window disabled)
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
@@ -77,7 +78,7 @@ Public Class frmTrashboxRestore
         ' dialog only sets the flag and leaves the clearing itself to the caller.
         If MsgBox(m_clsLanguage.GetText("docs_trashbox_clearask", "Are you sure to delete the trashbox ?"), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, m_clsLanguage.GetText("docs_trashbox_clearask_title", "Clear trashbox")) = MsgBoxResult.Yes Then
             m_bClearTrashbox = True
-            Me.Hide()
+            DialogResult = DialogResult.OK
         End If
     End Sub
 

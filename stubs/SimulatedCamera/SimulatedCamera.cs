@@ -431,8 +431,11 @@ namespace SC_MVCAM1Lib
 
         public int SetBarcodeConfiguration(string cfgPath, int options) { BarcodeConfiguration = cfgPath ?? ""; return 0; }
 
-        /// <summary>The simulated camera reads no barcodes: the result is empty.</summary>
-        public int GetBarcodeResult(ref string result) { result = ""; return BarcodeConfiguration.Length > 0 ? 0 : -1; }
+        /// <summary>Test-only: the barcode result (JSON) of the scene in front of the camera; no program sets it.</summary>
+        public string BarcodeResultForTests = "";
+
+        /// <summary>The simulated camera decodes no images: the result is the one a test put in front of it, else empty.</summary>
+        public int GetBarcodeResult(ref string result) { result = BarcodeResultForTests ?? ""; return BarcodeConfiguration.Length > 0 ? 0 : -1; }
 
         /// <summary>No user licence is made for the simulated camera: refused (0) unless the test switch is on.</summary>
         public int RegisterUserLicence(string ulic)
@@ -477,7 +480,9 @@ namespace SC_MVCAM1Lib
                 case 5: v = new[] { 1, 0, SerialNumberString.StartsWith("SC_53") ? 1 : 0, GetSpecialFeature(31), 0, 0, 0, 0 }; break;
                 case 8: v = new[] { m_status == 3 ? 1 : 0, 0, 0, 0, 0, 0, 0, 0 }; break;
                 case 10:
-                    if (cur != null) v = new[] { 1, Math.Max(cur.Width, cur.Height), Math.Min(cur.Width, cur.Height), 0, cur.Width, 0, cur.Height, 0 };
+                    // status 0: a sheet was found, with its long and short side
+                    v = cur != null ? new[] { 0, Math.Max(cur.Width, cur.Height), Math.Min(cur.Width, cur.Height), 0, cur.Width, 0, cur.Height, 0 }
+                                    : new[] { -1, 0, 0, 0, 0, 0, 0, 0 };
                     break;
                 case 13: case 15: v = (int[])ColorCorrection.Clone(); break;
                 case (int)SCInternalState.cisCombiningExposure:

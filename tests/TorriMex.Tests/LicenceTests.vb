@@ -9,6 +9,10 @@ Imports SC_MVCAM1Lib
 Imports Xunit
 
 Public Class LicenceTests
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OptionsTests.EnableAfterHiddenDialogs()
+    End Sub
 
     Private Const Sn As String = "10002345" ' the 8 digits of the simulated camera's serial SC_53X_1000_2345
     Private ReadOnly F As Form1 = TorriMexApp.Start()
@@ -24,6 +28,7 @@ Public Class LicenceTests
     End Function
 
     Private Sub CloseOptions()
+        OptionsTests.EnableAfterHiddenDialogs()
         OptionsTests.WithEventsOf(Of frmOptions)(F, "m_frmOptionsDialog").Btn_Cancel.PerformClick()
     End Sub
 
@@ -46,34 +51,34 @@ Public Class LicenceTests
         Dim lensFile As String = Path.Combine(Environment.GetEnvironmentVariable("ALLUSERSPROFILE"), "Telratro", "LensCorrection", Sn & ".png")
         File.Delete(lensFile)
 
-        ' 1. the licence server stand-in refuses and knows no calibration image (404)
-        Dim downloadEnabled As Boolean = True
-        Using server As New ServerFixture(), boxes As New MessageBoxAnswers()
-            AnswerNextWindow("", Sub(w)
-                                     Click(w, "ButtonCheckOnline")
-                                     downloadEnabled = w.Controls.Find("ButtonDownload", True)(0).Enabled
-                                     w.Close()
-                                 End Sub)
-            setup.B_CheckOnline.PerformClick()
-            Assert.Contains("There are no calibration data for this device!", boxes.Texts)
-            Assert.False(downloadEnabled)
-        End Using
-        Assert.False(Licensed("ASCN"))
-        Assert.Equal({"Autoscan=not active", "PdfPlus=not active"}, Rows(setup))
-
-        ' 2. a host that has the calibration image: it is downloaded, checked and handed to the camera
-        Using host As New CalibrationHost(), boxes As New MessageBoxAnswers()
-            AnswerNextWindow("", Sub(w)
-                                     Click(w, "ButtonCheckOnline")
-                                     Click(w, "ButtonDownload")
-                                     WaitFor(Function() boxes.Texts.Contains("Download of reference image successfull!"), 20000)
-                                     w.Close()
-                                 End Sub)
-            setup.B_CheckOnline.PerformClick()
-            Assert.Contains(boxes.Texts, Function(t) t.Contains("Not able to retrieve online license."))
-            Assert.Contains("Download of reference image successfull!", boxes.Texts)
-            Assert.Contains("/lenscorrection.php?serial=" & Sn & "&status=1", host.Requests)
-        End Using
+        ' one visit of the online check: first against the licence server stand-in, which refuses and
+        ' knows no calibration image (404), then against a host that has the image
+        Dim downloadEnabled As Boolean = True, states As String = ""
+        Dim refused As New List(Of String), downloaded As New List(Of String), requests As New List(Of String)
+        OptionsTests.OnDialog(Of frmCheckDataOnline)(
+            Sub(w)
+                Using server As New ServerFixture(), boxes As New MessageBoxAnswers()
+                    w.ButtonCheckOnline.PerformClick()
+                    downloadEnabled = w.ButtonDownload.Enabled
+                    refused.AddRange(boxes.Texts)
+                End Using
+                Using host As New CalibrationHost(), boxes As New MessageBoxAnswers()
+                    w.ButtonCheckOnline.PerformClick()
+                    states = String.Join(",", w.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text))
+                    w.ButtonDownload.PerformClick()
+                    WaitFor(Function() boxes.Texts.Contains("Download of reference image successfull!"), 20000)
+                    downloaded.AddRange(boxes.Texts)
+                    requests.AddRange(host.Requests)
+                End Using
+                w.Close()
+            End Sub)
+        setup.B_CheckOnline.PerformClick()
+        Assert.Contains("There are no calibration data for this device!", refused)
+        Assert.False(downloadEnabled)
+        Assert.Equal("0,0,1", states)                                       ' calibration image available, no licence
+        Assert.Contains(downloaded, Function(t) t IsNot Nothing AndAlso t.Contains("Not able to retrieve online license."))
+        Assert.Contains("Download of reference image successfull!", downloaded)
+        Assert.Contains("/lenscorrection.php?serial=" & Sn & "&status=1", requests)
         Assert.True(File.Exists(lensFile))
         Assert.Equal(1, F.CamControl1.Device.GetSpecialFeature(15))      ' ReloadLensCorrectionFile reached the camera
         Assert.Equal("1", TB.GetSetting("DBCheck_" & Sn, ""))           ' RefImageChecked reached Form1
@@ -86,37 +91,34 @@ Public Class LicenceTests
     Public Sub ManualLicenceEntry_RefusesWrongCodes()
         ' from the licence panel: a well-formed but wrong code is refused by the engine
         Dim setup As ctrlSceyeSetup = OpenLicencePanel()
-        Dim texts As New List(Of String)
-        AnswerNextWindow("", Sub(w)
-                                 Dim d As frmEnterLicenseManually = CType(w, frmEnterLicenseManually)
-                                 WaitFor(Function() d.TBox_SerialNumber.Text = Sn)
-                                 d.TBox_Autoscan_Ulic.Text = "123-45678"
-                                 texts.AddRange(AnswerNextWindow("OK"))
-                                 d.Btn_OK.PerformClick()
-                                 d.Btn_Cancel.PerformClick()
-                             End Sub)
-        setup.B_CheckManual.PerformClick()
-        Assert.Contains("registration of autoscan failed", texts)
+        Using boxes As New MessageBoxAnswers()
+            OptionsTests.OnDialog(Of frmEnterLicenseManually)(Sub(d)
+                                                                   WaitFor(Function() d.TBox_SerialNumber.Text = Sn)
+                                                                   d.TBox_Autoscan_Ulic.Text = "123-45678"
+                                                                   d.Btn_OK.PerformClick()
+                                                                   d.Btn_Cancel.PerformClick()
+                                                               End Sub)
+            setup.B_CheckManual.PerformClick()
+            Assert.Contains("registration of autoscan failed", boxes.Texts)
+        End Using
         Assert.False(Licensed("ASCN"))
         Assert.Equal({"Autoscan=not active", "PdfPlus=not active"}, Rows(setup).Take(2))
         CloseOptions()
 
         ' Ctrl+Alt+M in the main window: a code of the wrong length, then a wrong code
-        texts.Clear()
-        AnswerNextWindow("", Sub(w)
-                                 Dim d As frmEnterLicenseManually = CType(w, frmEnterLicenseManually)
-                                 WaitFor(Function() d.TBox_SerialNumber.Text = Sn)
-                                 d.TBox_Autoscan_Ulic.Text = "12"
-                                 texts.AddRange(AnswerNextWindow("OK"))
-                                 d.Btn_OK.PerformClick()
-                                 d.TBox_Autoscan_Ulic.Text = "12345678"
-                                 texts.AddRange(AnswerNextWindow("OK"))
-                                 d.Btn_OK.PerformClick()
-                                 d.Btn_Cancel.PerformClick()
-                             End Sub)
-        CallOf(F, "Form1_KeyUp", F, New KeyEventArgs(Keys.M Or Keys.Control Or Keys.Alt))
-        Assert.Contains("autoscan ulic not valid", texts)
-        Assert.Contains("registration failed", texts)
+        Using boxes As New MessageBoxAnswers()
+            OptionsTests.OnDialog(Of frmEnterLicenseManually)(Sub(d)
+                                                                   WaitFor(Function() d.TBox_SerialNumber.Text = Sn)
+                                                                   d.TBox_Autoscan_Ulic.Text = "12"
+                                                                   d.Btn_OK.PerformClick()
+                                                                   d.TBox_Autoscan_Ulic.Text = "12345678"
+                                                                   d.Btn_OK.PerformClick()
+                                                                   d.Btn_Cancel.PerformClick()
+                                                               End Sub)
+            CallOf(F, "Form1_KeyUp", F, New KeyEventArgs(Keys.M Or Keys.Control Or Keys.Alt))
+            OptionsTests.EnableAfterHiddenDialogs()
+            Assert.Equal({"autoscan ulic not valid", "registration failed"}, boxes.Texts.Where(Function(t) t IsNot Nothing AndAlso t.Contains(" ")))
+        End Using
         Assert.False(Licensed("ASCN"))
     End Sub
 
@@ -147,41 +149,30 @@ Public Class LicenceTests
 
     <Fact>
     Public Sub DemoDeviceButton_StartsSceyeRegisterApp()
-        ' a camera whose serial marks a demo device, and the suite installed under InstPath
+        ' the suite installed under InstPath
         Dim inst As String = NewTempFolder()
-        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        Process.Start("ln", "-s """ & bin & """ """ & Path.Combine(inst, "RegisterApp") & """").WaitForExit()
+        Process.Start("ln", "-s """ & AppDomain.CurrentDomain.BaseDirectory & """ """ & Path.Combine(inst, "RegisterApp") & """").WaitForExit()
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Telratro\sceye6")
             key.SetValue("InstPath", inst)
         End Using
-        SimulatedCamera.SerialNumberString = "SC_53R_1000_2345"
-        SimulatedCamera.Unplug()
-        SimulatedCamera.Plug()
         Dim before As HashSet(Of Integer) = OptionsTests.Processes("SceyeRegisterApp.exe")
-        Try
-            Dim setup As ctrlSceyeSetup = OpenLicencePanel()
-            Assert.True(setup.ButtonDemo.Visible)
-            setup.ButtonDemo.PerformClick()
-            Dim started As New HashSet(Of Integer)
-            Assert.True(WaitFor(Function()
-                                    started = OptionsTests.Processes("SceyeRegisterApp.exe")
-                                    started.ExceptWith(before)
-                                    Return started.Count > 0
-                                End Function), "SceyeRegisterApp.exe was not started")
-            For Each pid In started
-                Process.GetProcessById(pid).Kill()
-            Next
-            CloseOptions()
-        Finally
-            SimulatedCamera.SerialNumberString = Nothing
-            SimulatedCamera.Unplug()
-            SimulatedCamera.Plug()
-            Pump(1000)
-        End Try
-    End Sub
-
-    Private Shared Sub Click(form As Form, button As String)
-        CType(form.Controls.Find(button, True)(0), Button).PerformClick()
+        Dim setup As ctrlSceyeSetup = OpenLicencePanel()
+        Assert.False(setup.ButtonDemo.Visible)
+        ' Form1's notice of a connected camera whose serial marks a demo device
+        Dim demo As New clsSceyeDataObject With {.ConnectionState = 3, .SerialNumber = "SC_53R_1000_2345"}
+        OptionsTests.WithEventsOf(Of frmOptions)(F, "m_frmOptionsDialog").NotifySceye(demo)
+        Assert.True(WaitFor(Function() setup.ButtonDemo.Visible))
+        setup.ButtonDemo.PerformClick()
+        Dim started As New HashSet(Of Integer)
+        Assert.True(WaitFor(Function()
+                                started = OptionsTests.Processes("SceyeRegisterApp.exe")
+                                started.ExceptWith(before)
+                                Return started.Count > 0
+                            End Function), "SceyeRegisterApp.exe was not started")
+        For Each pid In started
+            Process.GetProcessById(pid).Kill()
+        Next
+        CloseOptions()
     End Sub
 
     ''' <summary>Types the file's path into the open-file dialog and confirms it.</summary>

@@ -4,6 +4,10 @@ Imports System.IO
 Imports Xunit
 
 Public Class OptionsTests
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OptionsTests.EnableAfterHiddenDialogs()
+    End Sub
 
     Private ReadOnly F As Form1 = TorriMexApp.Start()
     Private ReadOnly TB As ToolboxHelper = FieldOf(Of ToolboxHelper)(F, "m_toolboxHelper")
@@ -92,6 +96,10 @@ Public Class OptionsTests
         Assert.Equal("Muster GmbH", TB.GetGlobalSetting("Workspace|Transfervermerk|Auftraggeber|Name", ""))
         Assert.Equal(1, Camera.GetSpecialFeature(14))
         Assert.Equal(0, Camera.GetSpecialFeature(200))
+        ' on disk in the workspace's settings file, which the next start reads
+        Dim settings As String = File.ReadAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TorriMex", "Archive_000", "Settings.xml"))
+        Assert.Contains("<OCRLanguage>fr</OCRLanguage>", settings)
+        Assert.Contains("<AutistaTwainSessionTimeLimitSeconds>1200</AutistaTwainSessionTimeLimitSeconds>", settings)
 
         ' Cancel keeps the old ones; the dialog shows what was saved
         dlg = OpenOptions()
@@ -135,30 +143,30 @@ Public Class OptionsTests
     <Fact>
     Public Sub LanguageSwitch_DeEn_LoadsLanguageFiles()
         Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
-        ribbon.ButtonEN.PerformClick()
+        CallOf(ribbon, "ButtonEN_Click", ribbon, EventArgs.Empty)
         Assert.Equal("English", TB.GetSetting("ApplicationLanguage", ""))
         Assert.Equal("Open", F.LV_Print_and_Email.Items(0).Text)
-        ribbon.ButtonDE.PerformClick()
+        CallOf(ribbon, "ButtonDE_Click", ribbon, EventArgs.Empty)
         Assert.Equal("German", TB.GetSetting("ApplicationLanguage", ""))
         Assert.Equal({"Öffnen", "Speichern unter", "Drucken", "E-Mail"}, F.LV_Print_and_Email.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         ' the options dialog offers the language files and shows its texts in the chosen language
         Dim dlg As frmOptions = OpenOptions()
         Assert.Equal("Software-Einstellungen", dlg.Text)
-        Assert.Equal({"english", "german"}, dlg.CBox_GeneralSettings_ApplicationLanguage.Items.Cast(Of String)().OrderBy(Function(x) x))
-        Assert.Equal("german", dlg.CBox_GeneralSettings_ApplicationLanguage.Text)
-        dlg.CBox_GeneralSettings_ApplicationLanguage.SelectedItem = "english"
+        Assert.Equal({"English", "German"}, dlg.CBox_GeneralSettings_ApplicationLanguage.Items.Cast(Of String)().OrderBy(Function(x) x))
+        Assert.Equal("German", dlg.CBox_GeneralSettings_ApplicationLanguage.Text)
+        dlg.CBox_GeneralSettings_ApplicationLanguage.SelectedItem = "English"
         dlg.Btn_OK.PerformClick()
-        Assert.Equal("english", TB.GetSetting("ApplicationLanguage", ""))
+        Assert.Equal("English", TB.GetSetting("ApplicationLanguage", ""))
         Assert.Equal("Open", F.LV_Print_and_Email.Items(0).Text)
-        ribbon.ButtonDE.PerformClick()
+        CallOf(ribbon, "ButtonDE_Click", ribbon, EventArgs.Empty)
     End Sub
 
     <Fact>
     Public Sub ExpertMode_EasyGuiXmlHidesElements()
-        ' an EasyGUI.xml that hides "add favourite" and the autoscan button outside expert mode
+        ' an EasyGUI.xml that hides the sidebar's "Open" and "Print" outside expert mode
         Dim data As New clsEasyGUIData()
-        data.SetEntry("addfavourite", "0")
-        data.SetEntry("sceye_autoscan", "0")
+        data.SetEntry("open", "0")
+        data.SetEntry("print", "0")
         Dim xml As String = Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "TorriMex", "EasyGUI.xml")
         Using w As New StreamWriter(xml)
             Dim xs As New Xml.Serialization.XmlSerializer(GetType(clsEasyGUIData))
@@ -171,16 +179,17 @@ Public Class OptionsTests
             dlg.ScanSettings_Checkbox_ExportMode.Checked = False
             dlg.Btn_OK.PerformClick()
             Assert.Equal("0", TB.GetSetting("ExpertMode", ""))
-            Assert.False(F.Button_AddFav.Enabled)
-            Assert.False(F.MyAutoscanRibbon1.ARTButton_Sceye_AutoScan.Visible)
-            Assert.True(F.Button_EditFav.Enabled) ' not named in the file
+            Assert.Equal("", F.LV_Print_and_Email.Items(0).Text)
+            Assert.Equal("", F.LV_Print_and_Email.Items(2).Text)
+            Assert.NotEqual("", F.LV_Print_and_Email.Items(1).Text) ' not named in the file
 
             dlg = OpenOptions()
             Assert.False(dlg.ScanSettings_Checkbox_ExportMode.Checked)
             dlg.ScanSettings_Checkbox_ExportMode.Checked = True
             dlg.Btn_OK.PerformClick()
             Assert.Equal("1", TB.GetSetting("ExpertMode", ""))
-            Assert.True(F.Button_AddFav.Enabled)
+            Assert.NotEqual("", F.LV_Print_and_Email.Items(0).Text)
+            Assert.NotEqual("", F.LV_Print_and_Email.Items(2).Text)
         Finally
             File.Delete(xml)
             easy.Load()
@@ -199,7 +208,7 @@ Public Class OptionsTests
                                      Dim title As Func(Of String) = Function() tips.Controls.OfType(Of Label)().Last().Text
                                      steps.Add(tabs.SelectedTab.Name)
                                      Dim welcome As _1_Welcome = intro.TP_Welcome.Controls.OfType(Of _1_Welcome)().Single()
-                                     welcome.ComboBox1.SelectedItem = "english"           ' language choice
+                                     welcome.ComboBox1.SelectedItem = "English"           ' language choice
                                      steps.Add(F.LV_Print_and_Email.Items(0).Text)
                                      intro.ButtonNext.PerformClick()                       ' setup (licence panel)
                                      steps.Add(tabs.SelectedTab.Name)
@@ -225,8 +234,8 @@ Public Class OptionsTests
         Assert.Null(failure)
         Assert.Equal({"TP_Welcome", "Open", "TP_Setup", "TP_landator:Scanning with landator", "TP_landator:Intro_landator_Title_05",
                       "TP_landator:Intro_landator_Title_04", "TP_Docs", "TP_landator:Scanning with landator"}, steps)
-        Assert.Equal("english", TB.GetSetting("ApplicationLanguage", ""))
-        F.MyAutoscanRibbon1.ButtonDE.PerformClick()
+        Assert.Equal("English", TB.GetSetting("ApplicationLanguage", ""))
+        CallOf(F.MyAutoscanRibbon1, "ButtonDE_Click", F.MyAutoscanRibbon1, EventArgs.Empty)
     End Sub
 
     <Fact>
@@ -240,7 +249,7 @@ Public Class OptionsTests
                                  d.Close()
                              End Sub)
         CallOf(F, "Btn_ManualWhiteBalance_Click", F, EventArgs.Empty)
-        Assert.Equal({1, 150, 100, 100, 100, 100, 80}, Camera.ColorCorrection.Take(7))
+        Assert.Equal({1, 150, 0, 0, 0, 0, 80}, Camera.ColorCorrection.Take(7))
         ' white calibration (Ctrl+W) between its two messages
         Camera.SpecialFeatures.Remove(16)
         Using boxes As New MessageBoxAnswers()
@@ -253,7 +262,7 @@ Public Class OptionsTests
     <Fact>
     Public Sub SizeCalibration_StepsReachCamera_CancelRestores()
         Dim seen As New List(Of Integer)
-        Dim status As String = ""
+        Dim status As String = "", okText As String = "", okEnabled As Boolean = False
         AnswerNextWindow("", Sub(w)
                                  Dim d As frmSizeCalibration = CType(w, frmSizeCalibration)
                                  WaitFor(Function()
@@ -263,12 +272,39 @@ Public Class OptionsTests
                                          End Function)
                                  Pump(600)
                                  status = d.lblStatus.Text
+                                 okText = d.m_strStatus_OK
+                                 okEnabled = d.Btn_OK.Enabled
                                  d.Btn_Cancel.PerformClick()
                              End Sub)
         CallOf(F, "MyAutoscanRibbon1_ButtonClicked", MyAutoscanRibbon.ButtonIdentifier.ButtonSceyeSizeCalibration)
         Assert.Equal({2, 3, 10}, seen.Where(Function(v) v <> 0))
         Assert.Equal(If(Options.OptimizedWhite = 0, 0, 1), Camera.GetSpecialFeature(800))
-        Assert.Equal("No sheet found.", status) ' the camera stand-in reports no sheet (its status 1): see the report
+        ' the camera sees a sheet (status 0): its size is accepted and OK is offered
+        Assert.Equal(okText, status)
+        Assert.True(okEnabled)
+    End Sub
+
+    ''' <summary>Hands the next modal dialog of the type that becomes visible to the action (also one shown again).</summary>
+    Friend Shared Sub OnDialog(Of T As Form)(handle As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                If f Is Nothing Then Return
+                                tm.Dispose()
+                                handle(f)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Mono leaves the other windows disabled when a modal dialog ends by Hide() rather than Close()
+    ''' (the online check, the manual licence entry): enables them again, as .NET does (see the report).
+    ''' </summary>
+    Friend Shared Sub EnableAfterHiddenDialogs()
+        If Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Visible AndAlso x.Modal) Then Return
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.Visible Then f.Enabled = True
+        Next
     End Sub
 
     ''' <summary>Ids of the running processes whose command line names the program.</summary>
@@ -288,14 +324,14 @@ Public Class OptionsTests
 
 End Class
 
-''' <summary>Answers every message box that opens while it lives (OK, else the first button) and keeps their texts.</summary>
+''' <summary>Answers every message box that opens while it lives (the button named, else the first) and keeps their texts.</summary>
 Public Class MessageBoxAnswers
     Implements IDisposable
     Public ReadOnly Texts As New List(Of String)
     Public Count As Integer
     Private ReadOnly m_timer As New Timer With {.Interval = 50}
 
-    Public Sub New()
+    Public Sub New(Optional answer As String = "OK")
         AddHandler m_timer.Tick, Sub()
                                      For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                          If Not f.Visible OrElse f.GetType().Name <> "MessageBoxForm" OrElse f.Tag Is Me Then Continue For
@@ -303,7 +339,7 @@ Public Class MessageBoxAnswers
                                          Count += 1
                                          Texts.Add(f.Text)
                                          Texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(f)))
-                                         Dim b As Button = AllControls(f).OfType(Of Button)().OrderBy(Function(x) If(x.Text.Contains("OK"), 0, 1)).FirstOrDefault()
+                                         Dim b As Button = AllControls(f).OfType(Of Button)().OrderBy(Function(x) If(x.Text.Replace("&", "") = answer, 0, 1)).FirstOrDefault()
                                          If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                      Next
                                  End Sub

@@ -26,7 +26,8 @@ Public Module TorriMexApp
         If s_form IsNot Nothing AndAlso Not s_form.IsDisposed Then Return s_form
         ' fresh user data folders under the start script's base, so each run begins with an empty workspace
         Dim base As String = NewTempFolder()
-        For Each v As String In {"APPDATA", "LOCALAPPDATA", "TEMP", "TMP"}
+        ' (Mono's GetFolderPath(ApplicationData), where the archive lives, is XDG_CONFIG_HOME)
+        For Each v As String In {"APPDATA", "LOCALAPPDATA", "TEMP", "TMP", "XDG_CONFIG_HOME"}
             Directory.CreateDirectory(Path.Combine(base, v))
             Environment.SetEnvironmentVariable(v, Path.Combine(base, v))
         Next
@@ -48,10 +49,19 @@ Public Module TorriMexApp
             key.SetValue("CurrentVersion", GetType(Form1).Assembly.GetName().Version.ToString())
             key.DeleteValue("Running", False)
         End Using
+        ' an AUTISTA installation (marker beside the program) shows a one-time calibration hint: close it
+        Dim hints As New Timer With {.Interval = 100}
+        AddHandler hints.Tick, Sub()
+                                   For Each w In Application.OpenForms.OfType(Of frmSimpleMessage)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                                       w.Close()
+                                   Next
+                               End Sub
+        hints.Start()
         s_form = TorriMex.My.MyProject.Forms.Form1
         s_form.Show()
         Assert(WaitFor(Function() s_form.CamControl1.GetConnectionStatus() = 3 AndAlso FieldOf(Of Boolean)(s_form, "m_bFormLoadComplete"), 30000), "Form1 did not load: " & String.Join(vbLf, Errors))
         Pump(1500)
+        hints.Dispose()
         Return s_form
     End Function
 

@@ -11,6 +11,11 @@ Public Class WorkspaceTests
     Private ReadOnly TB As ToolboxHelper = FieldOf(Of ToolboxHelper)(F, "m_toolboxHelper")
     Private ReadOnly MD As MultiDok = FieldOf(Of MultiDok)(F, "m_MultiDok")
 
+    Public Sub New()
+        ' a dialog that ends by Hide() under Mono leaves the main window disabled (see frmTrashboxRestore)
+        Assert.True(F.Enabled, "the main window was left disabled by an earlier dialog")
+    End Sub
+
     Private Function Items() As List(Of MultiDokItem)
         Return FieldOf(Of List(Of MultiDokItem))(MD, "m_lstDocuments")
     End Function
@@ -45,7 +50,7 @@ Public Class WorkspaceTests
         Dim before As Dictionary(Of String, Integer) = DocIds().ToDictionary(Function(d) d, Function(d) TB.GetPageCount_Archive(d))
         Dim grown As Func(Of String) = Function() DocIds().FirstOrDefault(Function(d) TB.GetPageCount_Archive(d) > If(before.ContainsKey(d), before(d), 0))
         F.Btn_Scan.PerformClick()
-        Assert.True(WaitFor(Function() grown() IsNot Nothing, 15000), "scan did not arrive")
+        Assert.True(WaitFor(Function() grown() IsNot Nothing, 15000), "scan did not arrive " & String.Join(",", {"m_bLockSnapshot", "m_bLockEvents", "m_bScanRunning", "m_bFormClosing"}.Select(Function(n) n & "=" & FieldOf(Of Boolean)(F, n))) & F.Btn_Scan.Enabled & F.Enabled & FieldOf(Of Integer)(F, "m_iLastScanButtonActiveState") & FieldOf(Of Integer)(F, "m_iCamArmStatus") & F.Btn_Scan.Parent.Enabled)
         Pump(300)
         Return grown()
     End Function
@@ -106,6 +111,17 @@ Public Class WorkspaceTests
         Pump(100)
     End Sub
 
+    ''' <summary>Runs the action from the message loop once the condition holds (no nested pumping inside a dialog).</summary>
+    Private Sub Later(condition As Func(Of Boolean), action As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               If Not condition() Then Return
+                               t.Dispose()
+                               action()
+                           End Sub
+        t.Start()
+    End Sub
+
     Private Function TrashCount() As Integer
         Return TB.GetDocCount_Trashbox()
     End Function
@@ -138,6 +154,7 @@ Public Class WorkspaceTests
 
     <Fact>
     Public Sub Trashbox_DeleteRestoreClearAndFullWarning()
+        TB.ClearTrashbox()
         Dim a As String = Scan(), b As String = Scan()
         Dim trash As Integer = TrashCount()
         SelectDocs(a)
@@ -153,19 +170,27 @@ Public Class WorkspaceTests
 
         ' the trash box dialog: check the document, restore it
         AnswerNextWindow("", Sub(d)
-                                 Assert.True(WaitFor(Function() FieldOf(Of MultiDok)(d, "m_Trashbox_Multidok") IsNot Nothing))
-                                 Dim tmd As MultiDok = FieldOf(Of MultiDok)(d, "m_Trashbox_Multidok")
-                                 FieldOf(Of List(Of MultiDokItem))(tmd, "m_lstDocuments").First(Function(i) i.DocumentIdentifier = a).CheckboxChecked = True
-                                 CType(d, frmTrashboxRestore).Button1.PerformClick()
+                                 Later(Function() FieldOf(Of MultiDok)(d, "m_Trashbox_Multidok") IsNot Nothing,
+                                      Sub()
+                                          For Each i As MultiDokItem In FieldOf(Of List(Of MultiDokItem))(FieldOf(Of MultiDok)(d, "m_Trashbox_Multidok"), "m_lstDocuments")
+                                              i.CheckboxChecked = True
+                                          Next
+                                          CType(d, frmTrashboxRestore).Button1.PerformClick()
+                                      End Sub)
                              End Sub)
+        Dim before As List(Of String) = DocIds()
         Ribbon(Btn.ButtonDocsTrashbox)
-        Assert.Contains(a, DocIds())
+        a = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
+        Assert.Equal(1, TB.GetPageCount_Archive(a))
         Assert.Equal(trash, TrashCount())
 
         ' more than 100 documents in the trash box: the warning offers to clear it now
         For i As Integer = 0 To 100
-            TB.MoveToTrash(TB.CreateEmptyDocument("old " & i), "test", "")
+            Dim old As String = ""
+            TB.AddPageSync(Path.Combine(CameraImages, "page.png"), old)
+            TB.MoveToTrash(old, "test", "")
         Next
+        Assert.Equal(101, TrashCount())
         Dim seen As List(Of String) = AnswerNextWindow("Jetzt")
         CallOf(F, "CheckTrashboxFillStatus")
         Assert.Contains("Der Papierkorb von Docs&Pages ist recht voll." & vbCrLf & "Um die volle Leistungsfähigkeit des Programms zu erhalten, leeren Sie bitte den Papierkorb.", seen)
@@ -198,6 +223,276 @@ Public Class WorkspaceTests
         Ribbon(Btn.ButtonPagesPaste)
         Assert.Equal(2, TB.GetPageCount_Archive(a))
         Assert.Equal(2, Item(a).ListView1.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Viewer_OpenEditCutAndCopyPageImage()
+        Dim doc As String = Scan()
+        Dim page As String = TB.GetPageIds_Archive(doc)(0).strPageIdentifier
+        SelectPage(doc, 0)
+        Ribbon(Btn.ButtonDocumentShow)
+        Assert.True(MD.ViewerActive)
+        Ribbon(Btn.ButtonEditRotate90Left)
+        Assert.Equal(90, TB.GetPageIds_Archive(doc)(0).iRotation)
+        Ribbon(Btn.ButtonEditBorderRemovalIncrement)
+        Assert.NotEqual(0, TB.BorderRemovalGet(MultiDokType.Archive, page))
+        ' the Pages tab's trackbars: brightness (gamma) and saturation of the page
+        CallOf(F, "MyAutoscanRibbon1_TrackbarValueChanged", MyAutoscanRibbon.TrackbarIdentifier.Brightness, 4)
+        CallOf(F, "MyAutoscanRibbon1_TrackbarValueChanged", MyAutoscanRibbon.TrackbarIdentifier.Saturation, -3)
+        Assert.Equal(4, TB.GammaCorrectionGet(MultiDokType.Archive, page))
+        Assert.Equal(-3, TB.SaturationGet(MultiDokType.Archive, page))
+
+        ' cut region: a rectangle drawn in the viewer, confirmed in frmCutResult
+        Dim viewer As clsSceyeDocViewer = FieldOf(Of clsSceyeDocViewer)(MD, "m_clsSceyeDocViewer")
+        CallOf(MD, "Handler_Viewer_PageCommand", "Cut", doc, page, 0, 1)
+        Dim box As Cyotek.Windows.Forms.ImageBox = FieldOf(Of Cyotek.Windows.Forms.ImageBox)(viewer, "m_ImageBox")
+        box.SelectionRegion = New RectangleF(20, 20, 120, 100)
+        AnswerNextWindow("", Sub(d) CType(d, frmCutResult).Button1.PerformClick())
+        CallOf(viewer, "Handle_ImageBox_Selected", box, EventArgs.Empty)
+        Pump(300)
+        Assert.True(TB.IsCutRegionSet(page))
+
+        Key(Keys.Escape)
+        Assert.False(MD.ViewerActive)
+
+        ' copy the page image at 30 % (frmQueryResize)
+        SelectPage(doc, 0)
+        Dim failures As Integer = TorriMexApp.Errors.Count
+        Dim seen As List(Of String) = AnswerNextWindow("", Sub(d) FieldOf(Of Button)(d, "Button2").PerformClick())
+        Item(doc).CopyPageToClipboardToolStripMenuItem.PerformClick()
+        Pump(300)
+        Assert.Equal("set size of image being copied to clipboard", seen.FirstOrDefault())
+        Assert.Equal(failures, TorriMexApp.Errors.Count)
+        ' 021's frmQueryResize ends by Hide(), which under Mono leaves the main window disabled (reported to 021)
+        F.Enabled = True
+    End Sub
+
+    ''' <summary>Ctrl+E with the document checked: exported, handed to the mail client of the MailClient setting (stand-ins: .eml in %USERPROFILE%\Outbox).</summary>
+    Private Function Mail(client As String, format As String) As String
+        Dim outbox As String = Path.Combine(Environment.GetEnvironmentVariable("USERPROFILE"), "Outbox")
+        Dim before As String() = If(Directory.Exists(outbox), Directory.GetFiles(outbox), {})
+        TB.SetSetting("MailClient", client)
+        TB.SetSetting("MailAttachmentFileFormat", format)
+        SelectDocs(Scan())
+        Dim seen As List(Of String) = AnswerNextWindow("No")
+        Key(Keys.E Or Keys.Control)
+        Assert.True(WaitFor(Function() seen.Count > 0))
+        Assert.Equal("Delete document(s)", seen(0)) ' the question after sending: keep the document
+        Return File.ReadAllText(Directory.GetFiles(outbox).Except(before).Single())
+    End Function
+
+    <Fact>
+    Public Sub Mail_PdfThroughMapi_ZippedThroughOutlook()
+        Dim eml As String = Mail("MAPI", "0")
+        Assert.Matches("Content-Disposition: attachment; filename="".+\.pdf""", eml)
+        eml = Mail("Outlook", "2")
+        Assert.Matches("Content-Disposition: attachment; filename=""[^""]*_docs\.zip""", eml)
+        TB.SetSetting("MailClient", "MAPI")
+        TB.SetSetting("MailAttachmentFileFormat", "0")
+    End Sub
+
+    <Fact>
+    Public Sub Favourites_AddExportByShortcutEditDelete()
+        Dim target As String = NewTempFolder()
+        Dim help As List(Of String) = Nothing
+        AnswerNextWindow("", Sub(d)
+                                 Dim fav As frmFavourite = CType(d, frmFavourite)
+                                 fav.TBox_Name.Text = "Invoices"
+                                 fav.TBox_Path.Text = target
+                                 fav.RButton_PDF.Checked = True
+                                 fav.TBox_FilenameGeneration.Text = "Inv_$(counter)_$(persistcounter)"
+                                 fav.Btn_FilenameGenerationHelp.PerformClick()
+                                 help = Application.OpenForms.OfType(Of frmFilenameGenerationHelp)().Where(Function(x) x.Visible).SelectMany(Function(x) AllControls(x)).Select(Function(c) c.Text).ToList()
+                                 fav.Btn_OK.PerformClick()
+                             End Sub)
+        F.Button_AddFav.PerformClick()
+        Pump(300)
+        Dim i As Integer = F.LV_Favourites.Items.Count - 1
+        Assert.Equal("Invoices", F.LV_Favourites.Items(i).Text)
+        Assert.Contains("Close", help) ' frmFilenameGenerationHelp was shown beside the dialog
+        Assert.Contains("Invoices", File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "TorriMex", "Favourites.xml")))
+
+        ' Ctrl+<n>: the checked document goes to the favourite, named by its scheme, then into the trash box
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 0
+        Dim doc As String = Scan()
+        SelectDocs(doc)
+        Dim trash As Integer = TrashCount()
+        Key(CType(Keys.D1 + i, Keys) Or Keys.Control)
+        Assert.True(WaitFor(Function() Directory.GetFiles(target).Length = 1))
+        Assert.Matches("^Inv_000001_\d{6}\.pdf$", Path.GetFileName(Directory.GetFiles(target)(0)))
+        Assert.True(WaitFor(Function() Not DocIds().Contains(doc)))
+        Assert.Equal(trash + 1, TrashCount())
+
+        ' edit, then delete
+        F.LV_Favourites.Items(i).Selected = True
+        AnswerNextWindow("", Sub(d)
+                                 CType(d, frmFavourite).TBox_Name.Text = "Invoices 2026"
+                                 CType(d, frmFavourite).Btn_OK.PerformClick()
+                             End Sub)
+        F.Button_EditFav.PerformClick()
+        Pump(300)
+        Assert.Contains("Invoices 2026", File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "TorriMex", "Favourites.xml")))
+        F.LV_Favourites.Items(i).Selected = True
+        F.Button_DeleteFav.PerformClick()
+        Pump(300)
+        Assert.Equal(i, F.LV_Favourites.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticCapture_OffWithoutAscn_BehindCheckNewObjectIsCaptured()
+        Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
+        Assert.NotEqual(AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated, ribbon.ARTButton_Sceye_AutoScan.ButtonState)
+        Assert.False(F.Panel4.Visible)
+        ' behind the check: the simulated camera's test switch accepts the user licence, and the camera reports it
+        F.CamControl1.RegisterUserLicence("test")
+        Pump(200)
+        Assert.True(F.Panel4.Visible)
+        ribbon.SetToggleState(1, MyAutoscanRibbon.ToggleButton.ButtonAutoScan)
+        CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonAutoScan, True)
+        Try
+            Assert.Equal(2, F.CamControl1.Device.AutoDetection)
+            Key(Keys.Enter)
+            Dim pages As Integer = DocIds().Sum(Function(d) TB.GetPageCount_Archive(d))
+            ' a new document under the camera: the camera reports NewObjectDetected, the program captures it
+            File.SetLastWriteTimeUtc(Path.Combine(CameraImages, "page.png"), Date.UtcNow.AddMinutes(1))
+            Assert.True(WaitFor(Function() DocIds().Sum(Function(d) TB.GetPageCount_Archive(d)) = pages + 1, 15000))
+        Finally
+            ribbon.SetToggleState(0, MyAutoscanRibbon.ToggleButton.ButtonAutoScan)
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonAutoScan, False)
+            Pump(300)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Prescan_ThumbnailInCurrentDocument()
+        Key(Keys.Enter)
+        CallOf(F, "DoPrescanOperation")
+        Dim current As MultiDokItem = Items().Single(Function(i) i.IsFocussed)
+        Assert.Equal(1, current.ListView1.Items.Count)
+        Assert.Equal("dummy", current.ListView1.Items(0).ImageKey)
+        ' the scan's page replaces the prescan thumbnail
+        F.Btn_Scan.PerformClick()
+        Assert.True(WaitFor(Function() TB.GetPageCount_Archive(current.DocumentIdentifier) = 1, 15000))
+        Pump(300)
+        Assert.NotEqual("dummy", current.ListView1.Items(0).ImageKey)
+    End Sub
+
+    <Fact>
+    Public Sub CameraSettings_FromRibbonReachCameraAndPersist()
+        Dim cam As SC_MVCAM1Lib.SimulatedCamera = F.CamControl1.Device
+        Try
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeColormodeGrayscale, True)
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeLaser, True)
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeAutoCrop, True)
+            Dim brightness As Integer = cam.Brightness
+            Ribbon(Btn.ButtonSceyeBrightnessPlus)
+            Assert.Equal({2, 1, 2, brightness + 1}, {cam.ColorMode, cam.Laser, cam.AutoDetection, cam.Brightness})
+            Assert.Equal({"2", "1"}, {TB.GetSetting("Colormode", ""), TB.GetSetting("Laser", "")})
+            Dim led As Integer = cam.LED
+            Key(Keys.L Or Keys.Control)
+            Assert.NotEqual(led, cam.LED)
+        Finally
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeColormodeColor, True)
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeLaser, False)
+            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeAutoCrop, False)
+        End Try
+    End Sub
+
+    ''' <summary>Answers the next file dialog: the file name typed in, the file type chosen (1-based), then Open/Save.</summary>
+    Private Sub AnswerFileDialog(fileName As String, Optional filterIndex As Integer = 0)
+        AnswerNextWindow("", Sub(d)
+                                 Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
+                                 Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) CStr(x.ToString()).Contains("(*.")))
+                                 If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
+                                 Dim name As ComboBox = combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                 name.Text = fileName
+                                 AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImportFiles_AndSaveAsTifPdfJpgPng_PdfPlusRefused()
+        ' import from the Open row (row 0 of the sidebar list)
+        Dim src As String = Path.Combine(NewTempFolder(), "letter.png")
+        File.Copy(Path.Combine(CameraImages, "page.png"), src)
+        Dim before As List(Of String) = DocIds()
+        AnswerFileDialog(src)
+        CallOf(F, "UserAction_OpenFileDialog", CType(Nothing, FavData))
+        Dim doc As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
+        Assert.Equal("letter", TB.GetDocumentName(doc))
+
+        ' save as: each format chosen in the dialog (PDF+ is not offered without its licence); after-export action "keep"
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 2
+        Dim target As String = NewTempFolder()
+        Dim formats As String() = {".tif", ".pdf", ".jpg", ".png"}
+        For i As Integer = 1 To 4
+            SelectDocs(doc)
+            AnswerFileDialog(Path.Combine(target, "out" & i), i)
+            CallOf(F, "UserAction_SaveAs")
+            Dim n As Integer = i
+            Assert.True(WaitFor(Function() Directory.GetFiles(target).Length = n), "no file for " & formats(i - 1) & ": " & String.Join(",", Directory.GetFiles(target)) & TB.GetSetting("LastFilterIndex", "") & String.Join(vbLf, TorriMexApp.Errors))
+            Assert.True(File.Exists(Path.Combine(target, "out" & i & formats(i - 1))), String.Join(",", Directory.GetFiles(target)))
+        Next
+        Pump(1000)
+        Assert.Contains(doc, DocIds())
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1
+    End Sub
+
+
+    <Fact>
+    Public Sub DragAndDrop_PagesBetweenDocumentsAndFilesIntoList()
+        Dim a As String = Scan(), b As String = Scan()
+        ' pages dragged from document a and dropped behind the page of document b
+        Dim moved As List(Of PageInformation) = TB.GetPageIds_Archive(a)
+        CallOf(MD, "HandleMultiDokItem_SetDragDropSourceDocument", a, moved)
+        CallOf(MD, "HandleMultiDokItem_DragDropPages", b, moved, TB.GetPageIds_Archive(b)(0).strPageIdentifier, 1)
+        Pump(300)
+        Assert.Equal(2, TB.GetPageCount_Archive(b))
+        Assert.Equal(moved(0).strPageIdentifier, TB.GetPageIds_Archive(b)(1).strPageIdentifier)
+        Assert.Equal(2, Item(b).ListView1.Items.Count)
+
+        ' a file dropped onto the list becomes a document of its own
+        Dim src As String = Path.Combine(NewTempFolder(), "receipt.png")
+        File.Copy(Path.Combine(CameraImages, "page.png"), src)
+        Dim before As List(Of String) = DocIds()
+        CallOf(MD, "HandleMultiDokItem_DragDropImport", New List(Of String) From {src})
+        Dim doc As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
+        Assert.Equal("receipt", TB.GetDocumentName(doc))
+    End Sub
+
+    <Fact>
+    Public Sub AutoExport_AfterPageTimeoutToAutoSaveFavourite()
+        Dim target As String = NewTempFolder()
+        AnswerNextWindow("", Sub(d)
+                                 Dim fav As frmFavourite = CType(d, frmFavourite)
+                                 fav.TBox_Name.Text = "Auto"
+                                 fav.TBox_Path.Text = target
+                                 fav.RButton_TIF.Checked = True
+                                 fav.Btn_OK.PerformClick()
+                             End Sub)
+        F.Button_AddFav.PerformClick()
+        Pump(300)
+        ' the selected favourite becomes the destination of the automatic save (its ribbon button is on)
+        F.LV_Favourites.Items(F.LV_Favourites.Items.Count - 1).Selected = True
+        Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
+        ribbon.ButtonAutoSaveEnabled = True
+        ribbon.SetToggleState(1, MyAutoscanRibbon.ToggleButton.ButtonAutoSave)
+        Try
+            SelectDocs(Scan())
+            ' the page time-out runs out: its progress window fills up, then the export starts
+            Dim count As Integer = FieldOf(Of Integer)(F, "m_iPageTimeoutCount")
+            CallOf(F, "OpenProgressTimer")
+            FieldOf(Of frmProgress)(F, "m_frmProgress").ProgressBar1.Maximum = count ' as the pause after a page sets it
+            For i As Integer = 0 To count
+                CallOf(F, "m_tmrPageTimeout_Tick", Nothing, EventArgs.Empty)
+            Next
+            Assert.True(WaitFor(Function() Directory.GetFiles(target, "*.tif").Length = 1))
+        Finally
+            ribbon.SetToggleState(0, MyAutoscanRibbon.ToggleButton.ButtonAutoSave)
+            ribbon.ButtonAutoSaveEnabled = False
+            CallOf(F, "CloseProgressTimer")
+            Pump(500)
+        End Try
     End Sub
 
 End Class
