@@ -3014,7 +3014,7 @@ Public Class MultiDok
 
         If strPrinterName.Trim().Length > 0 Then
             ' A unique temporary folder per print, registered for deletion on exit.
-            Dim strTempPrintOutputFolder As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & Guid.NewGuid().ToString
+            Dim strTempPrintOutputFolder As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, Guid.NewGuid().ToString)
 
             If Directory.Exists(strTempPrintOutputFolder) = False Then
                 Directory.CreateDirectory(strTempPrintOutputFolder)

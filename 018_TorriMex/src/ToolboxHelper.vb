@@ -2632,17 +2632,14 @@ Public Class ToolboxHelper
     End Function
 
     ''' <summary>
-    ''' Restores each listed trash document, then writes it again with its metadata and Base64
-    ''' setting. strLastRestoredDocumentIdentifier ends as the id of the last successful restore,
+    ''' Restores each listed trash document, then writes it again with its metadata and its name as
+    ''' stored (already Base64-encoded when UseBase64 is on). strLastRestoredDocumentIdentifier ends as the id of the last successful restore,
     ''' and stays unchanged if none succeed.
     ''' </summary>
     Public Function RestoreDocumentsFromTrashbox(ByVal aListOfDocuments As List(Of String),
                                                  ByRef strLastRestoredDocumentIdentifier As String) As Integer
 
         Dim iReturnValue As Integer = (-1)
-
-        Dim strUseBase64 As String = "0"
-        m_toolbox.GetSetting_String("UseBase64", strUseBase64)
 
         SyncLock m_objLock
             For Each strTargetDoc As String In aListOfDocuments
@@ -2661,7 +2658,7 @@ Public Class ToolboxHelper
                     Dim iResult_ReadDoc As Integer = m_toolbox.GetWorkspaceInfo_Document_ByDocIdentifier(strDocIdentifier_new, iDocCount, strDate, strUsername, strDocumentName, strCreatedTimestamp, strModifiedTimestamp, iPageCount)
 
                     m_toolbox.WSUpdate_Begin(3, 1000)
-                    m_toolbox.WSUpdate_SetDocInfo(strDocIdentifier_new, strDate, strUsername, modGlobals.SerializeToBase64(strDocumentName, strUseBase64), strCreatedTimestamp, strModifiedTimestamp)
+                    m_toolbox.WSUpdate_SetDocInfo(strDocIdentifier_new, strDate, strUsername, strDocumentName, strCreatedTimestamp, strModifiedTimestamp)
 
                     m_toolbox.WSUpdate_Commit(strDocIdentifier_new)
                     strLastRestoredDocumentIdentifier = strDocIdentifier_new

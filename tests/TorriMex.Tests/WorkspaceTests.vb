@@ -155,7 +155,18 @@ Public Class WorkspaceTests
     <Fact>
     Public Sub Trashbox_DeleteRestoreClearAndFullWarning()
         TB.ClearTrashbox()
+        ' names stored Base64-encoded (an archive converted by 002) keep their name through the trash box
+        TB.SetSetting("UseBase64", "1")
+        Try
+            Trashbox_DeleteRestoreClearAndFullWarning_Run()
+        Finally
+            TB.SetSetting("UseBase64", "0")
+        End Try
+    End Sub
+
+    Private Sub Trashbox_DeleteRestoreClearAndFullWarning_Run()
         Dim a As String = Scan(), b As String = Scan()
+        Dim name As String = TB.GetDocumentName(a)
         Dim trash As Integer = TrashCount()
         SelectDocs(a)
         AnswerNextWindow("move to trash")
@@ -182,6 +193,7 @@ Public Class WorkspaceTests
         Ribbon(Btn.ButtonDocsTrashbox)
         a = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
         Assert.Equal(1, TB.GetPageCount_Archive(a))
+        Assert.Equal(name, TB.GetDocumentName(a))
         Assert.Equal(trash, TrashCount())
 
         ' more than 100 documents in the trash box: the warning offers to clear it now
@@ -438,6 +450,29 @@ Public Class WorkspaceTests
         FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1
     End Sub
 
+
+    <Fact>
+    Public Sub Print_CheckedDocumentThroughScpdfOnTheChosenPrinter()
+        ' needs a printer of the system's print system (CI: cups with its PDF printer)
+        Dim printer As String = New Drawing.Printing.PrinterSettings().PrinterName
+        Assert.False(String.IsNullOrEmpty(printer), "no printer installed")
+        SelectDocs(Scan())
+        Dim jobs As List(Of String) = FieldOf(Of List(Of String))(F, "m_lstFoldersToDeleteOnExit")
+        Dim before As Integer = jobs.Count
+        Dim buttons As New List(Of String)
+        AnswerNextWindow("", Sub(d)
+                                 buttons.AddRange(AllControls(d).OfType(Of Button)().Select(Function(b) b.Text))
+                                 AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Print" OrElse b.Text = "OK").PerformClick()
+                             End Sub)
+        CallOf(F, "UserAction_Print")
+        ' the print folder, then the scpdf job folder, are left for deletion on exit
+        Assert.True(WaitFor(Function() jobs.Count = before + 2), "no print job: " & String.Join("|", buttons))
+        Dim job As New Xml.XmlDocument()
+        job.Load(Path.Combine(jobs(before + 1).Replace("\", "/"), "job.xml"))
+        Assert.Equal("0", job.SelectSingleNode("//ErrorCode").InnerText)
+        Assert.Contains(printer, job.SelectSingleNode("//Results").InnerXml)
+        Assert.True(File.Exists(Path.Combine(jobs(before).Replace("\", "/"), "print.pdf")))
+    End Sub
 
     <Fact>
     Public Sub DragAndDrop_PagesBetweenDocumentsAndFilesIntoList()
