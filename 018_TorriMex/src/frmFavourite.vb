@@ -442,7 +442,7 @@ Public Class frmFavourite
     Private Sub Btn_SelectIcon_Click(sender As Object, e As EventArgs) Handles Btn_SelectIcon.Click
         Me.RB_OwnIcon.Checked = True
         ' Liste Sceye-Store/favicons.png einlesen und frmSelectIcon.ImageListIcons befüllen: 
-        Dim strFaviconPath As String = My.Application.Info.DirectoryPath & "\" & "favicons"
+        Dim strFaviconPath As String = Path.Combine(My.Application.Info.DirectoryPath, "favicons")
         Dim iconList As New List(Of String)
         If Directory.Exists(strFaviconPath) = True Then
             Dim iconFiles() As String = Directory.GetFiles(strFaviconPath, "*.png")

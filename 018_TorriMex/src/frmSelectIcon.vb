@@ -30,11 +30,11 @@ Public Class frmSelectIcon
             If pb IsNot Nothing AndAlso pb.BorderStyle = BorderStyle.FixedSingle Then m_strSelectedPath = CStr(pb.Tag)
         Next
         m_bOK = True
-        Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Btn_Cancel_Click(sender As Object, e As EventArgs) Handles Btn_Cancel.Click
         m_bOK = False
-        Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 End Class

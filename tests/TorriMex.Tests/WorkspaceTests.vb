@@ -351,6 +351,49 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
+    Public Sub Favourites_IconAndFolderChosenThenReorderedByDragAndDrop()
+        Dim parent As String = NewTempFolder()
+        Dim favFile As String = Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "TorriMex", "Favourites.xml")
+        For Each name As String In {"First", "Second"}
+            AnswerNextWindow("", Sub(d)
+                                     Dim fav As frmFavourite = CType(d, frmFavourite)
+                                     fav.TBox_Name.Text = name
+                                     ' the folder dialog opens on the typed folder and OK takes it
+                                     fav.TBox_Path.Text = parent
+                                     AnswerNextWindow("OK")
+                                     fav.Button_SelectFolder.PerformClick()
+                                     ' the icon window offers the icons of the favicons folder; the first one is clicked
+                                     AnswerNextWindow("", Sub(w)
+                                                              Dim icon As PictureBox = CType(w, frmSelectIcon).FlowLayoutPanel1.Controls.OfType(Of PictureBox)().First()
+                                                              CallOf(fav, "PBoxIcon_MouseClick", icon, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                                                              CType(w, frmSelectIcon).Btn_OK.PerformClick()
+                                                          End Sub)
+                                     fav.Btn_SelectIcon.PerformClick()
+                                     fav.Btn_OK.PerformClick()
+                                 End Sub)
+            F.Button_AddFav.PerformClick()
+            Pump(300)
+        Next
+        Dim items As ListView.ListViewItemCollection = F.LV_Favourites.Items
+        Dim last As FavData = CType(items(items.Count - 1).Tag, FavData)
+        Assert.Equal(parent.TrimEnd("/"c), last.FavPath.TrimEnd("/"c))
+        Assert.Equal("blank.png", Path.GetFileName(last.FavIconPath))
+        Assert.Contains("blank.png", File.ReadAllText(favFile))
+
+        ' the last favourite dragged onto the first: it moves to the top, and the file keeps the order
+        items(items.Count - 1).Selected = True
+        Dim data As New DataObject("System.Windows.Forms.ListViewItem", items(items.Count - 1))
+        Dim target As Point = F.LV_Favourites.PointToScreen(New Point(items(0).Bounds.X + 5, items(0).Bounds.Y + 5))
+        Dim e As New DragEventArgs(data, 0, target.X, target.Y, DragDropEffects.Move, DragDropEffects.None)
+        CallOf(F, "LV_Favourites_DragEnter", F.LV_Favourites, e)
+        Assert.Equal(DragDropEffects.Move, e.Effect)
+        CallOf(F, "LV_Favourites_DragDrop", F.LV_Favourites, e)
+        Assert.Equal("Second", items(0).Text)
+        Dim xml As String = File.ReadAllText(favFile)
+        Assert.True(xml.IndexOf("Second") < xml.IndexOf("First"), xml)
+    End Sub
+
+    <Fact>
     Public Sub AutomaticCapture_OffWithoutAscn_BehindCheckNewObjectIsCaptured()
         Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
         Assert.NotEqual(AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated, ribbon.ARTButton_Sceye_AutoScan.ButtonState)
