@@ -446,7 +446,23 @@ Public Class WorkspaceTests
             Dim led As Integer = cam.LED
             Key(Keys.L Or Keys.Control)
             Assert.NotEqual(led, cam.LED)
+
+            ' the ribbon's combo boxes: resolution 150 dpi, filter "high contrast", white balance "auto (no cast)"
+            CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.Resolution, 1)
+            CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.Filter, 2)
+            CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.AutoWhiteBalance, 1)
+            Assert.Equal({150, 3, 1, 1}, {cam.SaveDPI, cam.Filter, cam.GetSpecialFeature(20), cam.GetSpecialFeature(23)})
+            Assert.Equal({"150", "3", "1"}, {TB.GetSetting("Resolution", ""), TB.GetSetting("Filter", ""), TB.GetSetting("AutoWhiteBalance", "")})
+            ' light on without boost (the light button's third state); orientation Normal -> Right by its button
+            CallOf(F, "MyAutoscanRibbon1_MultiButtonToggleStateChanged", Btn.ButtonSceyeLight, 2)
+            Assert.Equal({1, "1", "0"}, New Object() {cam.LED, TB.GetSetting("Light", ""), TB.GetSetting("BoostMode", "")})
+            CallOf(F, "Cam_ChangeOrientation", Form1.CamOrientation.CamOrientationNormal, True)
+            F.Btn_ScannerOrientation.PerformClick()
+            Assert.Equal({1, "Right"}, New Object() {cam.Orientation, TB.GetSetting("Orientation", "")})
         Finally
+            CallOf(F, "Cam_ChangeOrientation", Form1.CamOrientation.CamOrientationNormal, True)
+            CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.Resolution, 3)
+            CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.Filter, 0)
             CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeColormodeColor, True)
             CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeLaser, False)
             CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonSceyeAutoCrop, False)
