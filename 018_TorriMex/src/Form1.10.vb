@@ -449,8 +449,10 @@ Partial Public Class Form1
                 If m_bAutoFeedLaserSet Then
                     If m_bAutoFeedLaserOn Then
                         Me.CamControl1.LaserSwitch(1)
+                        Me.MyAutoscanRibbon1.ARTButton_Sceye_Laser.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated
                     Else
                         Me.CamControl1.LaserSwitch(0)
+                        Me.MyAutoscanRibbon1.ARTButton_Sceye_Laser.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.NotActivated
                     End If
                 Else
                     If Me.m_toolboxHelper.GetSetting("Laser", "1") = "0" Then

@@ -19,6 +19,8 @@ Partial Public Class Form1
         m_bAutoFeedCloseAppWithTransfer = False
         m_bAutoFeedColorModeSet = False
         m_bAutoFeedResolutionSet = False
+        m_bUseConfigFile = False
+        m_configFile = Nothing
         ' Anything this call assigns to the fields set above replaces those defaults.
         ProcessCommandLineArgs()
         ' A token still present at start leads to the repair prompt unless the current version is
@@ -243,9 +245,6 @@ Partial Public Class Form1
 
         CheckFirstStart()
 
-        m_bUseConfigFile = False
-
-        m_configFile = Nothing
         m_iMultiscanShortCutState = 0
         m_tmrMultiScanShortcut = New Timer
         m_tmrMultiScanShortcut.Interval = 1000

@@ -111,6 +111,7 @@ Public Class StartTests
                 Assert.True(FieldOf(Of Boolean)(f, "m_bAutoFeedGUI"))
                 Assert.Equal({2, 200}, {cam.SaveColorMode, cam.SaveDPI})
                 Assert.Equal({True, False}, {FieldOf(Of Boolean)(f, "m_bAutoFeedLaserSet"), FieldOf(Of Boolean)(f, "m_bAutoFeedLaserOn")})
+                Assert.Equal(0, cam.Laser)
 
                 CallOf(f, "MyAutoscanRibbon1_ButtonClicked", MyAutoscanRibbon.ButtonIdentifier.ButtonScan)
                 Assert.True(WaitFor(Function() Pages(f) = 1, 15000), "no page scanned")
@@ -128,6 +129,23 @@ Public Class StartTests
         Finally
             File.Delete(Path.Combine(handshake, "settings.json"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConfigFileSwitch_ProfileSettingsReachCameraAndRibbon()
+        Dim file As String = Path.Combine(NewTempFolder(), "profile.xml")
+        Dim target As String = NewTempFolder()
+        Call New ConfigFile With {.DPI = 150, .Color = 2, .Laser = 0, .Light = 0, .Filename = "Profile", .Path = target}.Save(file)
+        Using s As New OwnStart({file}, openDevices:=True)
+            Dim f As Form1 = s.Show()
+            Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
+            Pump(1500)
+            Dim cam As SimulatedCamera = f.CamControl1.Device
+            Assert.True(FieldOf(Of Boolean)(f, "m_bUseConfigFile"))
+            Assert.Equal({150, 2, 0, 0}, {cam.SaveDPI, cam.SaveColorMode, cam.Laser, cam.LED})
+            Assert.Equal("Profile", f.MyAutoscanRibbon1.TBox_Sceye_Autoname.Text)
+            Assert.Equal(target, FieldOf(Of String)(f, "m_strLastTargetFolder"))
+        End Using
     End Sub
 
     <Fact>
