@@ -121,13 +121,14 @@ Public Class frmEnterLicenseManually
         End If
 
         If hideForm Then
-            ' Hide rather than Close keeps the instance alive for the caller. The dialog is hidden
-            ' only after a successful registration, so failed input can be corrected and retried.
-            Me.Hide()
+            ' Ending the modal dialog rather than closing it keeps the instance alive for the caller
+            ' (under Mono, Hide leaves the main window disabled). It ends only after a successful
+            ' registration, so failed input can be corrected and retried.
+            DialogResult = DialogResult.OK
         End If
     End Sub
     Private Sub Btn_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Cancel.Click
-        Me.Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 
     '================================================================================================================================================================
@@ -188,7 +189,7 @@ Public Class frmEnterLicenseManually
     ''' </summary>
     Private Sub frmEnterLicenseManually_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.Escape Then
-            Me.Hide()
+            DialogResult = DialogResult.Cancel
         End If
     End Sub
 

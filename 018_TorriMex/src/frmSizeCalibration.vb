@@ -46,12 +46,13 @@ Public Class frmSizeCalibration
 
         m_bOK = False
 
-        ' The timer is stopped and released before hiding, so no tick runs against a hidden form.
+        ' The timer is stopped and released before the dialog ends, so no tick runs against a hidden
+        ' form. (Under Mono, Hide leaves the main window disabled.)
         m_QueryCoordsTimer.Enabled = False
         m_QueryCoordsTimer.Dispose()
         m_QueryCoordsTimer = Nothing
 
-        Me.Hide()
+        DialogResult = DialogResult.Cancel
 
     End Sub
 
@@ -95,7 +96,7 @@ Public Class frmSizeCalibration
             m_QueryCoordsTimer.Dispose()
             m_QueryCoordsTimer = Nothing
 
-            Me.Hide()
+            DialogResult = DialogResult.OK
 
         End If
 

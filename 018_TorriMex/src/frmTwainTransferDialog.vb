@@ -15,16 +15,17 @@ Public Class frmTwainTransferDialog
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         m_iButtonSelected = 0
-        Me.Hide()
+        ' ends the modal dialog (under Mono, Hide leaves the main window disabled)
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         m_iButtonSelected = 1
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         m_iButtonSelected = 2
-        Me.Hide()
+        DialogResult = DialogResult.Cancel
     End Sub
 End Class

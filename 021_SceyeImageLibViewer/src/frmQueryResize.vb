@@ -21,26 +21,26 @@ Public Class frmQueryResize
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         m_iResizePercent = 10
         m_bOK = True
-        ' Hides rather than closes, so the form is not disposed and the caller can still read
-        ' m_bOK and m_iResizePercent.
-        Me.Hide()
+        ' Ends the modal dialog rather than closing it, so the form is not disposed and the caller
+        ' can still read m_bOK and m_iResizePercent (under Mono, Hide leaves the owner disabled).
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         m_iResizePercent = 30
         m_bOK = True
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         m_iResizePercent = 70
         m_bOK = True
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         m_iResizePercent = 100
         m_bOK = True
-        Me.Hide()
+        DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -148,13 +148,16 @@ Public Class StartTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TwainTransferAutista_SessionTimeLimitWarnsAndSendsNothing()
+    ''' <summary>
+    ''' A /TRANSFER start in an AUTISTA installation (its marker beside the program), the handshake
+    ''' naming <paramref name="transfer"/>; the options' AutiSta tab is set by <paramref name="options"/>,
+    ''' one page is scanned, then <paramref name="job"/> runs.
+    ''' </summary>
+    Private Sub AutistaTransferStart(transfer As String, options As Action(Of frmOptions), job As Action(Of Form1))
         Dim marker As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AUTISTA_INSTALLATION")
-        Dim transfer As String = NewTempFolder()
         Dim handshake As String = Path.Combine(Environment.GetEnvironmentVariable("PROGRAMDATA"), "Telratro", "LandatorService", "Twain")
         Directory.CreateDirectory(handshake)
-        File.WriteAllText(Path.Combine(handshake, "settings.json"), "{""TransferReady"":0,""TransferFolder"":""" & transfer & """}")
+        File.WriteAllText(Path.Combine(handshake, "settings.json"), "{""KeepAlive"":0,""AbortGUI"":0,""UserAbort"":0,""TransferReady"":0,""TransferFolder"":""" & transfer & """}")
         Pump(2000) ' the shared window has settled before the installation marker appears
         File.WriteAllText(marker, "")
         Dim hints As New Timer With {.Interval = 100} ' the installation's one-time calibration hint
@@ -169,14 +172,27 @@ Public Class StartTests
                 Dim f As Form1 = s.Show()
                 Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
                 Pump(1000)
-                ' the options' AutiSta tab: the session-time limit on
                 CallOf(f.MyAutoscanRibbon1, "RButton_Extras_Settings_ButtonClicked", False)
                 Dim dlg As frmOptions = OptionsTests.WithEventsOf(Of frmOptions)(f, "m_frmOptionsDialog")
                 Assert.True(dlg.TabControl1.TabPages.Contains(dlg.TP_AutiStaSettings))
-                dlg.CBox_AutistaTwainSessionTimeEnabled.Checked = True
+                options(dlg)
                 dlg.Btn_OK.PerformClick()
                 CallOf(f, "MyAutoscanRibbon1_ButtonClicked", MyAutoscanRibbon.ButtonIdentifier.ButtonScan)
                 Assert.True(WaitFor(Function() Pages(f) = 1, 15000), "no page scanned")
+                job(f)
+            End Using
+        Finally
+            File.Delete(marker)
+            hints.Dispose()
+            File.Delete(Path.Combine(handshake, "settings.json"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TwainTransferAutista_SessionTimeLimitWarnsAndSendsNothing()
+        Dim transfer As String = NewTempFolder()
+        AutistaTransferStart(transfer, Sub(dlg) dlg.CBox_AutistaTwainSessionTimeEnabled.Checked = True,
+            Sub(f)
                 ' the session has run past its limit (15 minutes): a warning, and nothing is sent
                 f.GetType().GetField("m_dtStartTimestamp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, Date.Now.AddHours(-1))
                 Dim warning As String = Nothing
@@ -191,12 +207,56 @@ Public Class StartTests
                 Assert.Empty(Directory.GetFiles(transfer))
                 Assert.Equal(1, Pages(f))
                 Assert.True(f.Visible)
-            End Using
-        Finally
-            File.Delete(marker)
-            hints.Dispose()
-            File.Delete(Path.Combine(handshake, "settings.json"))
-        End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TwainTransferAutista_AllOverCapacityWarns_SelectedIsSent()
+        Dim transfer As String = NewTempFolder()
+        ' a page of about 110 MB (6200 x 6000 colour), over the lowest capacity setting (about 105 MB)
+        Dim big As String = Path.Combine(NewTempFolder(), "poster.png")
+        Using bmp As New Bitmap(6200, 6000, Imaging.PixelFormat.Format24bppRgb)
+            bmp.Save(big, Imaging.ImageFormat.Png)
+        End Using
+        AutistaTransferStart(transfer,
+            Sub(dlg)
+                dlg.CBox_AutistaTwainCapacityEnabled.Checked = True
+                dlg.CBox_AutistaTwainCapacityShowWarnMessage.Checked = True
+                dlg.TBar_AutistaTwainCapacity.Value = dlg.TBar_AutistaTwainCapacity.Minimum
+                CallOf(dlg, "TBar_AutistaTwainCapacity_Scroll", dlg.TBar_AutistaTwainCapacity, EventArgs.Empty)
+            End Sub,
+            Sub(f)
+                Dim md As MultiDok = FieldOf(Of MultiDok)(f, "m_MultiDok")
+                Dim items As Func(Of List(Of MultiDokItem)) = Function() FieldOf(Of List(Of MultiDokItem))(md, "m_lstDocuments")
+                Dim scanned As String = items().Single(Function(i) i.ListView1.Items.Count > 0).DocumentIdentifier
+                CallOf(md, "HandleMultiDokItem_DragDropImport", New List(Of String) From {big})
+                Assert.True(WaitFor(Function() Pages(f) = 2, 60000), "the large page was not imported")
+                Dim selectOnlyScanned As Action = Sub()
+                                                      md.ResetAllCheckboxes()
+                                                      items().Single(Function(i) i.DocumentIdentifier = scanned).CheckboxChecked = True
+                                                  End Sub
+                ' "all" of the two documents is over the capacity: the warning; "yes" (correct the selection) sends nothing
+                selectOnlyScanned()
+                Dim warning As String = Nothing
+                OptionsTests.OnDialog(Of frmTwainTransferDialog)(Sub(d) d.Button1.PerformClick())
+                OptionsTests.OnDialog(Of frmSimpleMessage2)(Sub(w)
+                                                                 warning = w.Label1.Text
+                                                                 w.Button1.PerformClick()
+                                                             End Sub)
+                CallOf(f, "Button_Twain_Transfer_ButtonClicked", False)
+                Assert.True(WaitFor(Function() warning IsNot Nothing))
+                Pump(500)
+                Assert.Contains("für die Puffer-Auslastung überschritten", warning)
+                Assert.Empty(Directory.GetFiles(transfer))
+                Assert.True(f.Visible AndAlso f.Enabled)
+
+                ' "selected": the scanned document alone, under the capacity, is sent and the program closes
+                selectOnlyScanned()
+                OptionsTests.OnDialog(Of frmTwainTransferDialog)(Sub(d) d.Button2.PerformClick())
+                CallOf(f, "Button_Twain_Transfer_ButtonClicked", False)
+                Assert.True(WaitFor(Function() f.IsDisposed OrElse Not f.Visible, 30000), "the program did not close after the transfer")
+                Assert.Equal({"page0000.tif"}, Directory.GetFiles(transfer).Select(Function(p) Path.GetFileName(p)))
+            End Sub)
     End Sub
 
     <Fact>
