@@ -30,12 +30,13 @@ Public Class StartTests
     Private Class OwnStart
         Implements IDisposable
         Public Form As Form1
-        Public ReadOnly AppData As String = NewTempFolder()
+        Public ReadOnly AppData As String
         Private ReadOnly m_env As New Dictionary(Of String, String)
         Private ReadOnly m_reg As New Dictionary(Of String, Object)
         Private ReadOnly m_accept As Boolean = SimulatedCamera.AcceptLicenceForTests
 
-        Public Sub New(args() As String, openDevices As Boolean)
+        Public Sub New(args() As String, openDevices As Boolean, Optional reuseAppData As String = Nothing)
+            AppData = If(reuseAppData, NewTempFolder())
             For Each v As String In {"APPDATA", "TEMP", "TMP", "XDG_CONFIG_HOME"} ' (the archive lives in XDG_CONFIG_HOME)
                 m_env(v) = Environment.GetEnvironmentVariable(v)
                 Environment.SetEnvironmentVariable(v, Path.Combine(AppData, v))
@@ -129,6 +130,26 @@ Public Class StartTests
         Finally
             File.Delete(Path.Combine(handshake, "settings.json"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Options_ChangedInDialog_SurviveRestart()
+        Dim appData As String
+        Using s As New OwnStart({}, openDevices:=True)
+            Dim f As Form1 = s.Show()
+            Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
+            CallOf(f.MyAutoscanRibbon1, "RButton_Extras_Settings_ButtonClicked", False)
+            Dim dlg As frmOptions = OptionsTests.WithEventsOf(Of frmOptions)(f, "m_frmOptionsDialog")
+            dlg.CBox_GeneralSettings_OCRLanguage.SelectedIndex = 2 ' FR
+            dlg.RButton_GeneralSettings_MailClient_Outlook.Checked = True
+            dlg.Btn_OK.PerformClick()
+            appData = s.AppData
+        End Using
+        Using s As New OwnStart({}, openDevices:=True, reuseAppData:=appData)
+            Dim f As Form1 = s.Show()
+            Dim o As clsOptions = FieldOf(Of clsOptions)(f, "m_Options")
+            Assert.Equal({"fr", "Outlook"}, {o.OCRLanguage, FieldOf(Of ToolboxHelper)(f, "m_toolboxHelper").GetSetting("MailClient", "")})
+        End Using
     End Sub
 
     <Fact>
