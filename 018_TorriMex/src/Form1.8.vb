@@ -21,6 +21,8 @@ Partial Public Class Form1
         m_bAutoFeedResolutionSet = False
         m_bUseConfigFile = False
         m_configFile = Nothing
+        m_bSpecialVersion_PriviLor_BAG = False
+        m_eSaveToFolderFormat = MultiDok.ExportFormat.PDF
         ' Anything this call assigns to the fields set above replaces those defaults.
         ProcessCommandLineArgs()
         ' A token still present at start leads to the repair prompt unless the current version is
@@ -91,8 +93,6 @@ Partial Public Class Form1
 
         m_lstFoldersToDeleteOnExit = New List(Of String)
 
-        m_bSpecialVersion_PriviLor_BAG = False
-
         m_tmrTimeScan = Nothing
         m_iTimeScanCountdown = 10
 
@@ -138,8 +138,6 @@ Partial Public Class Form1
 
         'Hier kommt code hin, der früher im OnShown handler stand
         InitForm()
-
-        m_eSaveToFolderFormat = MultiDok.ExportFormat.PDF
 
         m_tmrAfterSizeChanged = New System.Windows.Forms.Timer
         m_tmrAfterSizeChanged.Interval = 50
