@@ -2633,8 +2633,8 @@ Public Class ToolboxHelper
 
     ''' <summary>
     ''' Restores each listed trash document, then writes it again with its metadata and its name as
-    ''' stored (already Base64-encoded when UseBase64 is on). strLastRestoredDocumentIdentifier ends as the id of the last successful restore,
-    ''' and stays unchanged if none succeed.
+    ''' stored (already Base64-encoded when UseBase64 is on). strLastRestoredDocumentIdentifier ends
+    ''' as the id of the last successful restore, and stays unchanged if none succeed.
     ''' </summary>
     Public Function RestoreDocumentsFromTrashbox(ByVal aListOfDocuments As List(Of String),
                                                  ByRef strLastRestoredDocumentIdentifier As String) As Integer

@@ -161,16 +161,9 @@ Public Class StartTests
             CallOf(f, "MyAutoscanRibbon1_ButtonClicked", MyAutoscanRibbon.ButtonIdentifier.ButtonScan)
             Assert.True(WaitFor(Function() Pages(f) = 1, 15000), "no page scanned")
             ' the save dialog opens on the PDF type; only the name is typed
-            Dim chosen As String = Nothing
-            AnswerNextWindow("", Sub(d)
-                                     Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
-                                     Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) x.ToString().Contains("(*.")))
-                                     chosen = types.Text
-                                     combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path.Combine(target, "letter")
-                                     AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
-                                 End Sub)
+            Dim shown As List(Of String) = WorkspaceTests.AnswerFileDialog(Path.Combine(target, "letter"))
             CallOf(f, "UserAction_SaveAs")
-            Assert.StartsWith("Pdf-File", chosen)
+            Assert.StartsWith("Pdf-File", shown.Single())
             Assert.True(WaitFor(Function() File.Exists(Path.Combine(target, "letter.pdf"))), String.Join(",", Directory.GetFiles(target)))
         End Using
     End Sub

@@ -469,17 +469,23 @@ Public Class WorkspaceTests
         End Try
     End Sub
 
-    ''' <summary>Answers the next file dialog: the file name typed in, the file type chosen (1-based), then Open/Save.</summary>
-    Private Sub AnswerFileDialog(fileName As String, Optional filterIndex As Integer = 0)
+    ''' <summary>
+    ''' Answers the next file dialog: the file name typed in, the file type chosen (1-based), then
+    ''' Open/Save. Returns a list that receives the file type the dialog shows when it is answered.
+    ''' </summary>
+    Friend Shared Function AnswerFileDialog(fileName As String, Optional filterIndex As Integer = 0) As List(Of String)
+        Dim shown As New List(Of String)
         AnswerNextWindow("", Sub(d)
                                  Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
                                  Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) CStr(x.ToString()).Contains("(*.")))
                                  If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
+                                 shown.Add(types.Text)
                                  Dim name As ComboBox = combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                  name.Text = fileName
                                  AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
                              End Sub)
-    End Sub
+        Return shown
+    End Function
 
     <Fact>
     Public Sub ImportFiles_AndSaveAsTifPdfJpgPng_PdfPlusRefused()
