@@ -19,8 +19,8 @@ export MONO_REGISTRY_PATH=$base/registry HOME=$USERPROFILE
 # Mono's special folders ApplicationData and LocalApplicationData are these
 export XDG_CONFIG_HOME=$APPDATA XDG_DATA_HOME=$LOCALAPPDATA
 # Web requests go to the XML-RPC server stand-in on this machine (./run.sh XmlRpcServer), never to
-# the fixed hosts and addresses that the code names; the NuGet registry stays reachable for builds.
-export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015} no_proxy=api.nuget.org
+# the fixed hosts and addresses that the code names. Restores follow it too: build before sourcing this.
+export http_proxy=${SUITE_HTTP_PROXY:-http://127.0.0.1:8015}
 if [ "${BASH_SOURCE[0]}" != "$0" ]; then return 0; fi
 [ $# -ge 1 ] || { echo "usage: $0 <Program> [arguments]" >&2; exit 2; }
 prog=$1; shift
