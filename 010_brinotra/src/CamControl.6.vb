@@ -245,9 +245,10 @@ Partial Public Class CamControl
         Dim bIsMouseClickInButtonArea As Boolean = False
 
         ' Only a left click on the left 70% counts, leaving the rest for the dropdown arrow. For
-        ' example, a 100-pixel-wide button accepts X from 0 to 69.
+        ' example, a 100-pixel-wide button accepts X from 0 to 69 from its left edge. ButtonBounds
+        ' is in the coordinates that MouseDown gives: the item's own (.NET) or the ToolStrip's (Mono).
         If e.Button = Windows.Forms.MouseButtons.Left AndAlso
-            e.X < aButton.Width * 0.7 Then
+            e.X - aButton.ButtonBounds.X < aButton.Width * 0.7 Then
             bIsMouseClickInButtonArea = True
         End If
 

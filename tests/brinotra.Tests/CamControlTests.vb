@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Linq
+Imports System.Reflection
 Imports AxSC_MVCAM1Lib
 Imports Microsoft.Win32
 Imports SC_MVCAM1Lib
@@ -149,6 +150,19 @@ Public Class CamControlTests
             Assert.True(right.GetPixel(15, 20).R < 50, "the right page is the black half")
         End Using
         Assert.Equal({"one.jpg", "book_left.jpg", "page 0", "book_right.jpg", "page 1"}, ready)
+    End Sub
+
+    <Fact>
+    Public Sub AClickOnTheLeftPartOfASplitButtonStepsItsChoice()
+        Dim c As CamControl = Open()
+        Dim b As ToolStripSplitButton = c.MainMenuButton_Resolution
+        ' a click as the ToolStrip hands it to its item, in the ToolStrip's coordinates under Mono
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, b.Bounds.X + 5, b.Bounds.Y + 5, 0)
+        For Each m As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(ToolStrip).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c.ToolStrip1, {e})
+        Next
+        ' the A3 camera steps from 300 to 100 dpi
+        Assert.True(WaitFor(Function() Camera(c).SaveDPI = 100), $"dpi {Camera(c).SaveDPI}")
     End Sub
 
 End Class
