@@ -22,9 +22,11 @@ Public Class BaseTabControl
         MyBase.OnDrawItem(e)
     End Sub
 
-    ' a page enabled or disabled gets its header redrawn
+    ' a page enabled or disabled gets its header redrawn; pages start disabled but the first, the step
+    ' selected at start (Form1.SwitchBaseTabPage changes nothing while its step is selected already)
     Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
         MyBase.OnControlAdded(e)
+        e.Control.Enabled = (Controls.Count = 1)
         AddHandler e.Control.EnabledChanged, AddressOf PageEnabledChanged
     End Sub
 

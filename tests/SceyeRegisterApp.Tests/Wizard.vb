@@ -105,6 +105,10 @@ Public Class WizardSteps
         Dim f As Form1 = Start()
         Assert.Equal("Aktivierung einer Demo-Kamera", f.Text)
         Assert.True(StepShown(f, f.TabPage1))
+        ' from the start only step 1 is enabled: "4. Fertig" can't be selected
+        Assert.Equal({True, False, False, False}, f.BaseTabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Enabled))
+        f.BaseTabControl1.SelectedTab = f.TabPage4
+        Assert.Same(f.TabPage1, f.BaseTabControl1.SelectedTab)
         Pump(1200)
         Assert.Same(f.TabPage1, f.BaseTabControl1.SelectedTab)
         Assert.NotNull(f.PictureBox1.Image)
