@@ -137,7 +137,7 @@ Public Class MultiDokItem
             '--- avoid endless events ...
             If lv1.Items.Count = 0 Then Exit Sub
 
-            Dim lvItem As ListViewItem = ListView1.HitTest(e.Location).Item
+            Dim lvItem As ListViewItem = If(e.X < 0 OrElse e.Y < 0, Nothing, ListView1.HitTest(e.Location).Item)
             If lvItem Is Nothing = False Then
                 If Not lvItem.Tag Is Nothing Then
                     Dim PageInfo As PageInformation = DirectCast(lvItem.Tag, PageInformation)

@@ -136,6 +136,10 @@ Public Class WorkspaceTests
         Assert.Equal(2, Item(merged).ListView1.Items.Count)
 
         SelectPage(merged, 1)
+        ' the pointer rests over the top of the document list while the split rebuilds it
+        MD.ScrollToItem(Items()(0).DocumentIdentifier, False)
+        Cursor.Position = Items()(0).ListView1.PointToScreen(New Point(5, 5))
+        Dim failures As Integer = TorriMexApp.Errors.Count
         Ribbon(Btn.ButtonDocumentSplit)
         Assert.Equal(1, TB.GetPageCount_Archive(merged))
         Assert.Equal(DocIds().IndexOf(merged) + 1, DocIds().IndexOf(DocIds().First(Function(d) d <> merged AndAlso Not DocIds().Take(DocIds().IndexOf(merged)).Contains(d) AndAlso TB.GetPageCount_Archive(d) = 1)))
@@ -150,6 +154,7 @@ Public Class WorkspaceTests
         Pump(700)
         Assert.Equal("Contract 2026", TB.GetDocumentName(merged))
         Assert.False(tb1.Visible)
+        Assert.Equal(failures, TorriMexApp.Errors.Count)
     End Sub
 
     <Fact>
