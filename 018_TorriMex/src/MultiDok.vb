@@ -1669,7 +1669,7 @@ Public Class MultiDok
             Using aTargetBitmap As Bitmap = New Bitmap(iTargetWidth_new, iTargetHeight_new, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
                 Using aGr As Graphics = Graphics.FromImage(aTargetBitmap)
                     aGr.DrawImage(aSourceBitmap, New Rectangle(0, 0, aTargetBitmap.Width, aTargetBitmap.Height), New Rectangle(0, 0, aSourceBitmap.Width, aSourceBitmap.Height), GraphicsUnit.Pixel)
-                    System.Windows.Forms.Clipboard.SetImage(aTargetBitmap)
+                    System.Windows.Forms.Clipboard.SetImage(aTargetBitmap.Clone())
                 End Using
             End Using
         End Using

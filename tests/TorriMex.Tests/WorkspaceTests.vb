@@ -280,6 +280,8 @@ Public Class WorkspaceTests
         Pump(300)
         Assert.Equal("set size of image being copied to clipboard", seen.FirstOrDefault())
         Assert.Equal(failures, TorriMexApp.Errors.Count)
+        ' the clipboard is read (Mono converts the image only now; it reads no image back in the same process)
+        Assert.True(Clipboard.ContainsImage())
         ' 021's frmQueryResize ends by Hide(), which under Mono leaves the main window disabled (reported to 021)
         F.Enabled = True
     End Sub
