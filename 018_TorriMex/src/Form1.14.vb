@@ -193,6 +193,7 @@ Partial Public Class Form1
             ' The list index goes straight to the manager, so the list order and the manager's
             ' order must match.
             m_FavManager.DeleteItem(LV_Favourites.SelectedIndices(0))
+            m_FavManager.SaveFav(GetFavPath, True)
         End If
     End Sub
 

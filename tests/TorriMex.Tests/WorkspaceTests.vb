@@ -355,6 +355,9 @@ Public Class WorkspaceTests
         F.Button_DeleteFav.PerformClick()
         Pump(300)
         Assert.Equal(i, F.LV_Favourites.Items.Count)
+        ' the favourites as the next start reads them
+        CallOf(FieldOf(Of clsFavManager)(F, "m_FavManager"), "LoadFav", CallOf(F, "GetFavPath"))
+        Assert.Equal(i, F.LV_Favourites.Items.Count)
     End Sub
 
     <Fact>
