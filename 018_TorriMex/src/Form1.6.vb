@@ -586,10 +586,8 @@ Partial Public Class Form1
 							sdlg.FilterIndex = 1
 						Case ".pdf"
 							sdlg.FilterIndex = 2
-						Case ".png"
-							sdlg.FilterIndex = 5
-						Case ".jpg"
-							sdlg.FilterIndex = 4
+						Case ".png", ".jpg"
+							sdlg.FilterIndex = Array.IndexOf(sdlg.Filter.Split("|"c), "*" & strExt) \ 2 + 1
 					End Select
 
 				End If

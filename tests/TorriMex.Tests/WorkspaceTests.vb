@@ -481,15 +481,15 @@ Public Class WorkspaceTests
 
     ''' <summary>
     ''' Answers the next file dialog: the file name typed in, the file type chosen (1-based), then
-    ''' Open/Save. Returns a list that receives the file type the dialog shows when it is answered.
+    ''' Open/Save. Returns a list that receives the file type the dialog shows when it opens.
     ''' </summary>
     Friend Shared Function AnswerFileDialog(fileName As String, Optional filterIndex As Integer = 0) As List(Of String)
         Dim shown As New List(Of String)
         AnswerNextWindow("", Sub(d)
                                  Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
                                  Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) CStr(x.ToString()).Contains("(*.")))
-                                 If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
                                  shown.Add(types.Text)
+                                 If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
                                  Dim name As ComboBox = combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                                  name.Text = fileName
                                  AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
@@ -507,6 +507,9 @@ Public Class WorkspaceTests
         CallOf(F, "UserAction_OpenFileDialog", CType(Nothing, FavData))
         Dim doc As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
         Assert.Equal("letter", TB.GetDocumentName(doc))
+        ' the engine's import record on the first page (page detail 1), which the engine stand-in does not write
+        Dim record As Action(Of String, String) = Sub(d, file) FieldOf(Of SceyeSphereToolboxNET.SceyeSphereToolboxNET)(TB, "m_toolbox").SetPageDetails(TB.GetPageIds_Archive(d)(0).strPageIdentifier, 1, "IMPORT " & file)
+        record(doc, src)
 
         ' save as: each format chosen in the dialog (PDF+ is not offered without its licence); after-export action "keep"
         FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 2
@@ -514,12 +517,23 @@ Public Class WorkspaceTests
         Dim formats As String() = {".tif", ".pdf", ".jpg", ".png"}
         For i As Integer = 1 To 4
             SelectDocs(doc)
-            AnswerFileDialog(Path.Combine(target, "out" & i), i)
+            Dim shown As List(Of String) = AnswerFileDialog(Path.Combine(target, "out" & i), i)
             CallOf(F, "UserAction_SaveAs")
+            Assert.Equal("Png-File(*.png)", shown.Single()) ' the type of the imported file
             Dim n As Integer = i
             Assert.True(WaitFor(Function() Directory.GetFiles(target).Length = n), "no file for " & formats(i - 1) & ": " & String.Join(",", Directory.GetFiles(target)) & TB.GetSetting("LastFilterIndex", "") & String.Join(vbLf, TorriMexApp.Errors))
             Assert.True(File.Exists(Path.Combine(target, "out" & i & formats(i - 1))), String.Join(",", Directory.GetFiles(target)))
         Next
+        ' the saved JPEG imported: its save dialog offers Jpg
+        before = DocIds()
+        AnswerFileDialog(Path.Combine(target, "out3.jpg"))
+        CallOf(F, "UserAction_OpenFileDialog", CType(Nothing, FavData))
+        Dim photo As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
+        record(photo, Path.Combine(target, "out3.jpg"))
+        SelectDocs(photo)
+        Dim jpg As List(Of String) = AnswerFileDialog(Path.Combine(NewTempFolder(), "out"))
+        CallOf(F, "UserAction_SaveAs")
+        Assert.Equal("Jpg-File(*.jpg)", jpg.Single())
         Pump(1000)
         Assert.Contains(doc, DocIds())
         FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1
