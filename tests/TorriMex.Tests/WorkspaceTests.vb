@@ -304,6 +304,7 @@ Public Class WorkspaceTests
     Public Sub Mail_PdfThroughMapi_ZippedThroughOutlook()
         Dim eml As String = Mail("MAPI", "0")
         Assert.Matches("Content-Disposition: attachment; filename="".+\.pdf""", eml)
+        Assert.Contains("Subject: Scanned documents", eml)
         eml = Mail("Outlook", "2")
         Assert.Matches("Content-Disposition: attachment; filename=""[^""]*_docs\.zip""", eml)
         TB.SetSetting("MailClient", "MAPI")
@@ -329,6 +330,7 @@ Public Class WorkspaceTests
         Dim i As Integer = F.LV_Favourites.Items.Count - 1
         Assert.Equal("Invoices", F.LV_Favourites.Items(i).Text)
         Assert.Contains("Close", help) ' frmFilenameGenerationHelp was shown beside the dialog
+        Assert.Contains(help, Function(t) t.Contains("$(counter)")) ' with its texts from English.lng
         Assert.Contains("Invoices", File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "TorriMex", "Favourites.xml")))
 
         ' Ctrl+<n>: the checked document goes to the favourite, named by its scheme, then into the trash box
