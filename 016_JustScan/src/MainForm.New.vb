@@ -20,12 +20,16 @@ Partial Class MainForm
 
         InitializeComponent()
 
-        ' TLP_MAIN's 3 x 2 table (its count comes from the .resx; the styles can't, under Mono):
-        ' column 0 the page buffer (0 or 102 px, PerformSettings), 1 camera and targets, 2 settings;
+        ' TLP_MAIN's 3 x 2 table (its count comes from the .resx; the styles can't, under Mono), as
+        ' PerformSettings indexes it: column 0 the page buffer (0 or 102 px), 1 the settings (200 px,
+        ' 0 with no editable option), 2 camera and targets;
         ' row 0 the camera, row 1 the target tiles (80 px per tile, AddScanTargets).
         TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 0))
-        TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
         TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 200))
+        TLP_MAIN.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+        TLP_MAIN.SetColumn(MainControl1, 1)
+        TLP_MAIN.SetColumn(Panel1, 2)
+        TLP_MAIN.SetColumn(SaveTargetControlList1, 2)
         TLP_MAIN.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
         TLP_MAIN.RowStyles.Add(New RowStyle(SizeType.Absolute, 80))
         ' "Load configuration" is offered on the window's context menu.

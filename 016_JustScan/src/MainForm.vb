@@ -373,7 +373,17 @@ Public Class MainForm
             ' Saved through a stream: the file is opened as every other file here (GDI+ itself
             ' would take a "\" path literally under Mono).
             Using fs As New FileStream(_path, FileMode.Create)
-                _bmp.Save(fs, myEncoderInfo, myEncoderParameters)
+                Try
+                    _bmp.Save(fs, myEncoderInfo, myEncoderParameters)
+                Catch ex As Exception When _bmp.PixelFormat = PixelFormat.Format8bppIndexed
+                    ' An encoder that refuses the indexed (grey) frame gets it as a 24-bpp image.
+                    fs.SetLength(0)
+                    Using rgb As New Bitmap(_bmp.Width, _bmp.Height, PixelFormat.Format24bppRgb), g As Graphics = Graphics.FromImage(rgb)
+                        g.DrawImage(_bmp, 0, 0, _bmp.Width, _bmp.Height)
+                        rgb.SetResolution(_bmp.HorizontalResolution, _bmp.VerticalResolution)
+                        rgb.Save(fs, myEncoderInfo, myEncoderParameters)
+                    End Using
+                End Try
             End Using
         Catch ex As Exception
             Throw New Exception("An exception has occurred.")
@@ -2319,7 +2329,7 @@ Public Class MainForm
     Private Function GetA3State() As Boolean
         If Not Me.CamControl Is Nothing Then
             If Not CamControl.GetSerialNum = -1 Then
-                Dim serial As String = CamControl.GetSerialNum
+                Dim serial As String = CamControl.GetSerialNum.ToString.PadLeft(8, "0"c)
                 ' The A3 check looks only at the two characters after the first two of the serial.
                 If serial.Substring(2, 2) = "70" Then
                     Return True
@@ -2334,10 +2344,10 @@ Public Class MainForm
     Private Sub SetOrientation(ByRef index As Integer, Optional ByVal update_cam As Boolean = True)
         Dim orRet As Integer = -1
 
-        Dim serial As String = CamControl.GetSerialNum
+        Dim serial As String = If(CamControl.GetSerialNum > 0, CamControl.GetSerialNum.ToString.PadLeft(8, "0"c), "")
 
-        ' A serial shorter than 8 characters gives the fixed default size. The camera is not
-        ' updated and orientation_index is not stored.
+        ' Without a serial number (padded to 8 digits) the size is the fixed default. The camera
+        ' is not updated and orientation_index is not stored.
         If serial.Trim.Length < 8 Then
 
             Me.Size = New Size(918, 681)

@@ -121,7 +121,8 @@ namespace SC_MVCAM1Lib
         }
 
         public int ConnectionStatus => m_status;
-        public bool Live => m_live && !m_paused;
+        /// <summary>The camera streams while live and, once connected, while auto detection watches for new objects.</summary>
+        public bool Live => (m_live || m_status == 3 && AutoDetection >= 1) && !m_paused;
 
         /// <summary>Connects when the licence is accepted and the camera is plugged; else CamError.</summary>
         public void InitCameraExt(string licenceName, string licenceKey)
@@ -473,7 +474,7 @@ namespace SC_MVCAM1Lib
             Bitmap cur = m_status == 3 ? CurrentImage : null;
             switch (q)
             {
-                case 0: v = new[] { Standby, 0, s_armOpen ? 1 : 0, Orientation, Brightness, Contrast, Laser, LED }; s2 = m_status == 3 ? "connected" : "disconnected"; break;
+                case 0: v = new[] { Standby, 0, s_armOpen ? 0 : 1, Orientation, Brightness, Contrast, Laser, LED }; s2 = m_status == 3 ? "connected" : "disconnected"; break;
                 case 1: v = new[] { Orientation, Contrast, Compression, 0, Orientation, 0, 0, 0 }; break;
                 case 2: v = new[] { Bookmode, BookmodeCutoff, BookLeft, BookTop, BookRight, BookBottom, 0, 0 }; break;
                 case 4: v = new[] { SaveColorMode, Filter, SaveDPI, Compression, WhiteBalance, Orientation, AutoDetection, ColorMode }; break;

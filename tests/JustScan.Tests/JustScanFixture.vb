@@ -58,7 +58,6 @@ Public Class JustScanRun
         Catch ex As IOException                                     ' Mono's registry is shared by all runs of the machine
         End Try
         Environment.SetEnvironmentVariable(SimulatedCamera.ImagesVariable, If(images, MakeImages(1)))
-        SimulatedCamera.SetArm(False)
         SimulatedCamera.AcceptLicenceForTests = unlockCamera
         Form = New MainForm()
     End Sub

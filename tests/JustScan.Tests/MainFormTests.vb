@@ -83,13 +83,14 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub PdfExport_TheBufferIsMergedByScpdfIntoTheTarget()
-        Using r As New JustScanRun(Function(x) x.Config("PDF", "PDF", multipage:=1), images:=JustScanRun.MakeImages(2))
+    Public Sub PdfExport_TheBufferOfGreyPagesIsMergedByScpdfIntoTheTarget()
+        Using r As New JustScanRun(Function(x) x.Config("PDF", "PDF", multipage:=1).Replace("color_mode=""1""", "color_mode=""2"""), images:=JustScanRun.MakeImages(2))
             r.Show()
             r.Form.NameTile.PerformClick()
             Assert.True(WaitFor(Function() BufferCount(r) = 1))
             r.Form.NameTile.PerformClick()
             Assert.True(WaitFor(Function() BufferCount(r) = 2))
+            Assert.Contains(Grey(Directory.GetFiles(r.Form.TextBox1.Text)(0)), {20, 40})   ' a grey TIFF page (was 8 bytes)
             r.Key(Keys.Enter)                                       ' export the buffer to the space target
             Assert.True(WaitFor(Function() Directory.GetFiles(r.Target2, "*.pdf").Length = 1, 20000))
             Dim pdf As String = File.ReadAllText(Directory.GetFiles(r.Target2, "*.pdf")(0), Text.Encoding.ASCII)
@@ -125,8 +126,12 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub AutoScan_NewObjectWithEnoughCornersScansIntoTheAutoscanTarget()
-        Using r As New JustScanRun(Function(x) x.Config("JPG", "JPG", autoscan:=1))
+        Using r As New JustScanRun(Function(x) x.Config("JPG", "JPG", autoscan:=1).Replace("autocrop_mode=""0""", "autocrop_mode=""1"""))
             r.Show()
+            Using view As New Bitmap(r.Form.CamControl.Width, r.Form.CamControl.Height)
+                r.Form.CamControl.DrawToBitmap(view, New Rectangle(Point.Empty, view.Size))
+                Assert.Equal(20, CInt(view.GetPixel(view.Width \ 2, view.Height \ 2).R))   ' the camera's view shows the page
+            End Using
             Dim device As New AxSC_MVCam1EventMulticaster(r.Form.CamControl)
             device.NewObjectDetected(1, 7, 1, 2)                    ' 2 valid corners < autoscan_corner 3
             Pump(500)
@@ -134,6 +139,9 @@ Public Class MainFormTests
             device.NewObjectDetected(1, 8, 1, 4)
             Assert.True(WaitFor(Function() Directory.GetFiles(r.Target2).Length = 1))
             Assert.Empty(Directory.GetFiles(r.Target))
+            Pump(1100)                                              ' names have one-second resolution
+            File.Copy(JustScanRun.MakeImages(1) & "/img00.png", Environment.GetEnvironmentVariable(SimulatedCamera.ImagesVariable) & "/img01.png")
+            Assert.True(WaitFor(Function() Directory.GetFiles(r.Target2).Length = 2))   ' a new page under the camera
         End Using
     End Sub
 
@@ -208,9 +216,9 @@ Public Class MainFormTests
             ' Without a window manager (Xvfb) X keeps the window shown, so the program's own record of
             ' what it asked for is read.
             Dim min = CType(GetType(MainForm).GetField("mMin", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(r.Form), clsMinimze)
-            SimulatedCamera.SetArm(True)                                     ' the arm reports 1: minimise
+            SimulatedCamera.SetArm(False)                                    ' the arm closes (reports 1): minimise
             Assert.True(WaitFor(Function() min.progMinimized = 1, 3000))
-            SimulatedCamera.SetArm(False)
+            SimulatedCamera.SetArm(True)
             Assert.True(WaitFor(Function() min.progNorm = 1 AndAlso min.progMinimized = 0, 3000))
         End Using
     End Sub
@@ -218,13 +226,40 @@ Public Class MainFormTests
     <Fact>
     Public Sub Orientation_SetsTheWindowSizeFromConfigOrTheBuiltInTable()
         Dim sizes As String = "<Orientation index=""0"" window_width=""-1"" window_height=""-1"" /><Orientation index=""1"" window_width=""700"" window_height=""520"" />"
-        Using r As New JustScanRun(Function(x) x.Config(orientations:=sizes))
+        Environment.SetEnvironmentVariable(SimulatedCamera.SerialVariable, "SC_53X_0170_0001")   ' an A3 camera, serial 01700001
+        Try
+            Using r As New JustScanRun(Function(x) x.Config(orientations:=sizes))
+                r.Show()
+                Assert.Equal(700, r.Form.Width)                              ' index 1 from the config
+                Assert.Equal(1, r.Form.CamControl.Device.GetSpecialFeature(300))
+                r.Form.MainControl1.CB_ORIENTATION.SelectedIndex = 0          ' 0°: built-in size (A3)
+                Pump(500)
+                Assert.Equal(910, r.Form.Width)
+                Assert.Equal(0, r.Form.CamControl.Device.GetSpecialFeature(300))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable(SimulatedCamera.SerialVariable, Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NoEditableOption_NoSettingsColumn()
+        Using r As New JustScanRun(Function(x) Text.RegularExpressions.Regex.Replace(x.Config(), "<(\w+)>1</\1>", "<$1>0</$1>"))
             r.Show()
-            Assert.Equal(700, r.Form.Width)                                  ' index 1 from the config
-            r.Form.MainControl1.CB_ORIENTATION.SelectedIndex = 0              ' 0°: built-in size (not A3)
-            Pump(500)
-            Assert.Equal(633, r.Form.Width)
-            Assert.Equal(0, r.Form.CamControl.Device.GetSpecialFeature(300))
+            Assert.Equal(0, r.Form.TLP_MAIN.GetColumnWidths()(r.Form.TLP_MAIN.GetColumn(r.Form.MainControl1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShippedConfig_ItsTargetsMadeAsTheReadmeSaysReceiveScans()
+        Dim scans As String = Path.Combine(Environment.GetEnvironmentVariable("USERPROFILE"), "Desktop", "Scans")
+        Directory.CreateDirectory(Path.Combine(scans, "PDF"))                ' as the README's start command does
+        Using r As New JustScanRun(Function(x) File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "JustScan", "config.xml")))
+            r.Show()
+            r.Key(Keys.Space)                                       ' the Space target "Scans", JPG
+            Assert.True(WaitFor(Function() Directory.GetFiles(scans, "*.jpg").Length = 1))
+            r.Tiles()(1).BT_NAME.PerformClick()                     ' "PDF" into Scans\PDF
+            Assert.True(WaitFor(Function() Directory.GetFiles(Path.Combine(scans, "PDF"), "*.pdf").Length = 1, 20000))
         End Using
     End Sub
 
@@ -236,7 +271,7 @@ Public Class MainFormTests
     End Function
 
     Private Shared Function Grey(file As String) As Integer
-        Using b As New Bitmap(file)
+        Using b As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(file)))     ' GDI+ takes a "\" in a path literally
             Return b.GetPixel(b.Width \ 2, b.Height \ 2).R
         End Using
     End Function
