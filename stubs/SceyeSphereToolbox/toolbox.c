@@ -9,7 +9,8 @@
  *   <root>/Trashbox, <root>/Clipboard      the same layout; <root>/GlobalSettings.xml
  * Entry points: Cdecl, strings UTF-16 (CharSet.Unicode). The unlock code is refused: only a test's
  * call of TestOnly_AllowNextInit (declared by no program) lets the next InitToolbox succeed.
- * Licences are never valid here. */
+ * Licences are never valid here; only a test's call of TestOnly_AllowFeature (declared by no program)
+ * makes License_Query answer that one feature as valid in its process. */
 #define _GNU_SOURCE
 #include "toolbox.h"
 #include <stdio.h>
@@ -17,6 +18,7 @@
 #include <string.h>
 #include <ctype.h>
 #include <time.h>
+#include <math.h>
 #include <errno.h>
 #include <fcntl.h>
 #include <unistd.h>
@@ -47,6 +49,7 @@ typedef struct {
 } tb_t;
 
 static int g_allow_init = 0;
+static char g_test_feature[64]; /* the one feature a test made valid (TestOnly_AllowFeature) */
 static pthread_mutex_t g_mu = PTHREAD_MUTEX_INITIALIZER;
 
 /* ---------- strings ---------- */
@@ -904,11 +907,60 @@ static int type_size(tb_t *t, const char *type, int W, int Hh, int *w, int *h) {
     return TB_OK;
 }
 
+/* the area of a W x H page that its stored edits keep, in the unrotated page's pixels: the cut region
+ * (Detail007 "angle#x#y#width#height" as TorriMex's SetCutRegion stores it; "0#0#0#0#0" or empty = none;
+ * the angle, a fine rotation, is not applied), then border removal (Detail002: pixels trimmed from each edge) */
+static void edit_area(xnode *pg, int W, int H, int *x, int *y, int *w, int *h) {
+    const char *cut = x_get(pg, "Details/Detail007");
+    int a, cx, cy, cw, ch;
+    *x = 0; *y = 0; *w = W; *h = H;
+    if (cut && sscanf(cut, "%d#%d#%d#%d#%d", &a, &cx, &cy, &cw, &ch) == 5 && cw > 0 && ch > 0) {
+        if (cx < 0) { cw += cx; cx = 0; }
+        if (cy < 0) { ch += cy; cy = 0; }
+        if (cx + cw > W) cw = W - cx;
+        if (cy + ch > H) ch = H - cy;
+        if (cw > 0 && ch > 0) { *x = cx; *y = cy; *w = cw; *h = ch; }
+    }
+    int b = geti(pg, "Details/Detail002");
+    if (b > (*w - 1) / 2) b = (*w - 1) / 2;
+    if (b > (*h - 1) / 2) b = (*h - 1) / 2;
+    if (b > 0) { *x += b; *y += b; *w -= 2 * b; *h -= 2 * b; }
+}
+
+/* applies a page's stored edits (not its rotation) to its image: the kept area (edit_area), gamma
+ * (Detail003: steps, each multiplies gamma by 1.1, positive = brighter) and saturation (Detail004: steps
+ * of 10 %, -10 = grey); returns the edited image, im itself when nothing changes */
+static img_t *page_edits(xnode *pg, img_t *im) {
+    int x, y, w, h, gs = geti(pg, "Details/Detail003"), ss = geti(pg, "Details/Detail004");
+    edit_area(pg, im->w, im->h, &x, &y, &w, &h);
+    if (w != im->w || h != im->h) {
+        img_t *c = img_new(w, h, im->ch);
+        c->dpi = im->dpi; c->mode = im->mode;
+        for (int r = 0; r < h; r++) memcpy(c->px + (size_t)r * w * im->ch, im->px + ((size_t)(y + r) * im->w + x) * im->ch, (size_t)w * im->ch);
+        img_free(im); im = c;
+    }
+    size_t n = (size_t)im->w * im->h;
+    if (gs) {
+        unsigned char lut[256];
+        for (int i = 0; i < 256; i++) lut[i] = (unsigned char)(255.0 * pow(i / 255.0, 1.0 / pow(1.1, gs)) + 0.5);
+        for (size_t i = 0; i < n * im->ch; i++) im->px[i] = lut[im->px[i]];
+    }
+    if (ss && im->ch == 3) {
+        double f = ss < -10 ? 0 : 1 + ss / 10.0;
+        for (unsigned char *p = im->px; p < im->px + n * 3; p += 3) {
+            double g = 0.299 * p[0] + 0.587 * p[1] + 0.114 * p[2];
+            for (int c = 0; c < 3; c++) { double v = g + (p[c] - g) * f; p[c] = v < 0 ? 0 : v > 255 ? 255 : (unsigned char)(v + 0.5); }
+        }
+    }
+    return im;
+}
+
 static int image_info(void *h, int st, const wch *wpid, const wch *wtype, int *w, int *hh, int *size, int *dpi, int *rot, int *mode) {
     GET_T(h); GET_DIR(st);
     char pid[256], type[64]; u8cpy(pid, sizeof pid, wpid); u8cpy(type, sizeof type, wtype);
     xnode *pg = page_load(dir, pid); if (!pg) return TB_ENOTFOUND;
-    int rc = type_size(t, type, geti(pg, "Width"), geti(pg, "Height"), w, hh);
+    int ex, ey, ew, eh; edit_area(pg, geti(pg, "Width"), geti(pg, "Height"), &ex, &ey, &ew, &eh);
+    int rc = type_size(t, type, ew, eh, w, hh);
     if (!rc) {
         *size = *w * *hh * 3; *dpi = geti(pg, "Resolution"); *rot = geti(pg, "Rotation");
         if (mode) *mode = geti(pg, "Colormode");
@@ -931,6 +983,7 @@ static int page_image(const char *dir, const char *pid, img_t **out) {
         *out = pp[0]; free(pp);
         (*out)->dpi = geti(pg, "Resolution") > 0 ? geti(pg, "Resolution") : (*out)->dpi;
         (*out)->mode = geti(pg, "Colormode") ? geti(pg, "Colormode") : (*out)->mode;
+        *out = page_edits(pg, *out);
     } else if (rc == TB_ENOTFOUND) rc = TB_EIO;
     x_free(pg);
     return rc;
@@ -992,7 +1045,7 @@ static int jpeg_quality(tb_t *t, const char *key) {
     return 85;
 }
 
-/* loads a document's pages, each turned by its stored rotation (counter-clockwise, as shown) */
+/* loads a document's pages, each with its stored edits and turned by its stored rotation (counter-clockwise, as shown) */
 static int doc_images(const char *dir, const char *id, img_t ***out, int *n) {
     xnode *doc = doc_load(dir, id);
     if (!doc) return TB_ENOTFOUND;
@@ -1068,7 +1121,7 @@ EXPORT int GetExportProgress(void *h, int i, wch *doc, int ndoc, int *progress, 
     return rc;
 }
 
-/* writes each page image unrotated as <folder>/<pageid>.png; returns the page count */
+/* writes each page image with its stored edits, unrotated, as <folder>/<pageid>.png; returns the page count */
 EXPORT int ExtractDocument(void *h, const wch *wdoc, const wch *wfolder) {
     GET_T(h); GET_DIR(ST_ARCHIVE);
     char id[256], folder[4096]; u8cpy(id, sizeof id, wdoc); u8cpy(folder, sizeof folder, wfolder); fixpath(folder);
@@ -1193,10 +1246,16 @@ EXPORT int IntTrashbox_ClearDocument(void *h, const wch *d) { return clear_doc(h
 EXPORT int IntClipboard_ClearClipboard(void *h) { return clear_store(h, ST_CLIP); }
 EXPORT int IntClipboard_ClearDocument(void *h, const wch *d) { return clear_doc(h, ST_CLIP, d); }
 
-/* ---------- licences: never valid in this stand-in ---------- */
+/* ---------- licences: never valid in this stand-in, except the feature a test named ---------- */
+EXPORT int TestOnly_AllowFeature(const wch *feature) { u8cpy(g_test_feature, sizeof g_test_feature, feature); return TB_OK; }
+
+/* query "LICFILE|<serial>|<feature>" */
 EXPORT int License_Query(void *h, const wch *q, wch *status, int ns, wch *source, int nsrc, wch *until, int nu) {
-    GET_T(h); (void)t; (void)q;
-    int rc = put16(status, ns, "INVALID|no licence");
+    GET_T(h); (void)t;
+    char query[512]; u8cpy(query, sizeof query, q);
+    const char *feat = strrchr(query, '|');
+    int test = g_test_feature[0] && feat && !strcmp(feat + 1, g_test_feature);
+    int rc = put16(status, ns, test ? "OK|test" : "INVALID|no licence");
     if (!rc) rc = put16(source, nsrc, "");
     if (!rc) rc = put16(until, nu, "");
     return rc;

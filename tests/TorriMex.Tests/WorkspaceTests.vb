@@ -2,6 +2,7 @@
 ' mail), each run through Form1 and MultiDok as the program joins them (the shared main window of
 ' TorriMexApp, camera and engine opened behind their licence checks).
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports Xunit
 Imports Btn = TorriMex.MyAutoscanRibbon.ButtonIdentifier
 
@@ -269,8 +270,36 @@ Public Class WorkspaceTests
         Pump(300)
         Assert.True(TB.IsCutRegionSet(page))
 
+        ' the viewer shows the page turned and cut (the rectangle rounded to 128 x 96): white above the blue
+        ' area, which its gamma brightens
+        Dim shown As Bitmap = CType(box.Image, Bitmap)
+        Assert.Equal(New Size(128, 96), shown.Size)
+        Assert.True(shown.GetPixel(5, 5).R > 200 AndAlso shown.GetPixel(100, 80).R < 100, shown.GetPixel(5, 5).ToString() & shown.GetPixel(100, 80).ToString())
+        Dim blue As Color = shown.GetPixel(100, 80)
+        CallOf(F, "MyAutoscanRibbon1_TrackbarValueChanged", MyAutoscanRibbon.TrackbarIdentifier.Brightness, 0)
+        Assert.True(CInt(CType(box.Image, Bitmap).GetPixel(100, 80).B) + 10 < blue.B, CType(box.Image, Bitmap).GetPixel(100, 80).ToString() & blue.ToString())
+        CallOf(F, "MyAutoscanRibbon1_TrackbarValueChanged", MyAutoscanRibbon.TrackbarIdentifier.Brightness, 4)
+
         Key(Keys.Escape)
         Assert.False(MD.ViewerActive)
+
+        ' saved as PNG and as PDF, the page looks as in the viewer
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 2
+        Dim target As String = NewTempFolder()
+        For Each format As Integer In {4, 2}
+            SelectDocs(doc)
+            AnswerFileDialog(Path.Combine(target, "edited"), format)
+            CallOf(F, "UserAction_SaveAs")
+        Next
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1
+        Assert.True(WaitFor(Function() Directory.GetFiles(target).Length = 2))
+        Dim pdf As Byte() = File.ReadAllBytes(Path.Combine(target, "edited.pdf"))
+        Dim jpeg As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Text.Encoding.GetEncoding(28591).GetString(pdf), "/Subtype /Image.*?/Length (\d+) >>\nstream\n")
+        For Each saved As Bitmap In {New Bitmap(Path.Combine(target, "edited.png")), New Bitmap(New MemoryStream(pdf, jpeg.Index + jpeg.Length, CInt(jpeg.Groups(1).Value)))}
+            Assert.Equal(New Size(128, 96), saved.Size)
+            Assert.InRange(CInt(saved.GetPixel(100, 80).B) - blue.B, -6, 6)
+            Assert.True(saved.GetPixel(5, 5).R > 200)
+        Next
 
         ' copy the page image at 30 % (frmQueryResize)
         SelectPage(doc, 0)
@@ -405,18 +434,42 @@ Public Class WorkspaceTests
         Assert.True(xml.IndexOf("Second") < xml.IndexOf("First"), xml)
     End Sub
 
+    ''' <summary>The engine stand-in's test-only export (no program declares it): License_Query answers this feature as valid ("" = none).</summary>
+    <DllImport("SceyeSphereToolbox.dll", CallingConvention:=CallingConvention.Cdecl, CharSet:=CharSet.Unicode)>
+    Private Shared Function TestOnly_AllowFeature(feature As String) As Integer
+    End Function
+
+    ''' <summary>The camera unplugged and plugged in again: the program checks its feature licences anew.</summary>
+    Private Sub Reconnect()
+        SC_MVCAM1Lib.SimulatedCamera.Unplug()
+        Pump(500)
+        SC_MVCAM1Lib.SimulatedCamera.Plug()
+        Assert.True(WaitFor(Function() F.CamControl1.GetConnectionStatus() = 3, 10000))
+        Pump(1500)
+    End Sub
+
+    ''' <summary>Ends a test behind the ASCN check: automatic capture switched off in the ribbon, the licence refused again on reconnecting.</summary>
+    Private Sub RefuseAscn()
+        F.MyAutoscanRibbon1.SetToggleState(0, MyAutoscanRibbon.ToggleButton.ButtonAutoScan)
+        CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonAutoScan, False)
+        TestOnly_AllowFeature("")
+        Reconnect()
+        Assert.False(F.Panel4.Visible)
+    End Sub
+
     <Fact>
     Public Sub AutomaticCapture_OffWithoutAscn_BehindCheckNewObjectIsCaptured()
-        Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
-        Assert.NotEqual(AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.Activated, ribbon.ARTButton_Sceye_AutoScan.ButtonState)
-        Assert.False(F.Panel4.Visible)
-        ' behind the check: the simulated camera's test switch accepts the user licence, and the camera reports it
-        F.CamControl1.RegisterUserLicence("test")
-        Pump(200)
-        Assert.True(F.Panel4.Visible)
-        ribbon.SetToggleState(1, MyAutoscanRibbon.ToggleButton.ButtonAutoScan)
-        CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonAutoScan, True)
+        ' automatic capture was left on, but without the ASCN licence the program keeps it off
+        TB.SetSetting("AutomaticCapture", "1")
         Try
+            Reconnect()
+            Assert.False(F.Panel4.Visible)
+            Assert.False(F.MyAutoscanRibbon1.GetToggleState_Button_Autoscan())
+            ' behind the program's check (the engine answers ASCN as valid to this test only) it is on again
+            TestOnly_AllowFeature("ASCN")
+            Reconnect()
+            Assert.True(F.Panel4.Visible)
+            Assert.True(F.MyAutoscanRibbon1.GetToggleState_Button_Autoscan())
             Assert.Equal(2, F.CamControl1.Device.AutoDetection)
             Key(Keys.Enter)
             Dim pages As Integer = DocIds().Sum(Function(d) TB.GetPageCount_Archive(d))
@@ -424,9 +477,7 @@ Public Class WorkspaceTests
             File.SetLastWriteTimeUtc(Path.Combine(CameraImages, "page.png"), Date.UtcNow.AddMinutes(1))
             Assert.True(WaitFor(Function() DocIds().Sum(Function(d) TB.GetPageCount_Archive(d)) = pages + 1, 15000))
         Finally
-            ribbon.SetToggleState(0, MyAutoscanRibbon.ToggleButton.ButtonAutoScan)
-            CallOf(F, "MyAutoscanRibbon1_ButtonToggleStateChanged", Btn.ButtonAutoScan, False)
-            Pump(300)
+            RefuseAscn()
         End Try
     End Sub
 
@@ -598,26 +649,23 @@ Public Class WorkspaceTests
                              End Sub)
         F.Button_AddFav.PerformClick()
         Pump(300)
-        ' the selected favourite becomes the destination of the automatic save (its ribbon button is on)
+        ' the selected favourite becomes the destination of the automatic save
         F.LV_Favourites.Items(F.LV_Favourites.Items.Count - 1).Selected = True
-        Dim ribbon As MyAutoscanRibbon = F.MyAutoscanRibbon1
-        ribbon.ButtonAutoSaveEnabled = True
-        ribbon.SetToggleState(1, MyAutoscanRibbon.ToggleButton.ButtonAutoSave)
+        ' automatic capture, grouping and saving were left on; behind the program's ASCN check they are on again
+        Dim settings As String() = {"AutomaticCapture", "AutomaticGroup", "AutomaticSave"}
+        For Each s As String In settings
+            TB.SetSetting(s, "1")
+        Next
+        TestOnly_AllowFeature("ASCN")
         Try
+            Reconnect()
+            Assert.True(F.MyAutoscanRibbon1.GetToggleState_Button_AutoSave())
             SelectDocs(Scan())
-            ' the page time-out runs out: its progress window fills up, then the export starts
-            Dim count As Integer = FieldOf(Of Integer)(F, "m_iPageTimeoutCount")
-            CallOf(F, "OpenProgressTimer")
-            FieldOf(Of frmProgress)(F, "m_frmProgress").ProgressBar1.Maximum = count ' as the pause after a page sets it
-            For i As Integer = 0 To count
-                CallOf(F, "m_tmrPageTimeout_Tick", Nothing, EventArgs.Empty)
-            Next
-            Assert.True(WaitFor(Function() Directory.GetFiles(target, "*.tif").Length = 1))
+            ' a hand under the camera, then no new page: after the page time-out the document goes to the favourite
+            Call New AxSC_MVCAM1Lib.AxSC_MVCam1EventMulticaster(F.CamControl1).NewObjectDetected(-1, 1, 1, 0)
+            Assert.True(WaitFor(Function() Directory.GetFiles(target, "*.tif").Length = 1, 15000))
         Finally
-            ribbon.SetToggleState(0, MyAutoscanRibbon.ToggleButton.ButtonAutoSave)
-            ribbon.ButtonAutoSaveEnabled = False
-            CallOf(F, "CloseProgressTimer")
-            Pump(500)
+            RefuseAscn()
         End Try
     End Sub
 
