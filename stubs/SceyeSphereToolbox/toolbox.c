@@ -929,7 +929,7 @@ static void edit_area(xnode *pg, int W, int H, int *x, int *y, int *w, int *h) {
 
 /* applies a page's stored edits (not its rotation) to its image: the kept area (edit_area), gamma
  * (Detail003: steps, each multiplies gamma by 1.1, positive = brighter) and saturation (Detail004: steps
- * of 10 %, -10 = grey); returns the edited image, im itself when nothing changes */
+ * of 10 %, -10 = grey); returns the edited image (a new one, im freed, when the area is smaller) */
 static img_t *page_edits(xnode *pg, img_t *im) {
     int x, y, w, h, gs = geti(pg, "Details/Detail003"), ss = geti(pg, "Details/Detail004");
     edit_area(pg, im->w, im->h, &x, &y, &w, &h);
