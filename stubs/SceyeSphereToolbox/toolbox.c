@@ -236,6 +236,9 @@ static int page_create(const char *dir, const img_t *im, const char *source, cha
     seti(pg, "Width", im->w); seti(pg, "Height", im->h); seti(pg, "Resolution", im->dpi);
     seti(pg, "Colormode", im->mode); seti(pg, "Rotation", 0);
     x_path(pg, "Details", 1);
+    if (source && *source && strncmp(source, "SharedMem:", 10)) { /* a page imported from a file: its import record (page detail 1) */
+        snprintf(d, sizeof d, "IMPORT %s", source); x_set(pg, "Details/Detail001", d);
+    }
     int rc = page_save(dir, pg);
     x_free(pg);
     if (rc == TB_OK) strcpy(idout, id);

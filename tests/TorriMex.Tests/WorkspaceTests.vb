@@ -333,7 +333,7 @@ Public Class WorkspaceTests
     Public Sub Mail_PdfThroughMapi_ZippedThroughOutlook()
         Dim eml As String = Mail("MAPI", "0")
         Assert.Matches("Content-Disposition: attachment; filename="".+\.pdf""", eml)
-        Assert.Contains("Subject: Scanned documents", eml)
+        Assert.Matches("Subject: (Scanned documents|Gescannte Dokumente) ", eml) ' the language files' subject, in the language in effect
         eml = Mail("Outlook", "2")
         Assert.Matches("Content-Disposition: attachment; filename=""[^""]*_docs\.zip""", eml)
         TB.SetSetting("MailClient", "MAPI")
@@ -560,9 +560,6 @@ Public Class WorkspaceTests
         CallOf(F, "UserAction_OpenFileDialog", CType(Nothing, FavData))
         Dim doc As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
         Assert.Equal("letter", TB.GetDocumentName(doc))
-        ' the engine's import record on the first page (page detail 1), which the engine stand-in does not write
-        Dim record As Action(Of String, String) = Sub(d, file) FieldOf(Of SceyeSphereToolboxNET.SceyeSphereToolboxNET)(TB, "m_toolbox").SetPageDetails(TB.GetPageIds_Archive(d)(0).strPageIdentifier, 1, "IMPORT " & file)
-        record(doc, src)
 
         ' save as: each format chosen in the dialog (PDF+ is not offered without its licence); after-export action "keep"
         FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 2
@@ -582,7 +579,6 @@ Public Class WorkspaceTests
         AnswerFileDialog(Path.Combine(target, "out3.jpg"))
         CallOf(F, "UserAction_OpenFileDialog", CType(Nothing, FavData))
         Dim photo As String = DocIds().Except(before).Single(Function(d) TB.GetPageCount_Archive(d) > 0)
-        record(photo, Path.Combine(target, "out3.jpg"))
         SelectDocs(photo)
         Dim jpg As List(Of String) = AnswerFileDialog(Path.Combine(NewTempFolder(), "out"))
         CallOf(F, "UserAction_SaveAs")
