@@ -574,7 +574,7 @@ Partial Public Class Form1
 					Case MultiDok.ExportFormat.PDFPlus
 						sdlg.FilterIndex = 3
 					Case MultiDok.ExportFormat.JPG
-						sdlg.FilterIndex = 4
+						sdlg.FilterIndex = Array.IndexOf(sdlg.Filter.Split("|"c), "*.jpg") \ 2 + 1
 					Case MultiDok.ExportFormat.PNG
 						sdlg.FilterIndex = 5
 				End Select

@@ -437,6 +437,8 @@ Public Class frmCheckDataOnline
     End Sub
 
     Private Sub frmCheckDataOnline_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        ' shown as a dialog, it ends by its close (under Mono, Hide leaves the owner disabled)
+        If Modal Then Return
         e.Cancel = True
         Me.Hide()
     End Sub

@@ -9,11 +9,6 @@ Imports SC_MVCAM1Lib
 Imports Xunit
 
 Public Class LicenceTests
-    Implements IDisposable
-    Public Sub Dispose() Implements IDisposable.Dispose
-        OptionsTests.EnableAfterHiddenDialogs()
-    End Sub
-
     Private Const Sn As String = "10002345" ' the 8 digits of the simulated camera's serial SC_53X_1000_2345
     Private ReadOnly F As Form1 = TorriMexApp.Start()
     Private ReadOnly TB As ToolboxHelper = FieldOf(Of ToolboxHelper)(F, "m_toolboxHelper")
@@ -28,7 +23,6 @@ Public Class LicenceTests
     End Function
 
     Private Sub CloseOptions()
-        OptionsTests.EnableAfterHiddenDialogs()
         OptionsTests.WithEventsOf(Of frmOptions)(F, "m_frmOptionsDialog").Btn_Cancel.PerformClick()
     End Sub
 
@@ -70,9 +64,12 @@ Public Class LicenceTests
                     downloaded.AddRange(boxes.Texts)
                     requests.AddRange(host.Requests)
                 End Using
-                w.Close()
+                w.ButtonClose.PerformClick()
             End Sub)
         setup.B_CheckOnline.PerformClick()
+        ' the check's Close ends the dialog: the options dialog and then the main window take input again
+        Dim options As frmOptions = OptionsTests.WithEventsOf(Of frmOptions)(F, "m_frmOptionsDialog")
+        Assert.True(options.Enabled, "the options dialog stayed disabled")
         Assert.Contains("There are no calibration data for this device!", refused)
         Assert.False(downloadEnabled)
         Assert.Equal("0,0,1", states)                                       ' calibration image available, no licence
@@ -84,7 +81,8 @@ Public Class LicenceTests
         Assert.Equal("1", TB.GetSetting("DBCheck_" & Sn, ""))           ' RefImageChecked reached Form1
         Assert.Contains("Calibration data=aktiv", Rows(setup))
         Assert.False(Licensed("ASCN"))
-        CloseOptions()
+        options.Btn_Cancel.PerformClick()
+        Assert.True(F.Enabled, "the main window stayed disabled")
     End Sub
 
     <Fact>
@@ -116,7 +114,6 @@ Public Class LicenceTests
                                                                    d.Btn_Cancel.PerformClick()
                                                                End Sub)
             CallOf(F, "Form1_KeyUp", F, New KeyEventArgs(Keys.M Or Keys.Control Or Keys.Alt))
-            OptionsTests.EnableAfterHiddenDialogs()
             Assert.Equal({"autoscan ulic not valid", "registration failed"}, boxes.Texts.Where(Function(t) t IsNot Nothing AndAlso t.Contains(" ")))
         End Using
         Assert.False(Licensed("ASCN"))

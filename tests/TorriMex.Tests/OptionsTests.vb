@@ -4,11 +4,6 @@ Imports System.IO
 Imports Xunit
 
 Public Class OptionsTests
-    Implements IDisposable
-    Public Sub Dispose() Implements IDisposable.Dispose
-        OptionsTests.EnableAfterHiddenDialogs()
-    End Sub
-
     Private ReadOnly F As Form1 = TorriMexApp.Start()
     Private ReadOnly TB As ToolboxHelper = FieldOf(Of ToolboxHelper)(F, "m_toolboxHelper")
 
@@ -294,17 +289,6 @@ Public Class OptionsTests
                                 handle(f)
                             End Sub
         tm.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Mono leaves the other windows disabled when a modal dialog ends by Hide() rather than Close()
-    ''' (the online check, the manual licence entry): enables them again, as .NET does (see the report).
-    ''' </summary>
-    Friend Shared Sub EnableAfterHiddenDialogs()
-        If Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Visible AndAlso x.Modal) Then Return
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.Visible Then f.Enabled = True
-        Next
     End Sub
 
     ''' <summary>Ids of the running processes whose command line names the program.</summary>

@@ -10,11 +10,6 @@ Imports SC_MVCAM1Lib
 Imports Xunit
 
 Public Class StartTests
-    Implements IDisposable
-    Public Sub Dispose() Implements IDisposable.Dispose
-        OptionsTests.EnableAfterHiddenDialogs()
-    End Sub
-
     Private Const DocsAndPagesKey As String = "Software\Telratro\sceye6\Sceye-DocsAndPages"
     Private ReadOnly F As Form1 = TorriMexApp.Start()
 
@@ -153,18 +148,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub SavePdfAndPrintSwitch_SaveAsOffersPdf()
+    Public Sub SaveJpgAndPrintSwitch_SaveAsOffersJpg()
         Dim target As String = NewTempFolder()
-        Using s As New OwnStart({"/SAVEPDFANDPRINT"}, openDevices:=True)
+        Using s As New OwnStart({"/SAVEJPGANDPRINT"}, openDevices:=True)
             Dim f As Form1 = s.Show()
             Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
             CallOf(f, "MyAutoscanRibbon1_ButtonClicked", MyAutoscanRibbon.ButtonIdentifier.ButtonScan)
             Assert.True(WaitFor(Function() Pages(f) = 1, 15000), "no page scanned")
-            ' the save dialog opens on the PDF type; only the name is typed
+            ' the save dialog opens on the JPG type (without the PDF+ licence); only the name is typed
             Dim shown As List(Of String) = WorkspaceTests.AnswerFileDialog(Path.Combine(target, "letter"))
             CallOf(f, "UserAction_SaveAs")
-            Assert.StartsWith("Pdf-File", shown.Single())
-            Assert.True(WaitFor(Function() File.Exists(Path.Combine(target, "letter.pdf"))), String.Join(",", Directory.GetFiles(target)))
+            Assert.StartsWith("Jpg-File", shown.Single())
+            Assert.True(WaitFor(Function() File.Exists(Path.Combine(target, "letter.jpg"))), String.Join(",", Directory.GetFiles(target)))
         End Using
     End Sub
 
