@@ -291,7 +291,6 @@ Public Class WorkspaceTests
             AnswerFileDialog(Path.Combine(target, "edited"), format)
             CallOf(F, "UserAction_SaveAs")
         Next
-        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1
         Assert.True(WaitFor(Function() Directory.GetFiles(target).Length = 2))
         Dim pdf As Byte() = File.ReadAllBytes(Path.Combine(target, "edited.pdf"))
         Dim jpeg As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(Text.Encoding.GetEncoding(28591).GetString(pdf), "/Subtype /Image.*?/Length (\d+) >>\nstream\n")
@@ -311,8 +310,7 @@ Public Class WorkspaceTests
         Assert.Equal(failures, TorriMexApp.Errors.Count)
         ' the clipboard is read (Mono converts the image only now; it reads no image back in the same process)
         Assert.True(Clipboard.ContainsImage())
-        ' 021's frmQueryResize ends by Hide(), which under Mono leaves the main window disabled (reported to 021)
-        F.Enabled = True
+        FieldOf(Of clsOptions)(F, "m_Options").MoveToTrashboxOnExport = 1 ' (the exports above have ended)
     End Sub
 
     ''' <summary>Ctrl+E with the document checked: exported, handed to the mail client of the MailClient setting (stand-ins: .eml in %USERPROFILE%\Outbox).</summary>
@@ -535,17 +533,36 @@ Public Class WorkspaceTests
     ''' <summary>
     ''' Answers the next file dialog: the file name typed in, the file type chosen (1-based), then
     ''' Open/Save. Returns a list that receives the file type the dialog shows when it opens.
+    ''' Mono's dialog makes thumbnails of the listed images on a thread that calls into the UI thread
+    ''' while it holds its lock, and a new file type or the dialog's end stops that thread under the
+    ''' same lock (a new type lists the folder again, with a new thread and lock): each step is taken
+    ''' holding the lock of the thread then running, so that neither thread waits for the other.
     ''' </summary>
     Friend Shared Function AnswerFileDialog(fileName As String, Optional filterIndex As Integer = 0) As List(Of String)
+        Const hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         Dim shown As New List(Of String)
         AnswerNextWindow("", Sub(d)
-                                 Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
-                                 Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) CStr(x.ToString()).Contains("(*.")))
-                                 shown.Add(types.Text)
-                                 If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
-                                 Dim name As ComboBox = combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                 name.Text = fileName
-                                 AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                                 Dim view As Control = AllControls(d).First(Function(c) c.GetType().Name = "MWFFileView")
+                                 Dim held As New List(Of Object)
+                                 Dim hold = Sub()
+                                                Dim creator As Object = view.GetType().GetField("thumbCreator", hidden).GetValue(view)
+                                                If creator Is Nothing Then Return
+                                                Dim thumbnails As Object = creator.GetType().GetField("lockobject", hidden).GetValue(creator)
+                                                If Not held.Contains(thumbnails) AndAlso WaitFor(Function() Threading.Monitor.TryEnter(thumbnails)) Then held.Add(thumbnails)
+                                            End Sub
+                                 Try
+                                     hold()
+                                     Dim combos As List(Of ComboBox) = AllControls(d).OfType(Of ComboBox)().ToList()
+                                     Dim types As ComboBox = combos.First(Function(c) c.Items.Cast(Of Object)().Any(Function(x) CStr(x.ToString()).Contains("(*.")))
+                                     shown.Add(types.Text)
+                                     If filterIndex > 0 Then types.SelectedIndex = filterIndex - 1
+                                     hold()
+                                     Dim name As ComboBox = combos.Last(Function(c) c IsNot types AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                     name.Text = fileName
+                                     AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save").PerformClick()
+                                 Finally
+                                     held.ForEach(AddressOf Threading.Monitor.Exit)
+                                 End Try
                              End Sub)
         Return shown
     End Function
