@@ -81,7 +81,7 @@ Public Class LicenceTests
         Assert.Equal("1", TB.GetSetting("DBCheck_" & Sn, ""))           ' RefImageChecked reached Form1
         Assert.Contains("Calibration data=aktiv", Rows(setup))
         Assert.False(Licensed("ASCN"))
-        options.Btn_Cancel.PerformClick()
+        CloseOptions()
         Assert.True(F.Enabled, "the main window stayed disabled")
     End Sub
 
