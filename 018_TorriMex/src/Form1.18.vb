@@ -796,8 +796,8 @@ Partial Public Class Form1
 
             TLP_LogoAndVersion.ColumnStyles(1).Width = 0
             TLP_LogoAndVersion.ColumnStyles(0).Width = 50
-            ' Changing Height here raises SizeChanged and calls this method again. The second pass
-            ' sets the same height, so it stops there.
+            ' Changing Height here raises SizeChanged; the panel's cell puts its height back, and only
+            ' a new width calls this method again.
             TLP_LogoAndVersion.Height = 35
 
             Label_Version.Visible = False
@@ -853,6 +853,11 @@ Partial Public Class Form1
 
     Private Sub TLP_LogoAndVersion_SizeChanged(sender As Object, e As EventArgs) Handles TLP_LogoAndVersion.SizeChanged
 
+        ' The logo follows the width only: a change of height alone (the height UpdateLogo sets and
+        ' the cell puts back) calls it no more, else the two set the height in turn without end.
+        Static iLogoWidth As Integer
+        If TLP_LogoAndVersion.Width = iLogoWidth Then Return
+        iLogoWidth = TLP_LogoAndVersion.Width
         UpdateLogo()
 
     End Sub

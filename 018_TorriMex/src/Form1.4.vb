@@ -321,6 +321,8 @@ Partial Public Class Form1
 
         CType(sender, Windows.Forms.Timer).Enabled = False
         Init_GUI_Sidebar()
+        ' The post-load translation may have run before the sidebar had its entries.
+        UpdateTranslation(m_clsLanguage)
 
     End Sub
 

@@ -11,7 +11,7 @@ Public Class Form1Tests
     ''' A first start as users run it: no crash token and no version in the registry, so the
     ''' first-steps wizard opens modally and is closed. The camera and the engine refuse their keys:
     ''' the main window comes up with its ribbon, sidebar and favourites, scanning stays off and no
-    ''' workspace is opened (settings keep their defaults). (Its own Form1, not the default instance other tests share; the
+    ''' workspace is opened (settings keep their defaults), and the window idles once loaded. (Its own Form1, not the default instance other tests share; the
     ''' registry values and the environment are put back afterwards.)
     ''' </summary>
     <Fact>
@@ -34,10 +34,14 @@ Public Class Form1Tests
 
         Dim wizard As List(Of String) = AnswerNextWindow("", Sub(w) w.Close())
         Dim f As New Form1()
+        Dim logoSizeChanges As Integer = 0
+        AddHandler f.TLP_LogoAndVersion.SizeChanged, Sub() logoSizeChanges += 1
         Try
             f.Show()
             Assert.True(WaitFor(Function() wizard.Count > 0, 60000), "the first-steps wizard did not open")
             Pump(1500)
+            ' the logo/version panel sized itself in a loop with its cell, keeping the window busy (issue 31.1)
+            Assert.InRange(logoSizeChanges, 0, 10)
 
             Assert.True(f.Visible AndAlso f.MyAutoscanRibbon1.Visible)
             Assert.Equal(4, f.LV_Print_and_Email.Items.Count)

@@ -137,6 +137,9 @@ Public Class StartTests
             Dim dlg As frmOptions = OptionsTests.WithEventsOf(Of frmOptions)(f, "m_frmOptionsDialog")
             dlg.CBox_GeneralSettings_OCRLanguage.SelectedIndex = 2 ' FR
             dlg.RButton_GeneralSettings_MailClient_Outlook.Checked = True
+            ' (the dialog opens on "german", the setting's default, while English is in use here)
+            dlg.CBox_GeneralSettings_ApplicationLanguage.SelectedItem = "English"
+            dlg.CBox_GeneralSettings_ApplicationLanguage.SelectedItem = "German"
             dlg.Btn_OK.PerformClick()
             appData = s.AppData
         End Using
@@ -144,6 +147,11 @@ Public Class StartTests
             Dim f As Form1 = s.Show()
             Dim o As clsOptions = FieldOf(Of clsOptions)(f, "m_Options")
             Assert.Equal({"fr", "Outlook"}, {o.OCRLanguage, FieldOf(Of ToolboxHelper)(f, "m_toolboxHelper").GetSetting("MailClient", "")})
+            ' the whole window, sidebar included, is in the language in use after the start (issue 31.2)
+            Dim lng As JustScan.Telratro.ClsLanguage = FieldOf(Of JustScan.Telratro.ClsLanguage)(f, "m_clsLanguage")
+            Assert.Equal("German", lng.GetCurrentLanguageName)
+            Assert.Equal({"Öffnen", "Speichern unter", "Drucken", "E-Mail"}, f.LV_Print_and_Email.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+            Assert.Equal({lng.GetText("main_scan_brightness_groupbox_title", "Brightness"), lng.GetText("brightnessboost_darker", "darker")}, {f.GBox_Brightness.Text, f.RB_Bright_1.Text})
         End Using
     End Sub
 
