@@ -224,9 +224,9 @@ Public Class Form1
         '  %PROGRAMDATA%\SceyeTwain\TwainConfig.txt
         '  %WINDIR%\twain_32\sceye6_twain\TwainConfig.txt
         '  Die dort liegende Datei kann von einem normalem Programmaufruf angepasst werden.
-        Dim path_appdata As String = GetTwainConfigPath(TwainConfigPaths.AppData) + "\TwainConfig.txt"
-        Dim path_programdata As String = GetTwainConfigPath(TwainConfigPaths.ProgramData) + "\TwainConfig.txt"
-        Dim path_twainfolder As String = GetTwainConfigPath(TwainConfigPaths.TwainFolder) + "\TwainConfig.txt"
+        Dim path_appdata As String = Environment.GetEnvironmentVariable("APPDATA") + "\SceyeTwain\TwainConfig.txt"
+        Dim path_programdata As String = Environment.GetEnvironmentVariable("PROGRAMDATA") + "\SceyeTwain\TwainConfig.txt"
+        Dim path_twainfolder As String = Environment.GetEnvironmentVariable("WINDIR") + "\twain_32\sceye6_twain\TwainConfig.txt"
 
         ' Only the first existing file is offered, in the order user, shared, driver folder.
         ' Declining does not offer the next one.

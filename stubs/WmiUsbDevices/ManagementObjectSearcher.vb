@@ -10,6 +10,8 @@ Imports System.Text.RegularExpressions
 
 ''' <summary>Runs one WQL query ("Select * From &lt;class&gt; [Where &lt;property&gt; = '&lt;value&gt;']").</summary>
 Public Class ManagementObjectSearcher
+    Implements IDisposable
+
     Private ReadOnly m_query As String
 
     Public Sub New(queryString As String)
@@ -27,6 +29,10 @@ Public Class ManagementObjectSearcher
         Next
         Return New ManagementObjectCollection(found)
     End Function
+
+    ''' <summary>Holds nothing to release here (WMI's searcher holds a COM connection).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
     ''' <summary>The instances of a WMI class, as the USB bus has them now.</summary>
     Private Shared Function Instances(className As String) As List(Of ManagementObject)
@@ -74,7 +80,7 @@ End Class
 
 ''' <summary>The objects a query found.</summary>
 Public Class ManagementObjectCollection
-    Implements IEnumerable
+    Implements IEnumerable, IDisposable
 
     Private ReadOnly m_items As List(Of ManagementObject)
 
@@ -85,10 +91,15 @@ Public Class ManagementObjectCollection
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return m_items.GetEnumerator()
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
 
 ''' <summary>One WMI object: its properties by name.</summary>
 Public Class ManagementObject
+    Implements IDisposable
+
     Private ReadOnly m_properties As Dictionary(Of String, Object)
 
     Friend Sub New(properties As Dictionary(Of String, Object))
@@ -102,4 +113,7 @@ Public Class ManagementObject
             Return value
         End Get
     End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
