@@ -536,7 +536,7 @@ Partial Public Class Cam
     ''' </summary>
     Public Function GetImageBase64() As String
         Dim data As [Byte]()
-        Dim fstream As FileStream
+        Dim fstream As FileStream = Nothing
         Dim bytesRead As Long
         Dim base64 As String
         GetImageBase64 = ""
@@ -556,6 +556,7 @@ Partial Public Class Cam
                     bytesRead = fstream.Read(data, 0, CInt(fstream.Length))
                     fstream.Close()
                 Catch ex As Exception
+                    If fstream IsNot Nothing Then fstream.Close()
                     Console.WriteLine("{0}", ex.Message)
                     GetImageBase64 = ""
                     Exit Function
