@@ -142,8 +142,9 @@ Public Class BarcodeTask
     Public Function ReadFromFile(ByVal strXmlFilePath As String) As Integer
         Dim iResult As Integer = -1
         ' Cleared before the file checks, so a missing file or missing Task root still leaves no
-        ' read options.
+        ' read options or results.
         m_lBarcodeReadOptions.Clear()
+        m_lBarcodeResult.Clear()
 
         If System.IO.File.Exists(strXmlFilePath) Then
             Dim xDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
@@ -201,8 +202,8 @@ Public Class BarcodeTask
                 Me.AddReadOption(strBarcodeType, iX, iY, iWidth, iHeight)
             Next
 
-            ' Results are read the same way, and a result without a Type is dropped. They are
-            ' added after any results already held, since only the options were cleared.
+            ' Results are read the same way, and a result without a Type is dropped. They
+            ' replace any results held before, since both lists were cleared.
             For Each xResultRoot As System.Xml.XmlElement In xRoot.SelectNodes("Results/BarcodeResult")
                 Dim strBarcodeType, strX, strY, strWidth, strHeight, strBarcodeText, strBarcodeBinaryData As String
                 strBarcodeType = GetXmlValue(xResultRoot, "Type")
