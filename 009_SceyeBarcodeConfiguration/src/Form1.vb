@@ -5,7 +5,10 @@ Public Class Form1
             ' Choosing No closes the form without saving.
             Select Case result
                 Case MsgBoxResult.Yes
-                    CtrlBarcodeConfiguration1.SaveToFile(GetConfigurationPath())
+                    If CtrlBarcodeConfiguration1.SaveToFile(GetConfigurationPath()) <> 0 Then
+                        MsgBox("Configuration could not be saved.", MsgBoxStyle.Exclamation, "Sceye barcode configuration")
+                        e.Cancel = True
+                    End If
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
