@@ -225,7 +225,13 @@ Partial Public Class CamControl
 
         ' GetLastFrameExt sets the save parameter again from a copy of the settings, so the value
         ' set here does not reach the capture call.
-        AxCamera.SetSaveAddParam(&H17 + m_CamMenuUserSettings.Filter * 32)
+        Dim objLocalSettings As CamMenuSettings = New CamMenuSettings()
+        SyncLock m_objSyncLockCamMenuUserSettings
+            m_CamMenuUserSettings.CloneTo(objLocalSettings)
+        End SyncLock
+        SyncLock m_objSyncLockOCXCall
+            AxCamera.SetSaveAddParam(&H17 + objLocalSettings.Filter * 32)
+        End SyncLock
 
         Return GetLastFrameExt(strFilename, iCaptureMode)
 
@@ -243,19 +249,13 @@ Partial Public Class CamControl
         Me.WriteLog(Reflection.MethodBase.GetCurrentMethod().Name)
 
         ' Example: "C:\scan\page.jpg" gives "C:\scan\page_left.jpg" and "C:\scan\page_right.jpg".
-        ' The name needs a backslash and, after it, a dot; without them Substring throws.
-        Dim strSearch1 As String = "\"
-        Dim iPos1 As Integer = strFilename.LastIndexOf(strSearch1)
-        Dim strDir As String = strFilename.Substring(0, iPos1)
+        ' A name with no dot after its last separator gets the suffix at its end.
+        Dim iPos1 As Integer = Math.Max(strFilename.LastIndexOf("\"), strFilename.LastIndexOf("/"))
+        Dim iPos2 As Integer = strFilename.LastIndexOf(".")
+        If iPos2 <= iPos1 Then iPos2 = strFilename.Length
 
-        Dim strSearch2 As String = "."
-        Dim iPos2 As Integer = strFilename.LastIndexOf(strSearch2)
-        Dim strExt As String = strFilename.Substring(iPos2)
-
-        Dim strName As String = strFilename.Substring(iPos1 + 1, iPos2 - iPos1 - 1)
-
-        strFilename_Left = strDir & "\" & strName & "_left" & strExt
-        strFilename_Right = strDir & "\" & strName & "_right" & strExt
+        strFilename_Left = strFilename.Substring(0, iPos2) & "_left" & strFilename.Substring(iPos2)
+        strFilename_Right = strFilename.Substring(0, iPos2) & "_right" & strFilename.Substring(iPos2)
 
     End Sub
 
@@ -277,14 +277,12 @@ Partial Public Class CamControl
         Try
             Dim strFile1 As String = ""
             Dim strFile2 As String = ""
-            ' If the name cannot be split, the exception is swallowed below and none of the old
-            ' files are deleted.
-            GetTwoPagesFilenames(strFilename, strFile1, strFile2)
             ' Removes the target file and its _left/_right variants before capture, so afterwards
             ' these names hold only files written by this capture. Delete failures are ignored.
             If File.Exists(strPossibleFilename) Then
                 File.Delete(strPossibleFilename)
             End If
+            GetTwoPagesFilenames(strFilename, strFile1, strFile2)
 
             If File.Exists(strFile1) Then
                 File.Delete(strFile1)
