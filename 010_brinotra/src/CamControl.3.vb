@@ -67,7 +67,7 @@ Partial Public Class CamControl
         End If
 
         ' The result is kept between 1 and 27. Example: from 25 with +5 it becomes 27, and from 3
-        ' with -5 it becomes 1. A delta of 0 changes nothing but still rewrites the trackbar.
+        ' with -5 it becomes 1. A delta of 0 changes nothing; the trackbar is only rewritten for values below 28.
         If iDelta > 0 Then
             If iTmpBrightness + iDelta < 28 Then
                 m_CamMenuUserSettings.Brightness = iTmpBrightness + iDelta
@@ -84,7 +84,9 @@ Partial Public Class CamControl
             End If
         End If
 
-        CtrlBrightnessTrackbar.Value = m_CamMenuUserSettings.Brightness
+        If m_CamMenuUserSettings.Brightness < 28 Then
+            CtrlBrightnessTrackbar.Value = m_CamMenuUserSettings.Brightness
+        End If
 
         End SyncLock
     End Sub
@@ -531,6 +533,9 @@ Partial Public Class CamControl
             Else
                 m_iInternalA3Cam = 0
                 'Wenn aus A3 gewechselt, 400DPI entsperren
+                If DPI400ToolstripMenuItem.Visible = False And Not m_colDisabledMenuItemList.Contains("400DPI") Then
+                    DPI400ToolstripMenuItem.Visible = True
+                End If
                 If ColorModeFive Then
                     'OK
                     If DPI400ToolstripMenuItem.Enabled = True Then
