@@ -432,7 +432,7 @@ Partial Public Class CamControl
                 End With
 
                 If Not m_bDisableTimerOnExitControlOrContrastChange Then
-                    If c <> -1 Or res <> -2 Or flt <> -1 Or bri <> -1 Or lzr <> -1 Or lmp <> -1 Or acr <> -1 Or wht <> -1 Then
+                    If c <> -1 Or res <> -1 Or flt <> -1 Or bri <> -1 Or lzr <> -1 Or lmp <> -1 Or acr <> -1 Or wht <> -1 Then
                         ''func1
                         SyncLock m_objSyncLockOCXCall
                             Me.AxCamera.SetInternalState(0, c, res, flt, bri, lzr, lmp, acr, wht, spare1, spare2)
@@ -547,11 +547,11 @@ Partial Public Class CamControl
                 End Using
 
                 If MainMenuButton_Autocrop.Tag Is Nothing Then
-                    MainMenuButton_Autocrop.Tag = True
+                    MainMenuButton_Autocrop.Tag = False
                 End If
 
-                If MainMenuButton_Autocrop.Tag = True Then
-                    MainMenuButton_Autocrop.Tag = False
+                If MainMenuButton_Autocrop.Tag = False Then
+                    MainMenuButton_Autocrop.Tag = True
                     Me.ToolStrip1.Refresh()
                 End If
             End If
