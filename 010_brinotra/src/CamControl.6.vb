@@ -135,7 +135,7 @@ Partial Public Class CamControl
     Private Sub MusikEinausToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MusikEinausToolStripMenuItem.Click
         WriteLog(MethodBase.GetCurrentMethod.Name)
         'INPUT: If current music setting is off ( m_CamMenuUserSettings.Sound = 0 ) then set music on, else music off.
-        SyncLock m_CamMenuUserSettings
+        SyncLock m_objSyncLockCamMenuUserSettings
             ' Only 1 counts as on. Any other value switches to 1.
             If m_CamMenuUserSettings.Sound = 1 Then
                 m_CamMenuUserSettings.Sound = 0 'turn off
