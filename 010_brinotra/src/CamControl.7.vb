@@ -57,8 +57,11 @@ Partial Public Class CamControl
     Public Function GetBarcodeResult() As String
         Dim strRetVal As String = ""
         Dim strRes As String = ""
-        ' This call is made without m_objSyncLockOCXCall.
-        Dim code As Integer = AxCamera.GetBarcodeResult(strRes)
+        ' This call is made under m_objSyncLockOCXCall.
+        Dim code As Integer
+        SyncLock m_objSyncLockOCXCall
+            code = AxCamera.GetBarcodeResult(strRes)
+        End SyncLock
         ' Any nonzero code gives the caller an empty string, so script cannot tell a failure from
         ' an empty result.
         If (code = 0) Then
