@@ -256,17 +256,17 @@ Friend Class CamMenuSettings
         ' Set up all values to "Not available"
         ' If the real value cannot be obtained from the
         ' control these setings should fall back to the registry
-        Me.Colormode = -1
-        Me.Resolution = -1
-        Me.Light = -1
-        Me.Laser = -1
+        Me.m_iColormode = -1
+        Me.m_iResolution = -1
+        Me.m_iLight = -1
+        Me.m_iLaser = -1
         Me.LaserWakeUpFromSleep = -1
         Me.Filter = -1
-        Me.Brightness = -1
+        Me.m_iBrightness = -1
         Me.Orientation = -1
-        Me.AutoCrop = -1
+        Me.m_iAutocrop = -1
         Me.WhiteBalance = -1
-        Me.Contrast = -1
+        Me.m_iContrast = -1
         Me.Sound = -1
         Me.Compression = -1
         ' Same cutoff that LoadFromReg restores.
