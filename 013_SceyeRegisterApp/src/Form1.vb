@@ -898,14 +898,21 @@ Public Class Form1
                 anotherCollection = anotherSearcher.Get()
                 Dim anotherDevice As Management.ManagementObject
                 For Each anotherDevice In anotherCollection
-                    If anotherDevice.Item("Description").ToString.Contains("7750") Then
-                        '' DIT IS DE FUNKY KAMERA
-                        Detect7750 = True
-                        Exit For
-                    End If
+                    Using anotherDevice
+                        If anotherDevice.Item("Description").ToString.Contains("7750") Then
+                            '' DIT IS DE FUNKY KAMERA
+                            Detect7750 = True
+                            Exit For
+                        End If
+                    End Using
                 Next
+                anotherCollection.Dispose()
+                anotherSearcher.Dispose()
             End With
+            colDevice.Dispose()
         Next
+        collection.Dispose()
+        searcher.Dispose()
 
     End Function
 
