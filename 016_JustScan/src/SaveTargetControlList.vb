@@ -102,9 +102,9 @@ Public Class SaveTargetControlList
 
 
     Public Sub UpdateFileCounts()
-        Try
-            ' An error on one folder ends the loop, so later tiles keep their previous count.
+            ' An error on one folder leaves only that tile at its previous count.
             For Each tar As SaveTargetControl In TargetList
+            Try
                 Dim _path As String = tar.GetTargetPath()
 
                 If _path.Trim().Length <> 0 Then
@@ -132,9 +132,10 @@ Public Class SaveTargetControlList
 
                     tar.Refresh()
                 End If
+            Catch ex As Exception
+                System.Diagnostics.Trace.WriteLine("UpdateFileCounts: " & ex.ToString())
+            End Try
             Next
-        Catch ex As Exception
-        End Try
     End Sub
 
 
