@@ -240,7 +240,8 @@ Public Class clsInputManager
                     mAltDown = True
                     mLastSystemKeyDownCode = Keys.Menu
                 End If
-            Case Keys.Control
+            Case Keys.ControlKey
+                mCtrlDown = True
                 Handled = True
             Case Else
                 Handled = HandleKeyDownAltModifier(keyCode)
@@ -256,6 +257,8 @@ Public Class clsInputManager
         Select Case keyCode
             Case Keys.Menu
                 mAltDown = False
+            Case Keys.ControlKey
+                mCtrlDown = False
             Case Else
                 Handled = False
         End Select
