@@ -82,7 +82,11 @@ Public Class AutoScanRibbonButton
 
     Public Property ButtonImage() As Bitmap
         Get
-            Return DirectCast(Me.Button1.BackgroundImage, Bitmap)
+            Dim img As Image = Me.Button1.BackgroundImage
+            If (img Is Nothing) Then
+                Return Nothing
+            End If
+            Return DirectCast(img.Clone(), Bitmap)
         End Get
         Set(value As Bitmap)
             If (value Is Nothing = False) Then
@@ -234,6 +238,9 @@ Public Class AutoScanRibbonButton
     End Property
 
     Private Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label1.MouseDown
+        If (m_bButtonDisabled = True) Then
+            Return
+        End If
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
             m_bMouseButtonDown = True
             ' Ctrl counts only when it is the sole modifier, so Ctrl+Shift reports False.
@@ -247,6 +254,9 @@ Public Class AutoScanRibbonButton
     End Sub
 
     Private Sub Label1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.MouseEnter
+        If (m_bButtonDisabled = True) Then
+            Return
+        End If
         m_bMouseButtonDown = False
         m_bControlKeyDown = False
         UpdateButtonColor(m_ButtonHoverColor, m_ButtonHoverColor)
@@ -405,6 +415,9 @@ Public Class AutoScanRibbonButton
     End Sub
 
     Private Sub Button1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button1.MouseMove
+        If (m_bButtonDisabled = True) Then
+            Return
+        End If
         If (m_bMouseButtonDown = True) Then
             UpdateButtonColor(m_ButtonDownColor, m_ButtonDownColor)
         Else
