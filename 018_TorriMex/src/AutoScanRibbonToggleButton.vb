@@ -92,7 +92,7 @@ Public Class AutoScanRibbonToggleButton
 
     Overrides Property Text() As String
         Get
-            Return Me.Button1.Text
+            Return m_strButtonText
         End Get
         Set(value As String)
             ToggleButtonText = value
@@ -130,7 +130,7 @@ Public Class AutoScanRibbonToggleButton
                 ' index always ends at 3, the alpha byte in 32bppArgb memory order (B, G, R, A),
                 ' so visible pixels keep their colour and become 20% opaque, e.g. alpha 255
                 ' becomes 51; fully transparent pixels are left alone.
-                For counter As Integer = 0 To rgbValues.Length - 5 Step 4
+                For counter As Integer = 0 To rgbValues.Length - 4 Step 4
                     If rgbValues(counter + 3) <> 0 Then
                         Dim index = 0
                         index += 1
@@ -273,9 +273,13 @@ Public Class AutoScanRibbonToggleButton
         End Select
 
         If Me.Button1.Enabled = True Then
-            CustomizeButton(Me.Button1, m_IconImage, m_strButtonText, m_Font, New System.Drawing.SolidBrush(m_ForeColor), m_strButtonTextSecondLine, m_Font_SecondLine)
+            Using foreBrush As New System.Drawing.SolidBrush(m_ForeColor)
+                CustomizeButton(Me.Button1, m_IconImage, m_strButtonText, m_Font, foreBrush, m_strButtonTextSecondLine, m_Font_SecondLine)
+            End Using
         Else
-            CustomizeButton(Me.Button1, m_IconImageDisabled, m_strButtonText, m_Font, New System.Drawing.SolidBrush(Color.FromArgb(128, 128, 128)), m_strButtonTextSecondLine, m_Font_SecondLine)
+            Using foreBrush As New System.Drawing.SolidBrush(Color.FromArgb(128, 128, 128))
+                CustomizeButton(Me.Button1, m_IconImageDisabled, m_strButtonText, m_Font, foreBrush, m_strButtonTextSecondLine, m_Font_SecondLine)
+            End Using
         End If
     End Sub
 
@@ -332,7 +336,7 @@ Public Class AutoScanRibbonToggleButton
                         iGraphicsHandler.DrawString(strButtonText, aFont, aForeColor, New Rectangle(aImage.Width + 7, 0, Math.Max(0, aButton.Width - aImage.Width - 7), aButton.Height / 2), TextFormat)
 
                         'draw second text line
-                        iGraphicsHandler.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 7, aButton.Height / 2, aButton.Width - aImage.Width, aButton.Height / 2), TextFormat)
+                        iGraphicsHandler.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 7, aButton.Height / 2, Math.Max(0, aButton.Width - aImage.Width - 7), aButton.Height / 2), TextFormat)
                     End If
                 Else
                     If Me.m_strButtonTextSecondLine.Length = 0 Then
@@ -345,9 +349,12 @@ Public Class AutoScanRibbonToggleButton
                         iGraphicsHandler.DrawString(strButtonText, aFont, aForeColor, New Rectangle(aImage.Width + 2, 0, Math.Max(0, aButton.Width - aImage.Width - 2), aButton.Height / 2), TextFormat)
 
                         'draw second text line
-                        iGraphicsHandler.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 2, aButton.Height / 2, aButton.Width - aImage.Width, aButton.Height / 2), TextFormat)
+                        iGraphicsHandler.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 2, aButton.Height / 2, Math.Max(0, aButton.Width - aImage.Width - 2), aButton.Height / 2), TextFormat)
                     End If
                 End If
+
+                TextFormat.Dispose()
+                TextFormatSecondLine.Dispose()
 
                 ' Cleared so the Button does not draw its own text over the painted image; the
                 ' bitmap is cloned because bmp is disposed when the Using block ends.
