@@ -145,7 +145,7 @@ Public Class AutoScanRibbonToggleButtonMulti
                 System.Runtime.InteropServices.Marshal.Copy(aPtr, aBmpBytes, 0, iSize)
 
                 ' Offset i + 3 is the alpha byte; fully transparent pixels are left as they are.
-                For i As Integer = 0 To aBmpBytes.Length - 5 Step 4
+                For i As Integer = 0 To aBmpBytes.Length - 4 Step 4
                     If (aBmpBytes(i + 3) <> 0) Then
                         Dim iCnt As Integer = 0
                         iCnt += 1
@@ -287,9 +287,13 @@ Public Class AutoScanRibbonToggleButtonMulti
         End Select
 
         If (Button1.Enabled = True) Then
-            Me.CustomizeButton(Me.Button1, Me.m_IconImage, m_strButtonText, m_Font, New Drawing.SolidBrush(m_ForeColor), m_strButtonTextSecondLine, m_Font_SecondLine)
+            Using aBrush As New Drawing.SolidBrush(m_ForeColor)
+                Me.CustomizeButton(Me.Button1, Me.m_IconImage, m_strButtonText, m_Font, aBrush, m_strButtonTextSecondLine, m_Font_SecondLine)
+            End Using
         Else
-            Me.CustomizeButton(Me.Button1, Me.m_IconImageDisabled, m_strButtonText, m_Font, New System.Drawing.SolidBrush(Color.FromArgb(128, 128, 128)), m_strButtonTextSecondLine, m_Font_SecondLine)
+            Using aBrush As New System.Drawing.SolidBrush(Color.FromArgb(128, 128, 128))
+                Me.CustomizeButton(Me.Button1, Me.m_IconImageDisabled, m_strButtonText, m_Font, aBrush, m_strButtonTextSecondLine, m_Font_SecondLine)
+            End Using
         End If
 
     End Sub
@@ -339,7 +343,7 @@ Public Class AutoScanRibbonToggleButtonMulti
                         ' Each line gets half the height, e.g. 75 px each on a 150 px button; CInt
                         ' rounds 32.5 to 32.
                         g.DrawString(strButtonText, aFont, aForeColor, New Rectangle(aImage.Width + 2, 0, Math.Max(0, aButton.Width - aImage.Width - 2), CInt(aButton.Height / 2)), aLeftAreaFormat)
-                        g.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 2, CInt(aButton.Height / 2), aButton.Width - aImage.Width, CInt(aButton.Height / 2)), aLeftAreaFormat)
+                        g.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 2, CInt(aButton.Height / 2), Math.Max(0, aButton.Width - aImage.Width - 2), CInt(aButton.Height / 2)), aLeftAreaFormat)
                     End If
                 Else
                     If (Me.m_strButtonTextSecondLine.Length = 0) Then
@@ -348,9 +352,12 @@ Public Class AutoScanRibbonToggleButtonMulti
                         'Draw first line
                         g.DrawString(strButtonText, aFont, aForeColor, New Rectangle(aImage.Width + 7, 0, Math.Max(0, aButton.Width - aImage.Width - 7), CInt(aButton.Height / 2)), aLeftAreaFormat)
                         'Draw 2nd line
-                        g.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 7, CInt(aButton.Height / 2), aButton.Width - aImage.Width, CInt(aButton.Height / 2)), aLeftAreaFormat)
+                        g.DrawString(strButtonTextSecondLine, aFontSecondLine, aForeColor, New Rectangle(aImage.Width + 7, CInt(aButton.Height / 2), Math.Max(0, aButton.Width - aImage.Width - 7), CInt(aButton.Height / 2)), aLeftAreaFormat)
                     End If
                 End If
+
+                aLeftAreaFormat.Dispose()
+                aFmtSeconLine.Dispose()
 
                 ' Cleared so the button's own text is not drawn over the rendered bitmap.
                 aButton.Text = ""
