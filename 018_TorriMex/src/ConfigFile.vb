@@ -54,7 +54,7 @@ Public Class ConfigFile
 
         If (System.IO.File.Exists(strFilename) = True) Then
             Try
-                Dim oStreamReader As New System.IO.StreamReader(strFilename)
+                Using oStreamReader As New System.IO.StreamReader(strFilename)
                 Dim oConfig As New ConfigFile
                 ' XmlSerializer builds a new object, so the file is read into a temporary one and
                 ' then copied into this one.
@@ -69,6 +69,7 @@ Public Class ConfigFile
                 oStreamReader.Dispose()
                 oConfig = Nothing
                 iRet = 0
+                End Using
             Catch ex As Exception
                 MsgBox("Error reading config file." + vbCrLf + strFilename + vbCrLf + ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
             End Try
@@ -82,11 +83,12 @@ Public Class ConfigFile
     ''' Overwrites the file and always returns 0; errors propagate to the caller, unlike Load.
     ''' </summary>
     Public Function Save(ByVal strFilename As String) As Integer
-        Dim oStreamWriter As New System.IO.StreamWriter(strFilename, False)
+        Using oStreamWriter As New System.IO.StreamWriter(strFilename, False)
         Dim oSerializer As New System.Xml.Serialization.XmlSerializer(Me.GetType)
         oSerializer.Serialize(oStreamWriter, Me)
         oStreamWriter.Flush()
         oStreamWriter.Close()
+        End Using
         Return 0
     End Function
 
