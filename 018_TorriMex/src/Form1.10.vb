@@ -80,10 +80,10 @@ Partial Public Class Form1
                     SetLightButtonText(0)
                 Case 1
                     Me.MyAutoscanRibbon1.ARTButton_Sceye_Light.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.FlashFunction
-                    SetLightButtonText(1)
+                    SetLightButtonText(2)
                 Case 2
                     Me.MyAutoscanRibbon1.ARTButton_Sceye_Light.ButtonState = AutoScanRibbonToggleButton.AutoScanRibbonToggleButtonState.BoostClickFunction
-                    SetLightButtonText(2)
+                    SetLightButtonText(1)
             End Select
 
             'autocut
@@ -101,11 +101,14 @@ Partial Public Class Form1
 
             'compression
             If Me.m_configFile.Filter = 0 Then
-                Me.CamControl1.SetSaveAddParam(Me.m_iDefaultCompression + 0)
+                Me.m_iSaveAddParam = Me.m_iDefaultCompression + 0
+                Me.CamControl1.SetSaveAddParam(Me.m_iSaveAddParam)
             ElseIf Me.m_configFile.Filter = 1 Then
-                Me.CamControl1.SetSaveAddParam(Me.m_iDefaultCompression + 64)
+                Me.m_iSaveAddParam = Me.m_iDefaultCompression + 64
+                Me.CamControl1.SetSaveAddParam(Me.m_iSaveAddParam)
             ElseIf Me.m_configFile.Filter = 2 Then
-                Me.CamControl1.SetSaveAddParam(Me.m_iDefaultCompression + 96)
+                Me.m_iSaveAddParam = Me.m_iDefaultCompression + 96
+                Me.CamControl1.SetSaveAddParam(Me.m_iSaveAddParam)
             End If
 
         Else
