@@ -137,6 +137,13 @@ Partial Public Class Form1
                     ' gap in MMMM.
                     iSplitPageCount = iSplitPageCount + 1
                 Next
+            Else
+                ' The split failed: keep the source file unsplit as "NNNN.tif" so that it is
+                ' still transferred.
+                Try
+                    File.Move(strCurrentFile, strSplitTiffFolderPath & "\" & String.Format("{0:0000}.tif", iFileCount))
+                Catch ex As Exception
+                End Try
             End If
 
             ' This advances for every source file, even when the split returned a negative count
