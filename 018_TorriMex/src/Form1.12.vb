@@ -671,8 +671,8 @@ Partial Public Class Form1
 
                 Dim strDefaultTimeoutSetting = m_toolboxHelper.GetSetting("PageTimeout", "100")
 
-                Dim iTimeoutSetting = CInt(strDefaultTimeoutSetting)
                 Try
+                    Dim iTimeoutSetting = CInt(strDefaultTimeoutSetting)
 
                     ' The interval comes from the PageTimeout setting, in milliseconds, with 100
                     ' as the default.
@@ -702,9 +702,8 @@ Partial Public Class Form1
                 Dim iTimeout As Integer
                 iTimeout = 100
                 Dim strDefaultTimeoutSetting = m_toolboxHelper.GetSetting("PageTimeout", "100")
-                Dim iTimeoutSetting = CInt(strDefaultTimeoutSetting)
-
                 Try
+                    Dim iTimeoutSetting = CInt(strDefaultTimeoutSetting)
 
                     iTimeout = iTimeoutSetting
                 Catch ex As Exception
