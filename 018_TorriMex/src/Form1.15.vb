@@ -39,8 +39,8 @@ Partial Public Class Form1
         m_Options.BlackWhiteCompression = m_toolboxHelper.GetSetting("BlackWhiteCompression", "FAXG4")
         m_Options.AutoWhiteBalance = m_toolboxHelper.GetSetting("AutoWhiteBalance", "1")
         m_Options.BorderRemovalDefault = m_toolboxHelper.GetSetting("BorderRemovalDefault", "0")
-        m_Options.PostProcessingGammaDefault = 0
-        m_Options.PostProcessingSaturationDefault = 0
+        m_Options.PostProcessingGammaDefault = m_toolboxHelper.GetSetting("PostProcessingGammaDefault", "0")
+        m_Options.PostProcessingSaturationDefault = m_toolboxHelper.GetSetting("PostProcessingSaturationDefault", "0")
         m_Options.AutoExportDelay = m_toolboxHelper.GetSetting("AutoExportDelay", "4")
         m_Options.MailAttachmentFileFormat = m_toolboxHelper.GetSetting("MailAttachmentFileFormat", "0")
         m_Options.BrightnessBoost = m_toolboxHelper.GetSetting("BrightnessBoost", "0")
@@ -545,7 +545,7 @@ Partial Public Class Form1
         gLog.Info("up: " & uiJpegA4SizeInKb.ToString())
 
         'Calculate current limit/range
-        Dim uiMaxSize As UInteger = (uiRawA4SizeInKb + (uiJpegA4SizeInKb - uiRawA4SizeInKb) * (Me.m_Options.AutistaTwainTransferLimitValue / 10))
+        Dim uiMaxSize As UInteger = (uiRawA4SizeInKb + (uiJpegA4SizeInKb - uiRawA4SizeInKb) * (Math.Min(10, Me.m_Options.AutistaTwainTransferLimitValue) / 10))
         gLog.Info("current: " & uiMaxSize.ToString())
 
         Return uiMaxSize
@@ -726,6 +726,8 @@ Partial Public Class Form1
                                         'transfer all files, no file selected and transfer limit breached
                                         DoTransferFiles_TWAIN()
                                     Else
+                                        aTwainTransferDialog.Close()
+                                        aTwainTransferDialog.Dispose()
                                         Exit Sub
                                     End If
                                 Else
@@ -745,6 +747,8 @@ Partial Public Class Form1
                                         'transfer all files, no file selected and transfer limit breached
                                         DoTransferFiles_TWAIN()
                                     Else
+                                        aTwainTransferDialog.Close()
+                                        aTwainTransferDialog.Dispose()
                                         Exit Sub
                                     End If
                                 Else
