@@ -446,6 +446,7 @@ Partial Public Class Form1
 
         m_frm_calib.Hide()
         m_frm_calib.Close()
+        m_frm_calib.Dispose()
 
         If m_frm_calib.m_bOK Then
             'Go to White BG
