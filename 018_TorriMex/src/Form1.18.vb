@@ -812,7 +812,7 @@ Partial Public Class Form1
                     g.InterpolationMode = Drawing2D.InterpolationMode.Bicubic
                     g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
-                    Dim ctext As New StringFormat()
+                    Using ctext As New StringFormat(), fntLogo As New Font("Segoe UI", 14.5F, FontStyle.Bold)
 
                     ctext.Alignment = StringAlignment.Center
                     ctext.LineAlignment = StringAlignment.Center
@@ -820,11 +820,12 @@ Partial Public Class Form1
                     ' Below 345 pixels the shorter text is used and aligned to the far edge.
                     If TLP_LogoAndVersion.Width < 345 Then
                         ctext.Alignment = StringAlignment.Far
-                        g.DrawString("AutiSta Sceye " & My.Application.Info.Version.ToString(3), New Font("Segoe UI", 14.5F, FontStyle.Bold), Brushes.White, New Rectangle(0, 0, draw.Width, draw.Height), ctext)
+                        g.DrawString("AutiSta Sceye " & My.Application.Info.Version.ToString(3), fntLogo, Brushes.White, New Rectangle(0, 0, draw.Width, draw.Height), ctext)
 
                     Else
-                        g.DrawString("AutiSta Sceye TWAIN Version " & My.Application.Info.Version.ToString(3), New Font("Segoe UI", 14.5F, FontStyle.Bold), Brushes.White, New Rectangle(0, 0, draw.Width, draw.Height), ctext)
+                        g.DrawString("AutiSta Sceye TWAIN Version " & My.Application.Info.Version.ToString(3), fntLogo, Brushes.White, New Rectangle(0, 0, draw.Width, draw.Height), ctext)
                     End If
+                    End Using
 
                 End Using
 
