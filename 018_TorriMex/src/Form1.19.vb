@@ -69,9 +69,9 @@ Partial Public Class Form1
                 Form1.gLog.Info("ResizeCamControl 5")
             ElseIf m_LastCamOrientation = CamOrientation.CamOrientationLeft Or m_LastCamOrientation = CamOrientation.CamOrientationRight Then
                 CamControl1.Width = Panel_Cam.Width
-                ' A turned non-A3 camera fits the panel width, so its height can exceed the panel.
-                ' A width of 600 gives a height of 800.
-                CamControl1.Height = CInt(CamControl1.Width * 1.3333333333333333)
+                ' A turned non-A3 camera fits the panel width with a 4:3 landscape preview.
+                ' A width of 800 gives a height of 600.
+                CamControl1.Height = CInt(CamControl1.Width * 0.75)
                 Form1.gLog.Info("ResizeCamControl 6")
             Else
                 CamControl1.Height = Panel_Cam.Height
