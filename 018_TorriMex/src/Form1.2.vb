@@ -84,9 +84,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Hit testing for the borderless window. Reporting caption, edge and corner codes for
-    ''' WM_NCHITTEST (132) lets Windows drag and resize the window even though it has no standard
-    ''' frame.
+    ''' Hit testing for the window's client edges. Reporting caption, edge and corner codes for
+    ''' WM_NCHITTEST (132) lets Windows drag and resize the window from them; points outside the
+    ''' client area (the standard title bar and frame) get the default codes.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
@@ -115,7 +115,12 @@ Partial Public Class Form1
                 Dim cp As Point = New Point(m.LParam.ToInt32())
                 cp = Me.PointToClient(cp)
 
-                If (cp.Y < TITLEBARHEIGHT And cp.X > BORDERWIDTH And cp.X < Me.ClientSize.Width - BORDERWIDTH And cp.Y > BORDERWIDTH) Then
+                If Not Me.ClientRectangle.Contains(cp) Then
+                    MyBase.WndProc(m)
+                    Return
+                End If
+
+                If (cp.Y < TITLEBARHEIGHT And cp.X > BORDERWIDTH And cp.X < Me.ClientSize.Width - BORDERWIDTH) Then
 
                     m.Result = CType(HTCAPTION, IntPtr)
                     Return
