@@ -235,6 +235,7 @@ Partial Public Class Form1
                 m_FavManager.LoadFav(GetFavPath)
                 m_FavManager.SelectItem(iOldIndex)
             End If
+            tmpFrmFavourite.Dispose()
 
         Else
             m_FavManager.LoadFav(GetFavPath)

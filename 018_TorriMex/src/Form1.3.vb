@@ -501,7 +501,7 @@ Partial Public Class Form1
                 ' Delete marked pages
                 ' allowed when performing auto cut
 
-                If FindFocussedControl(Me).GetType().ToString.Contains("ListView") AndAlso Not e.Control AndAlso Not e.Alt AndAlso Not e.Shift AndAlso (Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Docs Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Sceye Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Pages) Then
+                If FindFocussedControl(Me) IsNot Nothing AndAlso FindFocussedControl(Me).GetType().ToString.Contains("ListView") AndAlso Not e.Control AndAlso Not e.Alt AndAlso Not e.Shift AndAlso (Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Docs Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Sceye Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Pages) Then
                     m_MultiDok.DeleteCurrentlySelectedPages()
                     Return
                 End If
@@ -683,6 +683,8 @@ Partial Public Class Form1
             m_FavManager.SaveFav(Me.GetFavPath, True)
             m_FavManager.SelectItem(Integer.MaxValue)
         End If
+        frmFav.Dispose()
+        frmFav = Nothing
     End Sub
 
     ''' <summary>
