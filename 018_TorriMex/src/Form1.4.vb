@@ -11,6 +11,8 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Private m_appInstanceMutex As System.Threading.Mutex
+
     ''' <summary>
     ''' Startup runs in stages: the synchronous part here, then one-shot timers for the sidebar,
     ''' camera init and post-load work. Their Tick handlers run on the UI thread only after Load
@@ -34,12 +36,14 @@ Partial Public Class Form1
         strUserProf = strUserProf.Replace("\", "_")
 
         Dim appMutex As New System.Threading.Mutex(False, "TorriMex_" & strUserProf)
+        m_appInstanceMutex = appMutex
 
         ' WaitOne(0) tests ownership without blocking; False means another process of the same
         ' user holds the mutex.
         If appMutex.WaitOne(0, False) = False Then
             MsgBox("Another instance of Landator Docs&Pages is already running")
             Me.Close()
+            Return
         Else
             Me.Text = strUserProf
         End If

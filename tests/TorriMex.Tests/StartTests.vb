@@ -334,7 +334,7 @@ Public Class StartTests
                                                   Using s As New OwnStart({}, openDevices:=False), boxes As New MessageBoxAnswers()
                                                       Try
                                                           s.Show()
-                                                      Catch ex As ObjectDisposedException ' Mono disposes the window in Close(), and Load goes on: see the report
+                                                      Catch ex As ObjectDisposedException ' Mono disposes the window in Close()
                                                       End Try
                                                       closed = WaitFor(Function() s.Form.IsDisposed OrElse Not s.Form.Visible)
                                                       texts.AddRange(boxes.Texts)
