@@ -118,6 +118,11 @@ Partial Public Class Form1
                     Me.Cursor = Cursors.Default
                     MsgBox(strErrorProcessingAttachment & " " & ex.ToString, MsgBoxStyle.Critical, strErrorTitle)
                     SwitchCameraActive(True)
+                    m_bNoDeletionOnEmailExport = False
+                    Try
+                        Directory.Delete(strSubDirectory, True)
+                    Catch
+                    End Try
                     Exit Sub
 
                 End Try
@@ -145,6 +150,10 @@ Partial Public Class Form1
                 MsgBox(strErrorSending & " " & ex.ToString, MsgBoxStyle.Critical, strErrorTitle)
                 SwitchCameraActive(True)
                 m_bNoDeletionOnEmailExport = False
+                Try
+                    Directory.Delete(strSubDirectory, True)
+                Catch
+                End Try
                 Exit Sub
 
             End Try
