@@ -31,12 +31,12 @@ Partial Public Class Form1
             If IsCurrentVersionNewer() = False Then
                 Dim bTryToFixIt As Boolean = False
                 If My.Computer.Info.InstalledUICulture.Name.StartsWith("de") Then
-                    Dim iRes As MsgBoxResult = MsgBox("Es scheint ein Problem mit dem Arbeitsbereich von Docs&Pages zu geben." & vbNewLine & "Soll das Problem behoben werden ?" & vbNewLine & vbNewLine & "Danach sind Ihre zuletzt im Arbeitsbereich befindlichen Dokumente nicht mehr verfügbar.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "Sceye Docs&Pages")
+                    Dim iRes As MsgBoxResult = MsgBox("Es scheint ein Problem mit dem Arbeitsbereich von Docs&Pages zu geben." & vbNewLine & "Soll das Problem behoben werden ?" & vbNewLine & vbNewLine & "Danach sind Ihre zuletzt im Arbeitsbereich befindlichen Dokumente nicht mehr verfügbar.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Sceye Docs&Pages")
                     If iRes = MsgBoxResult.Yes Then
                         bTryToFixIt = True
                     End If
                 Else
-                    Dim iRes As MsgBoxResult = MsgBox("A problem occurred while opening the sceye docs&pages workspace." & vbNewLine & "Shall the issue be corrected?" & vbNewLine & vbNewLine & "Attention: This will cause the loss of the documents, opened in workspace during the recent program run.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical, "Sceye Docs&Pages")
+                    Dim iRes As MsgBoxResult = MsgBox("A problem occurred while opening the sceye docs&pages workspace." & vbNewLine & "Shall the issue be corrected?" & vbNewLine & vbNewLine & "Attention: This will cause the loss of the documents, opened in workspace during the recent program run.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Sceye Docs&Pages")
                     If iRes = MsgBoxResult.Yes Then
                         bTryToFixIt = True
                     End If
