@@ -239,9 +239,8 @@ Partial Public Class Form1
 
 
     ''' <summary>
-    ''' Any exception inside is swallowed, and every step after the failing one is skipped. For
-    ''' example, if m_ApplicationIntroForm is Nothing, the form and the scan format label stay
-    ''' untranslated.
+    ''' Any exception inside is logged, and every step after the failing one is skipped. If
+    ''' m_ApplicationIntroForm is Nothing, only its translation is skipped.
     ''' </summary>
     Public Sub RefreshTranslation(ByVal Lng As String)
         Try
@@ -287,13 +286,15 @@ Partial Public Class Form1
                 MyAutoscanRibbon1.UpdateTranslation(Me.m_clsLanguage, Me.m_bA3Cam, Me.m_bCam_S_Type, -1, selectedColorMode)
             End If
 
-            m_ApplicationIntroForm.UpdateTranslation(m_clsLanguage)
+            If Not m_ApplicationIntroForm Is Nothing Then
+                m_ApplicationIntroForm.UpdateTranslation(m_clsLanguage)
+            End If
 
             UpdateTranslation(m_clsLanguage)
             UpdateScanFormatLabel()
 
         Catch ex As Exception
-
+            gLog.Info("RefreshTranslation failed: " & ex.ToString())
         End Try
 
     End Sub
