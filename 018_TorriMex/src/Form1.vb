@@ -378,7 +378,7 @@ Partial Public Class Form1
     Friend WithEvents Panel_Cam As System.Windows.Forms.Panel
     Friend WithEvents CamControl1 As AxSC_MVCAM1Lib.AxSC_MVCam1
 
-    Private Declare Function apiGetShortPathName Lib "Kernel32" Alias "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal lpszShortPath As String, ByVal cchBuffer As Long) As Long
+    Private Declare Function apiGetShortPathName Lib "Kernel32" Alias "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal lpszShortPath As String, ByVal cchBuffer As Integer) As Integer
 
 
     ''' <summary>
