@@ -643,8 +643,8 @@ error_exit:
         If bekannte_gruppen.GetLength(0) = 0 Then
             m_regkey.SetValue("100", "DocsAndPages", RegistryValueKind.String)
             bekannte_gruppen = m_regkey.GetValueNames()
-            m_regkey.Close()
         End If
+        m_regkey.Close()
         Return bekannte_gruppen
     End Function
     Public Function ReadGroupLabel(ID As String) As String
@@ -787,6 +787,7 @@ error_exit:
                 m_regkey.SetValue("410", "J")
                 m_regkey.SetValue("411", "K")
             End If
+            m_regkey.Close()
 
         End If
 
