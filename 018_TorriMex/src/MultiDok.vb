@@ -239,9 +239,19 @@ Public Class MultiDok
         m_Panel.SuspendLayout()
         m_tlp.SuspendLayout()
         m_tlp.RowStyles.Clear()
-        ' Clearing the controls does not dispose them. The MultiDokItem controls are added again
-        ' below from m_lstDocuments.
+        ' Clearing the controls does not dispose them: the MultiDokItem controls are added again
+        ' below from m_lstDocuments, and the old empty spacers are disposed after the Clear.
+        ' Spacers that host other controls, such as the viewer, are left to their owner.
+        Dim lstOldSpacers As List(Of Control) = New List(Of Control)
+        For Each oCtrl As Control In m_tlp.Controls
+            If Not TypeOf oCtrl Is MultiDokItem AndAlso oCtrl.Controls.Count = 0 Then
+                lstOldSpacers.Add(oCtrl)
+            End If
+        Next
         m_tlp.Controls.Clear()
+        For Each oCtrl As Control In lstOldSpacers
+            oCtrl.Dispose()
+        Next
         ' Row styles follow the store's document count, while controls follow m_lstDocuments. Both
         ' counts must match, or items and rows no longer line up.
         Dim iDocCount As Integer = Int_GetDocCount()
@@ -299,6 +309,9 @@ Public Class MultiDok
     Private Sub RebuildDocumentList()
         Dim strIdentifierID As String = m_TimingManager.CreateStartEntry(110)
         If m_lstDocuments Is Nothing = False Then
+            For Each oOldItem As MultiDokItem In m_lstDocuments
+                oOldItem.Dispose()
+            Next
             m_lstDocuments.Clear()
             m_lstDocuments = Nothing
         End If
@@ -457,7 +470,7 @@ Public Class MultiDok
     End Sub
 
     Private Sub UpdateViewer(ByVal strDocIdentifier As String, ByVal strCurrentPageIdentifier As String)
-        For i As Integer = 0 To m_toolboxHelper.GetDocCount_Archive() - 1
+        For i As Integer = 0 To m_lstDocuments.Count - 1
             Dim oItem As MultiDokItem = m_lstDocuments(i)
             If oItem.DocumentIdentifier = strDocIdentifier Then
                 ' The thumbnail is refreshed only when a page identifier is given. Focus is
@@ -1056,6 +1069,10 @@ Public Class MultiDok
 
         If strSelectedDocumentList.Count > 1 Then
             MsgBox(m_clsLang.GetText("docs_view_split_only_one_doc_message", "You can only execute this operation on one document."), MsgBoxStyle.Exclamation, m_clsLang.GetText("docs_view_split_error_title", "Error"))
+            Return iResult
+        End If
+
+        If strSelectedDocumentList.Count = 0 Then
             Return iResult
         End If
 
@@ -1988,9 +2005,9 @@ Public Class MultiDok
             strExtension = m_toolboxHelper.GetPageDetailString(MultiDokType.Archive, 1, strPageIdentifier)
             strExtension = modGlobals.DeSerializeFromBase64(strExtension, GetSetting("UseBase64", "0"))
             If strExtension.StartsWith("IMPORT") Then
-                ' Takes four characters from the last dot, including the dot. For example,
+                ' Takes everything from the last dot, including the dot. For example,
                 ' "page.tif" gives ".tif".
-                strExtension = strExtension.Substring(strExtension.LastIndexOf("."), 4)
+                strExtension = strExtension.Substring(strExtension.LastIndexOf("."))
             Else
                 strExtension = ""
             End If
@@ -2791,9 +2808,9 @@ Public Class MultiDok
             For i As Integer = 0 To 100 Step 3
                 For j As Integer = 0 To m_lstDocuments.Count - 1
                     If j = iFocussedDocument Then
-                        m_tlp.RowStyles(j).Height += 1
+                        m_tlp.RowStyles(j * 2 + 1).Height += 1
                     Else
-                        m_tlp.RowStyles(j).Height = Math.Max(0, m_tlp.RowStyles(j).Height - 1)
+                        m_tlp.RowStyles(j * 2 + 1).Height = Math.Max(0, m_tlp.RowStyles(j * 2 + 1).Height - 1)
                     End If
                     Application.DoEvents()
                 Next
@@ -3393,6 +3410,7 @@ Public Class MultiDok
         Else
             iResult = -1
         End If
+        oForm.Dispose()
         Return iResult
     End Function
 
