@@ -165,8 +165,7 @@ Public Class MultiDokItem
         '--- check data format first ...
         Dim sArr() As String = e.Data.GetFormats(False)
         ' A file drop is handled before any page logic and ends the handler, so files never reach
-        ' the reorder path. If reading the file list throws, Continue For skips the Exit Sub and
-        ' the drop falls through to the page handling below.
+        ' the reorder path, even when reading the file list throws.
         For i As Integer = 0 To sArr.Length - 1
             If sArr(i) = "FileDrop" Then
                 Try
@@ -177,7 +176,7 @@ Public Class MultiDokItem
                     Next
                     RaiseEvent DragDropImport(alstFilepaths)
                 Catch ex As Exception
-                    Continue For
+                    Exit Sub
                 End Try
                 Exit Sub
             End If
@@ -296,10 +295,12 @@ Public Class MultiDokItem
 
     Private Sub ListView1_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DragLeave
         If Not LastItemOver Is Nothing Then
-            ' This strips both markers, but only when the item carries a LEFTARROW.
-            If LastItemOver.Text.Contains(LEFTARROW) Then
-                LastItemOver.Text = LastItemOver.Text.Replace(LEFTARROW, "").Replace(RIGHTARROW, "")
-            End If
+            ' This strips both markers from every item.
+            For Each lvItem As ListViewItem In ListView1.Items
+                If lvItem.Text.Contains(LEFTARROW) Or lvItem.Text.Contains(RIGHTARROW) Then
+                    lvItem.Text = lvItem.Text.Replace(LEFTARROW, "").Replace(RIGHTARROW, "")
+                End If
+            Next
         End If
     End Sub
 
@@ -697,6 +698,7 @@ Public Class MultiDokItem
 
         m_strDeletionReason = ""
         m_strDeletionTimestamp = ""
+        DeleteSelectedPagesToolStripMenuItem.Image.Dispose()
         DeleteSelectedPagesToolStripMenuItem.Image = My.Resources.remov_soft_48x48
 
         m_Tooltip = New ToolTip
