@@ -50,6 +50,7 @@ Partial Public Class MyAutoscanRibbon
 
 
             Dim gh As Drawing.Graphics = Drawing.Graphics.FromImage(aButton.BackgroundImage)
+            gh.Dispose()
         End If
     End Sub
 
@@ -102,8 +103,8 @@ Partial Public Class MyAutoscanRibbon
             ' previous 400 dpi choice falls back to 300 dpi (index 3).
             If iPrevSel = 4 Then
                 iPrevSel = 3
-                CBox_Sceye_Resolution.SelectedIndex = iPrevSel
             End If
+            CBox_Sceye_Resolution.SelectedIndex = iPrevSel
         End If
 
     End Sub
