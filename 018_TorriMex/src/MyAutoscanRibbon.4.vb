@@ -67,6 +67,8 @@ Partial Public Class MyAutoscanRibbon
             End If
         End Using
 
+        aPen.Dispose()
+
         aTableLayouPanel.ResumeLayout()
 
     End Sub
