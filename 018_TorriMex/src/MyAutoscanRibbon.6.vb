@@ -71,7 +71,7 @@ Partial Public Class MyAutoscanRibbon
     ''' </summary>
     Private Sub ToolTip1_Draw(sender As Object, e As DrawToolTipEventArgs) Handles ToolTip1.Draw
         e.DrawBackground()
-        Using g As Graphics = e.Graphics
+        Using g As Graphics = e.Graphics, oTitleFont As New Font("Segoe UI", 10, FontStyle.Bold), oTextFont As New Font("Segoe UI", 10, FontStyle.Regular)
             Dim sf As New StringFormat
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
@@ -127,7 +127,7 @@ Partial Public Class MyAutoscanRibbon
 
             ' Body rectangles start at y=24 with height Bounds.Height - 24. The 200x100 popup
             ' therefore leaves 76 pixels for the text.
-            g.DrawString(sTitle, New Font("Segoe UI", 10, FontStyle.Bold), Brushes.Black, New Rectangle(0, 0, e.Bounds.Width, 24), sf)
+            g.DrawString(sTitle, oTitleFont, Brushes.Black, New Rectangle(0, 0, e.Bounds.Width, 24), sf)
             g.DrawLine(Pens.Black, New Point(0, 24), New Point(e.Bounds.Width, 24))
 
             ' A fresh format with the same centred alignment is used for the body text.
@@ -147,7 +147,7 @@ Partial Public Class MyAutoscanRibbon
                                 ' draws therefore start from text that already has line breaks and
                                 ' find no "<br>" left to replace.
                                 oInfoobject.strText = oInfoobject.strText.Replace("<br>", vbNewLine)
-                                g.DrawString(oInfoobject.strText, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                                g.DrawString(oInfoobject.strText, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
                                 Exit Sub
                             End If
 
@@ -165,26 +165,26 @@ Partial Public Class MyAutoscanRibbon
 
                             strTooltipNew = strTooltipNew.Replace("%0", iStats0)
                             strTooltipNew = strTooltipNew.Replace("%1", iStats1)
-                            g.DrawString(strTooltipNew, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                            g.DrawString(strTooltipNew, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
                             Exit Sub
                         Else
                             ' Other helpers draw the tooltip's own text, trimmed, with "<br>" as a
                             ' line break.
                             Dim strTooltipNew As String = e.ToolTipText.Trim()
                             strTooltipNew = strTooltipNew.Replace("<br>", vbNewLine)
-                            g.DrawString(strTooltipNew, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                            g.DrawString(strTooltipNew, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
                             Exit Sub
                         End If
                     Else
                         Dim strTooltipNew As String = e.ToolTipText.Trim()
                         strTooltipNew = strTooltipNew.Replace("<br>", vbNewLine)
-                        g.DrawString(strTooltipNew, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                        g.DrawString(strTooltipNew, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
                         Exit Sub
                     End If
                 Else
                     If TypeOf e.AssociatedControl Is ComboBox Then
                         Dim strTooltipNew As String = e.AssociatedControl.Text.Trim().Replace("<br>", vbNewLine)
-                        g.DrawString(e.AssociatedControl.Text.Trim(), New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                        g.DrawString(strTooltipNew, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
 
                     End If
                     If TypeOf e.AssociatedControl Is TrackBar Then
@@ -192,7 +192,7 @@ Partial Public Class MyAutoscanRibbon
                         If e.AssociatedControl.Tag IsNot Nothing Then
                             Dim oInfoobject As RibbonToolTipHelper = CType(e.AssociatedControl.Tag, RibbonToolTipHelper)
                             oInfoobject.strText = oInfoobject.strText.Replace("<br>", vbNewLine)
-                            g.DrawString(oInfoobject.strText, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                            g.DrawString(oInfoobject.strText, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
                             Exit Sub
                         End If
 
@@ -203,7 +203,7 @@ Partial Public Class MyAutoscanRibbon
                 ' break.
                 Dim strTooltipNew As String = e.ToolTipText.Trim()
                 strTooltipNew = strTooltipNew.Replace("<br>", vbNewLine)
-                g.DrawString(strTooltipNew, New Font("Segoe UI", 10, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
+                g.DrawString(strTooltipNew, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sf)
             End If
 
 
@@ -412,7 +412,7 @@ Partial Public Class MyAutoscanRibbon
     Private Sub WhiteBalanceTooltipMultiline_Draw(sender As Object, e As DrawToolTipEventArgs) Handles WhiteBalanceTooltipMultiline.Draw
         e.DrawBackground()
 
-        Using g As Graphics = e.Graphics
+        Using g As Graphics = e.Graphics, oTitleFont As New Font("Segoe UI", 10, FontStyle.Bold), oTextFont As New Font("Segoe UI", 9, FontStyle.Regular)
             Dim sf As New StringFormat()
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
@@ -435,14 +435,14 @@ Partial Public Class MyAutoscanRibbon
             ToolTipText += m_clsLanguage.GetText("sceye_autowhitebalance_method3", "")
             ToolTipText = ToolTipText.Replace("<br>", vbNewLine)
 
-            g.DrawString(ToolTipTitle, New Font("Segoe UI", 10, FontStyle.Bold), Brushes.Black, New Rectangle(0, 0, e.Bounds.Width, 24), sf)
+            g.DrawString(ToolTipTitle, oTitleFont, Brushes.Black, New Rectangle(0, 0, e.Bounds.Width, 24), sf)
             g.DrawLine(Pens.Black, New Point(0, 24), New Point(e.Bounds.Width, 24))
 
             Dim sfText As New StringFormat()
             sfText.Alignment = StringAlignment.Center
             sfText.LineAlignment = StringAlignment.Center
 
-            g.DrawString(ToolTipText, New Font("Segoe UI", 9, FontStyle.Regular), Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sfText)
+            g.DrawString(ToolTipText, oTextFont, Brushes.Black, New Rectangle(0, 24, e.Bounds.Width, e.Bounds.Height - 24), sfText)
         End Using
 
     End Sub
