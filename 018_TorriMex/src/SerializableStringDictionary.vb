@@ -20,6 +20,7 @@ Public Class SerializableStringDictionary
 
         Dim wasEmpty As Boolean = reader.IsEmptyElement
         reader.Read()
+        If wasEmpty Then Return
 
         While reader.NodeType <> XmlNodeType.EndElement
             reader.ReadStartElement("item")
