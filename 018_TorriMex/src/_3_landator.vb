@@ -113,6 +113,7 @@ Public Class _3_landator
             End Select
 
         End Using
+        drawingPen.Dispose()
         ' Drawing into the bitmap does not invalidate the control, so the outline appears only
         ' after this refresh.
         PictureBox1.Refresh()
