@@ -101,6 +101,7 @@ Public Class _4_Docs
                     G.DrawRectangle(P, m_Rectangle_5)
             End Select
         End Using
+        P.Dispose()
         PictureBox1.Refresh()
     End Sub
 
