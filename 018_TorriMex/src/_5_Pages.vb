@@ -145,6 +145,7 @@ Partial Public Class _5_Pages
                     g.DrawRectangle(Pen1, Me.m_Rectangle_5)
             End Select
         End Using
+        Pen1.Dispose()
 
         PictureBox1.Refresh()
     End Sub
