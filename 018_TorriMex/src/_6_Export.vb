@@ -99,7 +99,7 @@ Public Class _6_Export
         HideRectObjects()
 
         ' A 10 pixel pen straddles the rectangle edge, reaching 5 pixels outside it.
-        Dim Pen_Red As New Pen(Brushes.Red, 10)
+        Using Pen_Red As New Pen(Brushes.Red, 10)
         Using g As Graphics = Graphics.FromImage(PictureBox1.BackgroundImage)
             Select Case NewIndex
                 Case 0 : g.DrawRectangle(Pen_Red, m_Rectangle_1)
@@ -107,6 +107,7 @@ Public Class _6_Export
                 Case 2 : g.DrawRectangle(Pen_Red, m_Rectangle_3)
                 Case 3 : g.DrawRectangle(Pen_Red, m_Rectangle_4)
             End Select
+        End Using
         End Using
         PictureBox1.Refresh()
     End Sub
