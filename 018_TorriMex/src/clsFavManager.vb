@@ -205,10 +205,16 @@ Public Class clsFavManager
                             ' The comparison is case-sensitive, so ".ICO" goes through the Bitmap
                             ' branch.
                             If aFavData.FavIconPath.EndsWith(".ico") Then
-                                Dim anIcon As System.Drawing.Icon = New System.Drawing.Icon(aFavData.FavIconPath) 'Create an icon passing the path to the file as a parameter
-                                m_ImgList.Images.Add(aFavData.FavIconPath, ScaleImage(anIcon.ToBitmap(), 48, 48)) ' Add the icon to the ImageList
+                                Using anIcon As System.Drawing.Icon = New System.Drawing.Icon(aFavData.FavIconPath) 'Create an icon passing the path to the file as a parameter
+                                    Dim anIconBitmap As System.Drawing.Bitmap = anIcon.ToBitmap()
+                                    Dim aScaledImage As System.Drawing.Image = ScaleImage(anIconBitmap, 48, 48)
+                                    m_ImgList.Images.Add(aFavData.FavIconPath, aScaledImage) ' Add the icon to the ImageList
+                                    If aScaledImage IsNot anIconBitmap Then anIconBitmap.Dispose()
+                                End Using
                             Else
-                                m_ImgList.Images.Add(aFavData.FavIconPath, ScaleImage(New System.Drawing.Bitmap(aFavData.FavIconPath), 48, 48))
+                                Using aBitmap As New System.Drawing.Bitmap(aFavData.FavIconPath)
+                                    m_ImgList.Images.Add(aFavData.FavIconPath, ScaleImage(aBitmap, 48, 48))
+                                End Using
                             End If
                         End If
                     End If
