@@ -384,6 +384,7 @@ Public Class clsOptions
         m_iAutistaTwainTransferLimitValue = Integer.MinValue
         m_iAutistaTwainSessionTimeEnabled = Integer.MinValue
         m_iAutistaTwainSessionTimeLimitSeconds = Integer.MinValue
+        m_iTwainParameterPriority = Integer.MinValue
         m_iAmbientOption = Integer.MinValue
     End Sub
 
