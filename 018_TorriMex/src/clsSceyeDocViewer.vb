@@ -140,7 +140,12 @@ Public Class clsSceyeDocViewer
 
             ' Each launch into a panel empties it first, so the previous viewer's controls are
             ' replaced rather than stacked.
+            Dim aOldControls(aPanel.Controls.Count - 1) As Control
+            aPanel.Controls.CopyTo(aOldControls, 0)
             aPanel.Controls.Clear()
+            For Each aOldControl As Control In aOldControls
+                aOldControl.Dispose()
+            Next
 
             m_CloseButton = New Button
             m_CloseButton.Text = ""
@@ -156,6 +161,9 @@ Public Class clsSceyeDocViewer
             aPanel.Controls.Add(m_CloseButton)
             m_CloseButton.Location = New Point(aPanel.Width - m_CloseButton.Width, 0)
             AddHandler aPanel.SizeChanged, AddressOf HandlePanelSizeChanged
+            ' The next launch into this panel disposes this close button, and the handler goes with it.
+            Dim aHostPanel As Panel = aPanel
+            AddHandler m_CloseButton.Disposed, Sub() RemoveHandler aHostPanel.SizeChanged, AddressOf HandlePanelSizeChanged
 
         End If
 
@@ -521,9 +529,9 @@ Public Class clsSceyeDocViewer
     Public Sub AppendItem(strPageIdentifier As String)
 
         Dim lvi As ListViewItem
-        ' The label text is the item count before adding, which equals the new item's 0-based
-        ' index.
-        lvi = m_Listview.Items.Add(m_Listview.Items.Count)
+        ' The label text is the item count before adding plus one, which equals the new item's
+        ' 1-based page number.
+        lvi = m_Listview.Items.Add(m_Listview.Items.Count + 1)
         Me.AppendItem(strPageIdentifier, lvi)
 
     End Sub
@@ -850,8 +858,12 @@ Public Class clsSceyeDocViewer
 
         ' The image box gets a copy, so the loaded bitmap can be disposed right away. The previous
         ' image was already disposed at the top of the method.
-        m_ImageBox.Image = aImage.Clone()
-        aImage.Dispose()
+        If aImage IsNot Nothing Then
+            m_ImageBox.Image = aImage.Clone()
+            aImage.Dispose()
+        Else
+            m_ImageBox.Image = Nothing
+        End If
 
         m_ImageBox.Refresh()
 
@@ -879,7 +891,11 @@ Public Class clsSceyeDocViewer
         ' around the page.
         aViewerData.aImageBox.GridColor = Color.FromArgb(223, 223, 223)
         aViewerData.aImageBox.GridColorAlternate = Color.FromArgb(223, 223, 223)
-        aViewerData.aImageBox.Image = aImage.Clone()
+        If aImage IsNot Nothing Then
+            aViewerData.aImageBox.Image = aImage.Clone()
+        Else
+            aViewerData.aImageBox.Image = Nothing
+        End If
 
         ' Every reload fits the page to the view again, which discards any zoom the user set.
         aViewerData.aImageBox.ZoomToFit()
@@ -887,7 +903,9 @@ Public Class clsSceyeDocViewer
 
         Me.m_strCurrentPageIdentifier = aViewerData.strPageID
 
-        aImage.Dispose()
+        If aImage IsNot Nothing Then
+            aImage.Dispose()
+        End If
 
     End Sub
 
@@ -1209,10 +1227,11 @@ Public Class clsSceyeDocViewer
             m_ContextMenu.Items.Item(6).Enabled = False
         ElseIf strPageStatus.Contains("ALREADYCUT") Then
             m_ContextMenu.Items.Item(5).Enabled = False
+            m_ContextMenu.Items.Item(6).Enabled = m_ImageBox.Image IsNot Nothing
         Else
             If m_ImageBox.Image IsNot Nothing Then
 
-                If m_ImageBox.Image.Width < 100 Or m_ImageBox.Height < 100 Then
+                If m_ImageBox.Image.Width < 100 Or m_ImageBox.Image.Height < 100 Then
                     m_ContextMenu.Items.Item(5).Enabled = False
                 Else
                     m_ContextMenu.Items.Item(5).Enabled = True
