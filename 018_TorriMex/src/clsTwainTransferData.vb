@@ -213,7 +213,7 @@ Public Class clsTwainTransferData
         End If
 
         ' An empty TransferFolder value counts as absent.
-        If strOverwrittenTransferFolder.Length > 0 Then
+        If Not String.IsNullOrEmpty(strOverwrittenTransferFolder) Then
 
             ' Only these three placeholders are expanded, and the match is case-sensitive. For
             ' example, "%temp%" stays literal.
@@ -355,7 +355,7 @@ Public Class clsTwainTransferData
         For iTry As Integer = 0 To 9 Step 1
             If bSuccess = False And iTry < 10 Then
                 Try
-                    Dim rdKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\landator6\Twain\AutoFeed", False)
+                    Using rdKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\landator6\Twain\AutoFeed", False)
                     If Not rdKey Is Nothing Then
                         Dim strKeepAlive As String = rdKey.GetValue("KeepAlive", "0").ToString()
                         Dim strAbortGUI As String = rdKey.GetValue("AbortGUI", "0").ToString()
@@ -378,6 +378,7 @@ Public Class clsTwainTransferData
                         bSuccess = True
 
                     End If
+                    End Using
                 Catch ex As Exception
                 End Try
                 If bSuccess = False Then
