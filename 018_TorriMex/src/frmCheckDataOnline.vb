@@ -194,6 +194,7 @@ Public Class frmCheckDataOnline
         Me.ProgressBarDownload.Visible = True
         Dim bytesIn As Double = Double.Parse(e.BytesReceived.ToString())
         Dim totalBytes As Double = Double.Parse(e.TotalBytesToReceive.ToString())
+        If totalBytes <= 0 Then Return
         Dim percentage As Integer = Integer.Parse(Math.Truncate(bytesIn / totalBytes * 100).ToString())
         Me.ProgressBarDownload.Value = percentage
         Me.ProgressBarDownload.Refresh()
@@ -231,6 +232,7 @@ Public Class frmCheckDataOnline
 
             If bIsImageFileOK Then
                 Try
+                    If File.Exists(pdfplus_filepath) Then File.Delete(pdfplus_filepath)
                     File.Move(m_LensCorrection_tmp_filepath, pdfplus_filepath)
                 Catch ex As Exception
                     If ex.Message IsNot Nothing Then
@@ -269,7 +271,13 @@ Public Class frmCheckDataOnline
 
         End If
 
+        If e.Error IsNot Nothing Then strError = strError & " " & e.Error.Message & " "
+
         If (strError.Trim.Length > 0) Then MsgBox(strError)
+        If (strError.Trim.Length > 0) OrElse Not File.Exists(pdfplus_filepath) Then
+            Me.Cursor = Cursors.Default
+            Return
+        End If
 
         Me.Cursor = Cursors.Default
         MsgBox(m_clsLanguage.GetText("intro_setup_landator_lens_correction_download_successfull", "Download of reference image successfull!"), MsgBoxStyle.Information, "Success")
@@ -302,6 +310,7 @@ Public Class frmCheckDataOnline
             Try
                 File.Delete(m_LensCorrection_tmp_filepath)
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
                 Return False
             End Try
         End If
@@ -311,6 +320,8 @@ Public Class frmCheckDataOnline
         Try
             wClient.DownloadString("http://www.vendor-downloads.example/lenscorrection.php?serial=" & CStr(mSn) & "&status=0")
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
             Return False
         End Try
 
@@ -320,6 +331,7 @@ Public Class frmCheckDataOnline
             AddHandler progress.DownloadFileCompleted, New System.ComponentModel.AsyncCompletedEventHandler(AddressOf client_DownloadCompleted)
             progress.DownloadFileAsync(New Uri(pdfplus_internet_filepath), m_LensCorrection_tmp_filepath)
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MessageBox.Show(ex.Message)
         End Try
 
