@@ -105,7 +105,9 @@ Public Class frmFavourite
             RB_OwnIcon.Checked = True
             RB_OwnIcon.Tag = aFavourite.FavIconPath
             If File.Exists(aFavourite.FavIconPath) Then
-                RB_OwnIcon.Image = ScaleImage(New Bitmap(aFavourite.FavIconPath), 24, 24)
+                Using bmpSource As New Bitmap(aFavourite.FavIconPath)
+                    RB_OwnIcon.Image = ScaleImage(bmpSource, 24, 24)
+                End Using
                 m_strSelectedIconPath = aFavourite.FavIconPath
             End If
         End If
@@ -310,6 +312,7 @@ Public Class frmFavourite
         Else
             ' Komprssion ist anwendbar:
             CBox_lzw.Visible = True
+            TrackBar1.Enabled = Not CBox_lzw.Checked
         End If
     End Sub
 
@@ -491,6 +494,7 @@ Public Class frmFavourite
                 pboxAdd.BorderStyle = BorderStyle.None
                 pboxAdd.Tag = strPath
                 AddHandler pboxAdd.MouseClick, AddressOf PBoxIcon_MouseClick
+                AddHandler pboxAdd.Disposed, AddressOf PBoxIcon_Disposed
                 Me.m_frm_icon.FlowLayoutPanel1.Controls.Add(pboxAdd)
             Next
 
@@ -500,7 +504,9 @@ Public Class frmFavourite
             ' Cancel or an empty selection keeps the current icon and path.
             If Me.m_frm_icon.m_bOK AndAlso Me.m_frm_icon.m_strSelectedPath.Length > 0 Then
                 ' Icon wurde neu geändert:
-                RB_OwnIcon.Image = ScaleImage(New Bitmap(Me.m_frm_icon.m_strSelectedPath), 28, 28)
+                Using bmpSource As New Bitmap(Me.m_frm_icon.m_strSelectedPath)
+                    RB_OwnIcon.Image = ScaleImage(bmpSource, 28, 28)
+                End Using
                 RB_OwnIcon.Tag = Me.m_frm_icon.m_strSelectedPath
                 Me.m_strSelectedIconPath = Me.m_frm_icon.m_strSelectedPath
             End If
@@ -530,6 +536,11 @@ Public Class frmFavourite
         Next
         Me.m_frm_icon.FlowLayoutPanel1.ResumeLayout()
         pbox.BorderStyle = BorderStyle.FixedSingle
+    End Sub
+
+    Private Sub PBoxIcon_Disposed(sender As Object, e As EventArgs)
+        Dim pbox As PictureBox = DirectCast(sender, PictureBox)
+        If pbox.Image IsNot Nothing Then pbox.Image.Dispose()
     End Sub
 
     Private Sub RB_Group1_CheckedChanged(sender As Object, e As EventArgs) Handles RB_Group1.CheckedChanged
