@@ -2,6 +2,7 @@ Public Class frmManualWhiteBalance
     Public Event ValuesChanged(iEnabled As Integer, iRed As Integer, iGreen As Integer, iBlue As Integer, iBrightness As Integer, iSaturation As Integer, iGamma As Integer)
 
     Private m_bLockEvent As Boolean
+    Private m_bHandlersAdded As Boolean
 
     Public Sub New()
         InitializeComponent()
@@ -31,6 +32,7 @@ Public Class frmManualWhiteBalance
         m_bLockEvent = False
         ' Slider changes reach FireEvent only through these handlers, so they are reported only
         ' after SetValues has run.
+        If Not m_bHandlersAdded Then
         AddHandler Me.CheckBox1.CheckedChanged, AddressOf Me.FireEvent
         AddHandler Me.TBar_Red.ValueChanged, AddressOf Me.FireEvent
         AddHandler Me.TBar_Green.ValueChanged, AddressOf Me.FireEvent
@@ -38,6 +40,8 @@ Public Class frmManualWhiteBalance
         AddHandler Me.TBar_Brightness.ValueChanged, AddressOf Me.FireEvent
         AddHandler Me.TBar_Saturation.ValueChanged, AddressOf Me.FireEvent
         AddHandler Me.TBar_Gamma.ValueChanged, AddressOf Me.FireEvent
+            m_bHandlersAdded = True
+        End If
     End Sub
 
     ''' <summary>
@@ -68,7 +72,7 @@ Public Class frmManualWhiteBalance
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
-        If Not m_bLockEvent Then
+        If Not m_bLockEvent AndAlso Not m_bHandlersAdded Then
             FireEvent(Nothing, EventArgs.Empty)
         End If
     End Sub
