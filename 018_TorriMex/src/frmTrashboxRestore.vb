@@ -54,6 +54,7 @@ Public Class frmTrashboxRestore
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         'restore selecteddocuments
+        If m_Trashbox_Multidok Is Nothing Then Exit Sub
         Dim lSelectedDocumentsList As List(Of String) = m_Trashbox_Multidok.GetDocumentSelectionList
         Dim strDocumentIdentifier As String = ""
         ' With nothing selected, the user is warned and the dialog stays open with no result field
