@@ -324,6 +324,7 @@ Public Class clsPdfTask
                     ' Waits with no timeout. The exit code is not read, so results come only from
                     ' job.xml.
                     myProcess.WaitForExit()
+                    myProcess.Dispose()
                     ' Clear first because Load appends to the lists. The object then holds exactly
                     ' what the converter left in job.xml, including Results and ErrorCode.
                     Clear()

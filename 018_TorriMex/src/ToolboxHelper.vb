@@ -916,6 +916,7 @@ Public Class ToolboxHelper
             }
             Dim createBackupProcess As Process = Process.Start(psi)
             createBackupProcess.WaitForExit()
+            createBackupProcess.Dispose()
         End If
 
 

@@ -454,6 +454,7 @@ Public Class clsPdfTask
 
                     ' Blocks the calling thread until scpdf exits, with no timeout.
                     m_process.WaitForExit()
+                    m_process.Dispose()
 
                     ' Clear must come before Load because Load appends to the lists. Without it,
                     ' options and files would appear twice next to the results.
