@@ -36,7 +36,7 @@ Public Class Wrapper
         Dim iRetVal As Integer = -1
 
         ' Clears the handles so that one left from an earlier run is not freed again by Free.
-        ' m_handle_sceyejpeg is not in this list.
+        ' m_handle_sceyejpeg is not in this list; Free clears it.
         m_handle_jpeg62 = IntPtr.Zero
         m_handle_main = IntPtr.Zero
         m_handle_opencv_1 = IntPtr.Zero
@@ -167,6 +167,7 @@ Public Class Wrapper
 
             If m_handle_sceyejpeg <> System.IntPtr.Zero Then
                 FreeLibrary(m_handle_sceyejpeg)
+                m_handle_sceyejpeg = IntPtr.Zero
             End If
 
             If m_handle_jpeg62 <> System.IntPtr.Zero Then
