@@ -219,6 +219,7 @@ Friend Class clsImageProcessing
                         aImageBox.Image = bmpNew
 
                         Dim dChange As Double = bmpOld.Width / bmpNew.Width
+                        bmpOld.Dispose()
 
                         ' Scales the zoom by old width over new width so the page keeps its size
                         ' on screen. For example, an 800 pixel preview at zoom 300 replaced by a
@@ -291,7 +292,7 @@ Friend Class clsImageProcessing
     Public Function CutToClipboard(ByVal iPageIndex As Integer) As Integer
         Dim iRetValue As Integer = -1
 
-        m_wrapper.CutToClipboard(CUInt(iPageIndex))
+        iRetValue = m_wrapper.CutToClipboard(CUInt(iPageIndex))
 
         Return iRetValue
     End Function
@@ -307,14 +308,14 @@ Friend Class clsImageProcessing
             Case 24
                 iWidth_Bytes = iWidth
                 If iWidth_Bytes Mod 4 <> 0 Then
-                    iWidth_Bytes = CInt((CDbl(iWidth_Bytes) / CDbl(4) + 1) * 4)
+                    iWidth_Bytes = (iWidth_Bytes \ 4 + 1) * 4
                 End If
                 iImageBytes = CInt(iWidth_Bytes * iHeight * 3)
                 iRowStride_Bytes = 1
             Case 8
                 iWidth_Bytes = iWidth
                 If iWidth_Bytes Mod 8 <> 0 Then
-                    iWidth_Bytes = CInt((CDbl(iWidth_Bytes) / CDbl(8) + 1) * 8)
+                    iWidth_Bytes = (iWidth_Bytes \ 8 + 1) * 8
                 End If
                 iImageBytes = CInt(iWidth_Bytes * iHeight)
                 iRowStride_Bytes = 2
