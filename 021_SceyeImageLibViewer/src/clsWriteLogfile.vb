@@ -12,6 +12,7 @@ Public Class clsWriteLogfile
 
     Private m_lstLogEntries As List(Of String)
     Private m_objLockList As New Object
+    Private Shared m_objLockFile As New Object
     Private m_strLogPath As String
     Private m_tmrWriteLogFile As Timer
 
@@ -78,24 +79,26 @@ Public Class clsWriteLogfile
         Dim strWriteBuffer As String = ""
         Dim idx As Integer
 
-        SyncLock Me.m_objLockList
-            For idx = 0 To Me.m_lstLogEntries.Count - 1
-                strWriteBuffer += Me.m_lstLogEntries(idx)
-            Next
-            Me.m_lstLogEntries.Clear()
-        End SyncLock
+        SyncLock m_objLockFile
+            SyncLock Me.m_objLockList
+                For idx = 0 To Me.m_lstLogEntries.Count - 1
+                    strWriteBuffer += Me.m_lstLogEntries(idx)
+                Next
+                Me.m_lstLogEntries.Clear()
+            End SyncLock
 
-        ' Only the copy into the buffer is locked, so AddLogEntry callers never wait on the file
-        ' write.
-        If strWriteBuffer.Length > 0 Then
-            Dim strFolder As String = GetFolderFromFullName(Me.m_strLogPath)
-            ' An empty log path yields an empty folder, which never exists, so entries are dropped
-            ' and no file is written.
-            If Directory.Exists(strFolder) Then
-                File.AppendAllText(Me.m_strLogPath, strWriteBuffer)
+            ' Only the copy into the buffer holds the list lock, so AddLogEntry callers never wait
+            ' on the file write.
+            If strWriteBuffer.Length > 0 Then
+                Dim strFolder As String = GetFolderFromFullName(Me.m_strLogPath)
+                ' An empty log path yields an empty folder, which never exists, so entries are dropped
+                ' and no file is written.
+                If Directory.Exists(strFolder) Then
+                    File.AppendAllText(Me.m_strLogPath, strWriteBuffer)
+                End If
+
             End If
-
-        End If
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -116,6 +119,7 @@ Public Class clsWriteLogfile
                     strRetValue = CStr(iResult)
                 End If
             End If
+            rk.Close()
         End If
 
         Return strRetValue
