@@ -238,7 +238,7 @@ Public Class TimingChart
                 If Dif < 0 Then Dif = Dif * -1
                 ' Row centres are 20 px apart and this window is 11 px, so at most one row
                 ' matches.
-                If Dif < 6 Then
+                If Dif < 6 AndAlso group.DrawPosition <> 0 Then
                     FillList(group.GroupID)
                 End If
             Next
@@ -409,7 +409,11 @@ Public Class TimingChart
 
                 Dim difference As Long = 0
                 Dim NewTimeSpan As TimeSpan
-                NewTimeSpan = New TimeSpan(Item.ItemEnd - Item.ItemStart)
+                If Item.ItemEnd = 0 Then
+                    NewTimeSpan = New TimeSpan(Now.Ticks - Item.ItemStart)
+                Else
+                    NewTimeSpan = New TimeSpan(Item.ItemEnd - Item.ItemStart)
+                End If
                 difference = NewTimeSpan.TotalMilliseconds
 
                 NewItem.SubItems.Add(CStr(difference))
