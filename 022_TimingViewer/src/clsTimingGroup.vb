@@ -181,8 +181,8 @@ NextGroup:
             m_current = Nothing
             m_currentIndex = -1
         Else
-            m_current = GroupCollection.First
-            m_currentIndex = 0
+            m_current = Nothing
+            m_currentIndex = -1
         End If
     End Sub
 
