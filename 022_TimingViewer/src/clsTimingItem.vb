@@ -337,8 +337,8 @@ Public Class clsTimingItems
             m_current = Nothing
             m_currentIndex = -1
         Else
-            m_current = TI_Collection.First
-            m_currentIndex = 0
+            m_current = Nothing
+            m_currentIndex = -1
         End If
     End Sub
 
