@@ -80,6 +80,20 @@ Public Class Form1Tests
         Assert.False(f.IsDisposed)
         Assert.False(File.Exists(ConfigFile))
 
+        ' Yes with a save that fails (Config.txt is a folder) warns and keeps the window and its changes
+        Directory.CreateDirectory(ConfigFile)
+        Dim warning As List(Of String) = Nothing
+        AnswerNextWindow("", Sub(box)
+                                 warning = AnswerNextWindow("OK")
+                                 AllControls(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "").Contains("Yes")).PerformClick()
+                             End Sub)
+        f.Close()
+        Pump()
+        Assert.False(f.IsDisposed)
+        Assert.Contains("Sceye barcode configuration", warning)
+        Assert.True(f.CtrlBarcodeConfiguration1.IsDirty)
+        Directory.Delete(ConfigFile)
+
         AnswerNextWindow("Yes")
         f.Close()
         Pump()

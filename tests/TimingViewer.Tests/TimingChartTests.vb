@@ -68,6 +68,8 @@ Public Class TimingChartTests
         Assert.Equal(CStr(CInt(clsTimingRegistryManager.enumStartEntries.mainLoadImage)), scan(0))
         Assert.InRange(CLng(scan(4)), 40, 5000)
         Assert.Contains(rows, Function(r) r(0) = "777" AndAlso r(1) = other)
+        ' an open item shows the time since its start
+        Assert.InRange(CLng(rows.Single(Function(r) r(1) = other)(4)), 0, 60000)
         Assert.Contains(rows, Function(r) r(0) = "778")
         Assert.Contains("777", ListedGroups())
         Assert.Contains("778", ListedGroups())

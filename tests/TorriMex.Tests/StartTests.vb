@@ -100,6 +100,10 @@ Public Class StartTests
         File.WriteAllText(Path.Combine(handshake, "settings.json"), "{""KeepAlive"":0,""AbortGUI"":0,""UserAbort"":0,""TransferReady"":0,""TransferFolder"":""" & transfer & """}")
         Try
             Using s As New OwnStart({"/TRANSFER", "/GREY", "/200DPI", "/LASEROFF"}, openDevices:=True)
+                ' the TWAIN source's config file names no transfer folder: the handshake folder stays in use
+                Dim config As String = Path.Combine(Environment.GetEnvironmentVariable("APPDATA"), "LandatorTwainAutofeed")
+                Directory.CreateDirectory(config)
+                File.WriteAllText(Path.Combine(config, "config.json"), "{""KeepAlive"":0}")
                 Dim f As Form1 = s.Show()
                 Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
                 Pump(1500)
@@ -175,7 +179,7 @@ Public Class StartTests
     Public Sub ConfigFileSwitch_ProfileSettingsReachCameraAndRibbon()
         Dim file As String = Path.Combine(NewTempFolder(), "profile.xml")
         Dim target As String = NewTempFolder()
-        Call New ConfigFile With {.DPI = 150, .Color = 2, .Laser = 0, .Light = 0, .Filename = "Profile", .Path = target}.Save(file)
+        Call New ConfigFile With {.DPI = 150, .Color = 2, .Laser = 0, .Light = 0, .Filter = 1, .Filename = "Profile", .Path = target}.Save(file)
         Using s As New OwnStart({file}, openDevices:=True)
             Dim f As Form1 = s.Show()
             Assert.True(WaitFor(Function() f.CamControl1.GetConnectionStatus() = 3))
@@ -183,6 +187,7 @@ Public Class StartTests
             Dim cam As SimulatedCamera = f.CamControl1.Device
             Assert.True(FieldOf(Of Boolean)(f, "m_bUseConfigFile"))
             Assert.Equal({150, 2, 0, 0}, {cam.SaveDPI, cam.SaveColorMode, cam.Laser, cam.LED})
+            Assert.Equal(2, cam.Filter) ' the profile's filter 1 (high contrast) is sent as 64
             Assert.Equal("Profile", f.MyAutoscanRibbon1.TBox_Sceye_Autoname.Text)
             Assert.Equal(target, FieldOf(Of String)(f, "m_strLastTargetFolder"))
         End Using
@@ -332,6 +337,10 @@ Public Class StartTests
         Dim other As New Threading.Thread(Sub()
                                               Try
                                                   Using s As New OwnStart({}, openDevices:=False), boxes As New MessageBoxAnswers()
+                                                      ' the running first instance's token
+                                                      Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(DocsAndPagesKey)
+                                                          key.SetValue("Running", "1")
+                                                      End Using
                                                       Try
                                                           s.Show()
                                                       Catch ex As ObjectDisposedException ' Mono disposes the window in Close()
@@ -348,6 +357,7 @@ Public Class StartTests
         Assert.True(WaitFor(Function() Not other.IsAlive, 120000))
         Assert.Null(failure)
         Assert.Contains("Another instance of Landator Docs&Pages is already running", texts)
+        Assert.DoesNotContain(texts, Function(t) t IsNot Nothing AndAlso t.StartsWith("A problem occurred while opening the sceye docs&pages workspace."))
         Assert.True(closed)
     End Sub
 

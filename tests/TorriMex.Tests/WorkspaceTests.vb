@@ -156,6 +156,13 @@ Public Class WorkspaceTests
         Assert.Equal("Contract 2026", TB.GetDocumentName(merged))
         Assert.False(tb1.Visible)
         Assert.Equal(failures, TorriMexApp.Errors.Count)
+
+        ' Split with no document checked or focused changes nothing
+        MD.ResetAllCheckboxes()
+        MD.UpdateDocFocus("")
+        Dim ids As List(Of String) = DocIds()
+        Ribbon(Btn.ButtonDocumentSplit)
+        Assert.Equal(ids, DocIds())
     End Sub
 
     <Fact>
@@ -171,6 +178,12 @@ Public Class WorkspaceTests
     End Sub
 
     Private Sub Trashbox_DeleteRestoreClearAndFullWarning_Run()
+        ' restore clicked before the dialog has built its list does nothing
+        Using d As New frmTrashboxRestore(FieldOf(Of JustScan.Telratro.ClsLanguage)(F, "m_clsLanguage"), TB, FieldOf(Of clsEasyGUI)(F, "m_EasyGUI"), F)
+            CallOf(d, "Button1_Click", d.Button1, EventArgs.Empty)
+            Assert.False(d.m_bDocumentsRestored)
+        End Using
+
         Dim a As String = Scan(), b As String = Scan()
         Dim name As String = TB.GetDocumentName(a)
         Dim trash As Integer = TrashCount()
@@ -520,6 +533,7 @@ Public Class WorkspaceTests
             CallOf(F, "Cam_ChangeOrientation", Form1.CamOrientation.CamOrientationNormal, True)
             F.Btn_ScannerOrientation.PerformClick()
             Assert.Equal({1, "Right"}, New Object() {cam.Orientation, TB.GetSetting("Orientation", "")})
+            Assert.True(WaitFor(Function() F.CamControl1.Width > F.CamControl1.Height, 3000), $"the turned preview is {F.CamControl1.Size}")
         Finally
             CallOf(F, "Cam_ChangeOrientation", Form1.CamOrientation.CamOrientationNormal, True)
             CallOf(F, "MyAutoscanRibbon1_ComboBoxSelectionChanged", MyAutoscanRibbon.ComboBoxIdentifier.Resolution, 3)

@@ -112,7 +112,8 @@ Public Class CamControlTests
     Public Sub SettingsAreKeptInTheRegistryForTheNextStart()
         Dim c As CamControl = Open()
         ChooseEverything(c)
-        Assert.True(WaitFor(Function() Camera(c).Orientation = 3))
+        c.SetContrast(0)
+        Assert.True(WaitFor(Function() Camera(c).Orientation = 3 AndAlso Camera(c).Contrast = 0))
         c.ExitControl()
 
         Using app As RegistryKey = Registry.CurrentUser.OpenSubKey(MenuKey & "\" & m_app)
@@ -124,6 +125,8 @@ Public Class CamControlTests
         Assert.True(WaitFor(Function() cam.Orientation = 3), $"orientation {cam.Orientation} {c.MainMenuButton_Orientation.Visible}")
         Assert.Equal({2, 200, 2, 0}, {cam.SaveColorMode, cam.SaveDPI, cam.Filter, cam.Laser})
         Assert.True(d.GraustufenToolStripMenuItem.Checked)
+        ' a stored contrast of 0 is sent to the new camera (which starts at 50) as well
+        Assert.True(WaitFor(Function() cam.Contrast = 0), $"contrast {cam.Contrast}")
     End Sub
 
     <Fact>
@@ -150,6 +153,12 @@ Public Class CamControlTests
             Assert.True(right.GetPixel(15, 20).R < 50, "the right page is the black half")
         End Using
         Assert.Equal({"one.jpg", "book_left.jpg", "page 0", "book_right.jpg", "page 1"}, ready)
+
+        ' a capture that fails (no image in front of the camera) leaves no earlier file under the target's names
+        File.WriteAllText(Path.Combine(m_folder, "book.jpg"), "an earlier scan")
+        Environment.SetEnvironmentVariable(SimulatedCamera.ImagesVariable, Path.Combine(m_folder, "missing.png"))
+        Assert.Equal(-1L, c.GetFrameSync(Path.Combine(m_folder, "book.jpg")))
+        Assert.Empty(Directory.GetFiles(m_folder, "book*"))
     End Sub
 
     <Fact>
