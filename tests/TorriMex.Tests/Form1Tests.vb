@@ -1,4 +1,4 @@
-' Issue 13: TorriMex starts to its main window as users run it.
+' TorriMex starts to its main window as users run it.
 Imports Microsoft.Win32
 Imports SC_MVCAM1Lib
 Imports Xunit
@@ -40,7 +40,7 @@ Public Class Form1Tests
             f.Show()
             Assert.True(WaitFor(Function() wizard.Count > 0, 60000), "the first-steps wizard did not open")
             Pump(1500)
-            ' the logo/version panel sized itself in a loop with its cell, keeping the window busy (issue 31.1)
+            ' the logo/version panel sized itself in a loop with its cell, keeping the window busy
             Assert.InRange(logoSizeChanges, 0, 10)
 
             Assert.True(f.Visible AndAlso f.MyAutoscanRibbon1.Visible)

@@ -1,4 +1,4 @@
-' Issue 15: the licence panel of the options dialog (ctrlSceyeLicense / ctrlSceyeSetup) and the
+' The licence panel of the options dialog (ctrlSceyeLicense / ctrlSceyeSetup) and the
 ' manual licence entry. The licence checks stay in force: the engine validates no key and the
 ' licence server stand-in refuses, so these tests walk the refusal paths.
 Imports System.IO

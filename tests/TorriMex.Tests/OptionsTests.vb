@@ -1,4 +1,4 @@
-' Issue 15: the options dialog, the licence panel and the other jobs of TorriMex beyond the
+' The options dialog, the licence panel and the other jobs of TorriMex beyond the
 ' workspace, each run through Form1 as the program joins it (the shared main window of TorriMexApp).
 Imports System.IO
 Imports Xunit

@@ -1,4 +1,4 @@
-' Issue 15: the jobs that depend on how TorriMex is started: command-line switches and the TWAIN
+' The jobs that depend on how TorriMex is started: command-line switches and the TWAIN
 ' transfer mode (/TRANSFER), the crash-token repair prompt, the single-instance notice and the
 ' background worker that starts the timing monitor. Each start is a main window of its own, with its
 ' own user folder, beside the shared one (TorriMexApp), which stays open.
@@ -151,7 +151,7 @@ Public Class StartTests
             Dim f As Form1 = s.Show()
             Dim o As clsOptions = FieldOf(Of clsOptions)(f, "m_Options")
             Assert.Equal({"fr", "Outlook"}, {o.OCRLanguage, FieldOf(Of ToolboxHelper)(f, "m_toolboxHelper").GetSetting("MailClient", "")})
-            ' the whole window, sidebar included, is in the language in use after the start (issue 31.2)
+            ' the whole window, sidebar included, is in the language in use after the start
             Dim lng As JustScan.Telratro.ClsLanguage = FieldOf(Of JustScan.Telratro.ClsLanguage)(f, "m_clsLanguage")
             Assert.Equal("German", lng.GetCurrentLanguageName)
             Assert.Equal({"Öffnen", "Speichern unter", "Drucken", "E-Mail"}, f.LV_Print_and_Email.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))

@@ -1,4 +1,4 @@
-' Issue 14: the workspace jobs of TorriMex (scan, documents, viewer, export, favourites, print,
+' The workspace jobs of TorriMex (scan, documents, viewer, export, favourites, print,
 ' mail), each run through Form1 and MultiDok as the program joins them (the shared main window of
 ' TorriMexApp, camera and engine opened behind their licence checks).
 Imports System.IO
