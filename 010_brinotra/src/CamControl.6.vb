@@ -497,14 +497,14 @@ Partial Public Class CamControl
                                        ByRef dRetVal1 As Double,
                                        ByRef dRetVal2 As Double)
 
-        Dim iCounter As Integer = -1
-        Dim iCounter2 As Integer = -1
-        Dim iCounter3 As Integer = -1
-        Dim iCounter4 As Integer = -1
-        Dim iCounter5 As Integer = -1
-        Dim iCounter6 As Integer = -1
-        Dim iCounter7 As Integer = -1
-        Dim iCounter8 As Integer = -1
+        Dim iState1 As Integer = -1
+        Dim iState2 As Integer = -1
+        Dim iState3 As Integer = -1
+        Dim iState4 As Integer = -1
+        Dim iState5 As Integer = -1
+        Dim iState6 As Integer = -1
+        Dim iState7 As Integer = -1
+        Dim iState8 As Integer = -1
         Dim sReturn1 As String = ""
         Dim sReturn2 As String = ""
         Dim dReturn1 As Double = 0
@@ -515,35 +515,35 @@ Partial Public Class CamControl
         If iQueryType < 1000 Then
             'screen rendering state
             SyncLock m_objSyncLockOCXCall
-                AxCamera.GetInternalState(iQueryType, iCounter, iCounter2, iCounter3, iCounter4, iCounter5, iCounter6, iCounter7, iCounter8, sReturn1, sReturn2, dReturn1, dReturn2)
+                AxCamera.GetInternalState(iQueryType, iState1, iState2, iState3, iState4, iState5, iState6, iState7, iState8, sReturn1, sReturn2, dReturn1, dReturn2)
             End SyncLock
 
             'return 100, 200, 300 or 400 dpi from the user settings
             If iQueryType = 4 Then
                 ' Resolution 1 to 4 maps to dpi. For example, 3 becomes 300. This replaces
                 ' whatever the camera reported in the third value.
-                iCounter3 = m_CamMenuUserSettings.Resolution * 100
+                iState3 = m_CamMenuUserSettings.Resolution * 100
 
                 'autocropping state from the user settings
                 If m_CamMenuUserSettings.AutoCrop > 0 And m_CamMenuUserSettings.AutoCrop < 3 Then
-                    iCounter7 = 1
+                    iState7 = 1
                 ElseIf m_CamMenuUserSettings.AutoCrop = 3 Then
-                    iCounter7 = 3
+                    iState7 = 3
                 ElseIf m_CamMenuUserSettings.AutoCrop > 3 Then
-                    iCounter7 = 4
+                    iState7 = 4
                 Else
-                    iCounter7 = 0
+                    iState7 = 0
                 End If
             End If
 
-            iRetVal1 = iCounter
-            iRetVal2 = iCounter2
-            iRetVal3 = iCounter3
-            iRetVal4 = iCounter4
-            iRetVal5 = iCounter5
-            iRetVal6 = iCounter6
-            iRetVal7 = iCounter7
-            iRetVal8 = iCounter8
+            iRetVal1 = iState1
+            iRetVal2 = iState2
+            iRetVal3 = iState3
+            iRetVal4 = iState4
+            iRetVal5 = iState5
+            iRetVal6 = iState6
+            iRetVal7 = iState7
+            iRetVal8 = iState8
             strRetVal1 = sReturn1
             strRetval2 = sReturn2
             dRetVal1 = dReturn1

@@ -583,12 +583,12 @@ Partial Public Class Form1
         End If
 
         'Scantime summarize
-        Dim vdateAfterScan As DateTime = DateTime.Now
-        Dim nammer_int As Integer = 14
+        Dim dateAfterScan As DateTime = DateTime.Now
+        Dim iLongScanSeconds As Integer = 14
         If (bSetLongScan) Then
-            nammer_int = 18
+            iLongScanSeconds = 18
         End If
-        If CInt(Math.Abs(DateDiff(DateInterval.Second, dateBeforeScan, vdateAfterScan))) > nammer_int And MyAutoscanRibbon1.RButton_Extras_Timescan.ToggleState = False Then
+        If CInt(Math.Abs(DateDiff(DateInterval.Second, dateBeforeScan, dateAfterScan))) > iLongScanSeconds And MyAutoscanRibbon1.RButton_Extras_Timescan.ToggleState = False Then
             'show frmNotice with the 'long scan' information
             Dim longScanNotice As New frmNotice()
             longScanNotice.Text = "Sceye Docs&Pages"

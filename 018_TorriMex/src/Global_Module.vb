@@ -198,13 +198,13 @@ Public Class clsPdfTask
                         Me.AddResult(xList(i).InnerText)
                     Next
                 End If
-                Dim xisEC As XmlNode = xJob.SelectSingleNode("ErrorCode")
-                If Not xisEC Is Nothing Then
-                    m_strErrorCode = xisEC.InnerText
+                Dim xErrorCode As XmlNode = xJob.SelectSingleNode("ErrorCode")
+                If Not xErrorCode Is Nothing Then
+                    m_strErrorCode = xErrorCode.InnerText
                 End If
-                Dim xisED As XmlNode = xJob.SelectSingleNode("ErrorDescription")
-                If Not xisED Is Nothing Then
-                    m_strErrorDescription = xisED.InnerText
+                Dim xErrorDescription As XmlNode = xJob.SelectSingleNode("ErrorDescription")
+                If Not xErrorDescription Is Nothing Then
+                    m_strErrorDescription = xErrorDescription.InnerText
                 End If
 
                 iRetv = 0
@@ -279,14 +279,14 @@ Public Class clsPdfTask
             xmlResults.AppendChild(xmlResult)
         Next
         xmlJob.AppendChild(xmlResults)
-        Dim xecToken As XmlElement = xml.CreateElement("ErrorCode")
-        xecToken.AppendChild(xml.CreateTextNode(m_strErrorCode))
-        xmlJob.AppendChild(xecToken)
-        Dim xedToken As XmlElement = xml.CreateElement("ErrorDescription")
+        Dim xmlErrorCode As XmlElement = xml.CreateElement("ErrorCode")
+        xmlErrorCode.AppendChild(xml.CreateTextNode(m_strErrorCode))
+        xmlJob.AppendChild(xmlErrorCode)
+        Dim xmlErrorDescription As XmlElement = xml.CreateElement("ErrorDescription")
         If m_strErrorDescription.Length > 0 Then
-            xedToken.AppendChild(xml.CreateTextNode(m_strErrorDescription))
+            xmlErrorDescription.AppendChild(xml.CreateTextNode(m_strErrorDescription))
         End If
-        xmlJob.AppendChild(xedToken)
+        xmlJob.AppendChild(xmlErrorDescription)
 
         ' xmlJob is already the root; appending it again moves it to the same last place, so there
         ' is still one Job element.

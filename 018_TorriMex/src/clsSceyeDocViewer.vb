@@ -191,43 +191,43 @@ Public Class clsSceyeDocViewer
         m_Listview.MultiSelect = False
         aLayoutPanel.Controls.Add(m_Listview, 0, 2)
 
-        Dim aLayoutPanel3 As New TableLayoutPanel
-        aLayoutPanel3.Width = 300
-        aLayoutPanel3.Height = 80
+        Dim aEditToolsLayoutPanel As New TableLayoutPanel
+        aEditToolsLayoutPanel.Width = 300
+        aEditToolsLayoutPanel.Height = 80
 
-        aLayoutPanel3.Anchor = AnchorStyles.None
-        aLayoutPanel3.BackColor = aLayoutPanel.BackColor
-        aLayoutPanel3.ColumnStyles.Clear()
-        aLayoutPanel3.RowStyles.Clear()
+        aEditToolsLayoutPanel.Anchor = AnchorStyles.None
+        aEditToolsLayoutPanel.BackColor = aLayoutPanel.BackColor
+        aEditToolsLayoutPanel.ColumnStyles.Clear()
+        aEditToolsLayoutPanel.RowStyles.Clear()
 
-        aLayoutPanel3.RowStyles.Add(New RowStyle(SizeType.Absolute, 80))
-        aLayoutPanel3.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 120))
-        aLayoutPanel3.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 180))
+        aEditToolsLayoutPanel.RowStyles.Add(New RowStyle(SizeType.Absolute, 80))
+        aEditToolsLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 120))
+        aEditToolsLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 180))
 
-        Dim aLayoutPanel33 As New TableLayoutPanel
-        aLayoutPanel33.Width = 120
-        aLayoutPanel33.Height = 80
+        Dim aRotateLayoutPanel As New TableLayoutPanel
+        aRotateLayoutPanel.Width = 120
+        aRotateLayoutPanel.Height = 80
 
-        aLayoutPanel33.RowStyles.Add(New RowStyle(SizeType.Absolute, 20))
-        aLayoutPanel33.RowStyles.Add(New RowStyle(SizeType.Absolute, 60))
+        aRotateLayoutPanel.RowStyles.Add(New RowStyle(SizeType.Absolute, 20))
+        aRotateLayoutPanel.RowStyles.Add(New RowStyle(SizeType.Absolute, 60))
 
-        aLayoutPanel33.Margin = New Padding(0)
-        aLayoutPanel33.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
-        aLayoutPanel33.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        aRotateLayoutPanel.Margin = New Padding(0)
+        aRotateLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        aRotateLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
 
-        Dim aLayoutPanel333 As New TableLayoutPanel
-        aLayoutPanel333.Width = 180
-        aLayoutPanel333.Height = 80
+        Dim aBorderRemovalLayoutPanel As New TableLayoutPanel
+        aBorderRemovalLayoutPanel.Width = 180
+        aBorderRemovalLayoutPanel.Height = 80
 
-        aLayoutPanel333.RowStyles.Add(New RowStyle(SizeType.Absolute, 20))
-        aLayoutPanel333.RowStyles.Add(New RowStyle(SizeType.Absolute, 60))
+        aBorderRemovalLayoutPanel.RowStyles.Add(New RowStyle(SizeType.Absolute, 20))
+        aBorderRemovalLayoutPanel.RowStyles.Add(New RowStyle(SizeType.Absolute, 60))
 
-        aLayoutPanel333.Margin = New Padding(0)
-        aLayoutPanel333.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
-        aLayoutPanel333.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
-        aLayoutPanel333.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        aBorderRemovalLayoutPanel.Margin = New Padding(0)
+        aBorderRemovalLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        aBorderRemovalLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        aBorderRemovalLayoutPanel.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
 
-        aLayoutPanel3.Margin = New Padding(0)
+        aEditToolsLayoutPanel.Margin = New Padding(0)
 
         Dim btnRotate_Left As New Button
         Dim btnRotate_Right As New Button
@@ -253,37 +253,37 @@ Public Class clsSceyeDocViewer
         btnBorderRemovalIncrement.Anchor = AnchorStyles.None
         btnBorderRemovalReset.Anchor = AnchorStyles.None
 
-        aLayoutPanel.Controls.Add(aLayoutPanel3, 0, 1)
+        aLayoutPanel.Controls.Add(aEditToolsLayoutPanel, 0, 1)
 
-        aLayoutPanel33.Controls.Add(btnRotate_Left, 0, 1)
-        aLayoutPanel33.Controls.Add(btnRotate_Right, 1, 1)
+        aRotateLayoutPanel.Controls.Add(btnRotate_Left, 0, 1)
+        aRotateLayoutPanel.Controls.Add(btnRotate_Right, 1, 1)
 
-        aLayoutPanel3.Controls.Add(aLayoutPanel33, 0, 0)
+        aEditToolsLayoutPanel.Controls.Add(aRotateLayoutPanel, 0, 0)
 
-        aLayoutPanel333.Controls.Add(btnBorderRemovalDecrement, 0, 1)
-        aLayoutPanel333.Controls.Add(btnBorderRemovalIncrement, 1, 1)
-        aLayoutPanel333.Controls.Add(btnBorderRemovalReset, 2, 1)
+        aBorderRemovalLayoutPanel.Controls.Add(btnBorderRemovalDecrement, 0, 1)
+        aBorderRemovalLayoutPanel.Controls.Add(btnBorderRemovalIncrement, 1, 1)
+        aBorderRemovalLayoutPanel.Controls.Add(btnBorderRemovalReset, 2, 1)
 
-        Dim l1 As New Label
-        l1.Text = "manuelle Randentfernung"
-        l1.TextAlign = ContentAlignment.MiddleCenter
-        l1.AutoSize = False
-        l1.Dock = DockStyle.Fill
-        aLayoutPanel333.Controls.Add(l1, 0, 0)
-        aLayoutPanel333.SetColumnSpan(l1, 3)
+        Dim lblBorderRemoval As New Label
+        lblBorderRemoval.Text = "manuelle Randentfernung"
+        lblBorderRemoval.TextAlign = ContentAlignment.MiddleCenter
+        lblBorderRemoval.AutoSize = False
+        lblBorderRemoval.Dock = DockStyle.Fill
+        aBorderRemovalLayoutPanel.Controls.Add(lblBorderRemoval, 0, 0)
+        aBorderRemovalLayoutPanel.SetColumnSpan(lblBorderRemoval, 3)
 
-        Dim l2 As New Label
-        l2.Text = "Rotation um 90°"
-        l2.TextAlign = ContentAlignment.MiddleCenter
-        l2.AutoSize = False
-        l2.Dock = DockStyle.Fill
-        aLayoutPanel33.Controls.Add(l2, 0, 0)
-        aLayoutPanel33.SetColumnSpan(l2, 2)
+        Dim lblRotate As New Label
+        lblRotate.Text = "Rotation um 90°"
+        lblRotate.TextAlign = ContentAlignment.MiddleCenter
+        lblRotate.AutoSize = False
+        lblRotate.Dock = DockStyle.Fill
+        aRotateLayoutPanel.Controls.Add(lblRotate, 0, 0)
+        aRotateLayoutPanel.SetColumnSpan(lblRotate, 2)
 
-        aLayoutPanel3.Controls.Add(aLayoutPanel333, 1, 0)
+        aEditToolsLayoutPanel.Controls.Add(aBorderRemovalLayoutPanel, 1, 0)
 
-        aLayoutPanel333.Dock = DockStyle.Fill
-        aLayoutPanel33.Dock = DockStyle.Fill
+        aBorderRemovalLayoutPanel.Dock = DockStyle.Fill
+        aRotateLayoutPanel.Dock = DockStyle.Fill
 
         btnRotate_Left.Dock = DockStyle.None
         btnRotate_Right.Dock = DockStyle.None
@@ -291,13 +291,13 @@ Public Class clsSceyeDocViewer
         btnBorderRemovalIncrement.Dock = DockStyle.None
         btnBorderRemovalReset.Dock = DockStyle.None
 
-        aLayoutPanel3.Dock = DockStyle.None
+        aEditToolsLayoutPanel.Dock = DockStyle.None
 
-        AddHandler btnRotate_Left.Click, AddressOf Handler_Button1_Clicked
-        AddHandler btnRotate_Right.Click, AddressOf Handler_Button2_Clicked
-        AddHandler btnBorderRemovalDecrement.Click, AddressOf Handler_Button3_Clicked
-        AddHandler btnBorderRemovalIncrement.Click, AddressOf Handler_Button4_Clicked
-        AddHandler btnBorderRemovalReset.Click, AddressOf Handler_Button5_Clicked
+        AddHandler btnRotate_Left.Click, AddressOf Handler_RotateLeft_Clicked
+        AddHandler btnRotate_Right.Click, AddressOf Handler_RotateRight_Clicked
+        AddHandler btnBorderRemovalDecrement.Click, AddressOf Handler_BorderRemovalDecrement_Clicked
+        AddHandler btnBorderRemovalIncrement.Click, AddressOf Handler_BorderRemovalIncrement_Clicked
+        AddHandler btnBorderRemovalReset.Click, AddressOf Handler_BorderRemovalReset_Clicked
 
         ' A missing icon file makes the Bitmap constructor throw, so the viewer would not open.
         btnRotate_Left.BackgroundImage = New Bitmap(IO.Path.Combine(My.Application.Info.DirectoryPath, "icons", "new icons", "rotate-counterclockwise_48x48.png"))
@@ -721,7 +721,7 @@ Public Class clsSceyeDocViewer
 
     'Buttons für Seiten drehen
 
-    Private Sub Handler_Button1_Clicked()
+    Private Sub Handler_RotateLeft_Clicked()
 
         ' RaiseEvent runs the host's handlers synchronously, so the edit is applied before the
         ' page is reloaded below.
@@ -740,7 +740,7 @@ Public Class clsSceyeDocViewer
 
     End Sub
 
-    Private Sub Handler_Button2_Clicked()
+    Private Sub Handler_RotateRight_Clicked()
 
         RaiseEvent PageEditCommand("RotateRight90", m_strDocIdentifier, m_strCurrentPageIdentifier, m_iCurrentPageIndex, -1)
 
@@ -757,7 +757,7 @@ Public Class clsSceyeDocViewer
 
     End Sub
 
-    Private Sub Handler_Button3_Clicked()
+    Private Sub Handler_BorderRemovalDecrement_Clicked()
 
         RaiseEvent PageEditCommand("BorderRemovalDecrement", m_strDocIdentifier, m_strCurrentPageIdentifier, m_iCurrentPageIndex, -1)
 
@@ -774,7 +774,7 @@ Public Class clsSceyeDocViewer
 
     End Sub
 
-    Private Sub Handler_Button4_Clicked()
+    Private Sub Handler_BorderRemovalIncrement_Clicked()
 
         RaiseEvent PageEditCommand("BorderRemovalIncrement", m_strDocIdentifier, m_strCurrentPageIdentifier, m_iCurrentPageIndex, -1)
 
@@ -791,7 +791,7 @@ Public Class clsSceyeDocViewer
 
     End Sub
 
-    Private Sub Handler_Button5_Clicked()
+    Private Sub Handler_BorderRemovalReset_Clicked()
 
         RaiseEvent PageEditCommand("BorderRemovalReset", m_strDocIdentifier, m_strCurrentPageIdentifier, m_iCurrentPageIndex, -1)
 
@@ -953,19 +953,19 @@ Public Class clsSceyeDocViewer
                    e.KeyCode = Keys.Oemplus Or _
                    e.KeyCode = Keys.F8 Then
 
-                Handler_Button4_Clicked()
+                Handler_BorderRemovalIncrement_Clicked()
 
             ElseIf e.KeyCode = Keys.Subtract Or _
                    e.KeyCode = Keys.OemMinus Or _
                    e.KeyCode = Keys.F7 Then
 
-                Handler_Button3_Clicked()
+                Handler_BorderRemovalDecrement_Clicked()
 
             ElseIf (e.KeyCode = Keys.NumPad0 Or e.KeyCode = Keys.D0) And Not e.Control Then
 
                 ' Ctrl+0 is excluded from this shortcut and does not trigger a border removal
                 ' reset.
-                Handler_Button5_Clicked()
+                Handler_BorderRemovalReset_Clicked()
 
             ElseIf e.KeyCode = Keys.Left Then
 

@@ -170,12 +170,12 @@ Public Class TimingChart
         PanelInnerChart.Height = PanelChart.Height - SystemInformation.HorizontalScrollBarHeight
         PanelInnerChart.Top = 0
 
-        Dim test As Double
+        Dim PixelsPerSecond As Double
         Dim NewWidth As Integer
         ' ChartSpeed is milliseconds per pixel, so the width holds 70 seconds. Example: 50 gives
         ' 20 px/s and 1400 px, while 10 gives 7000 px.
-        test = 1000 / ChartSpeed
-        NewWidth = test * 70
+        PixelsPerSecond = 1000 / ChartSpeed
+        NewWidth = PixelsPerSecond * 70
 
         PanelInnerChart.Width = NewWidth
         PanelInnerChart.Left = 0
@@ -263,7 +263,7 @@ Public Class TimingChart
             PanelChart.HorizontalScroll.Enabled = True
         End If
 
-        Dim TickTest As TimeSpan
+        Dim RunningTime As TimeSpan
 
         Dim bTimeRemaining As Boolean
         bTimeRemaining = True
@@ -275,11 +275,11 @@ Public Class TimingChart
 
         SecViewWidth = 1000 / ChartSpeed
 
-        TickTest = New TimeSpan(RunningTickCounter)
+        RunningTime = New TimeSpan(RunningTickCounter)
         ' The millisecond part of the current second, in pixels, shifts the one-per-second
         ' gridlines so they scroll. Example: 300 ms at speed 50 gives 6, so the lines fall at
         ' 1394, 1374, and so on.
-        PenPosition = TickTest.Milliseconds / ChartSpeed
+        PenPosition = RunningTime.Milliseconds / ChartSpeed
 
         Dim DrawX As Integer
         DrawX = 0
