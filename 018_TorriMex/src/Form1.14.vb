@@ -325,7 +325,7 @@ Partial Public Class Form1
         ' And evaluates every operand, so IsFastActionOK always runs and fills the identifier. A
         ' fast scan needs connection status 3 and arm status 0; otherwise the favourite's files
         ' are transferred directly.
-        If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And CamControl1.GetConnectionStatus() = 3 And m_iCamArmStatus = 0 Then
+        If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And CamControl1.GetConnectionStatus() = SC_MVCAM1Lib.SCConnectionStatus.ccConnected And m_iCamArmStatus = 0 Then
             m_strFastScan_DocIdentifier = strFastActionDocIdentifier
             m_iFastScan_Mode = 10                                       '10 means that the fastaction-run goes through the whole scan-save-trashbox path.
             Me.Cursor = Cursors.WaitCursor
@@ -357,7 +357,7 @@ Partial Public Class Form1
 
         Dim strFastActionDocIdentifier As String = ""
 
-        If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And CamControl1.GetConnectionStatus() = 3 And m_iCamArmStatus = 0 Then
+        If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And CamControl1.GetConnectionStatus() = SC_MVCAM1Lib.SCConnectionStatus.ccConnected And m_iCamArmStatus = 0 Then
             m_strFastScan_DocIdentifier = strFastActionDocIdentifier
             m_iFastScan_Mode = 10                                       '10 means that the fastaction-run goes through the whole scan-save-trashbox path.
             Me.Cursor = Cursors.WaitCursor
@@ -435,19 +435,19 @@ Partial Public Class Form1
         ' Colours the resolution panel orange while the chosen DPI differs from the original
         ' auto-feed DPI. An unknown index counts as 100.
         If aComboBoxIdentifier = MyAutoscanRibbon.ComboBoxIdentifier.Resolution And m_bAutoFeedGUI = True And m_bAutoFeedResolutionSet = True Then
-            Dim resolution As Integer = 100
+            Dim resolution As Integer = ScanDPI.Scan_100
 
             Select Case iValue
                 Case 0
-                    resolution = 100
+                    resolution = ScanDPI.Scan_100
                 Case 1
-                    resolution = 150
+                    resolution = ScanDPI.Scan_150
                 Case 2
-                    resolution = 200
+                    resolution = ScanDPI.Scan_200
                 Case 3
-                    resolution = 300
+                    resolution = ScanDPI.Scan_300
                 Case 4
-                    resolution = 400
+                    resolution = ScanDPI.Scan_400
             End Select
 
             If resolution <> m_iAutoFeedDPI_Original Then
@@ -621,13 +621,13 @@ Partial Public Class Form1
             ' FilterIndex is 1-based in the order of the Filter string: 1 tif, 2 pdf, 3 jpg.
             ' Favourite types 1 and 2 both open on pdf, and any other type keeps the dialog's
             ' default.
-            Case 0
+            Case FavData.E_FAVTYPE.FavTiff
                 oFileDialog.FilterIndex = 1
-            Case 3
+            Case FavData.E_FAVTYPE.FavJpg
                 oFileDialog.FilterIndex = 3
-            Case 1
+            Case FavData.E_FAVTYPE.FavPdf
                 oFileDialog.FilterIndex = 2
-            Case 2
+            Case FavData.E_FAVTYPE.FavPdfPlus
                 oFileDialog.FilterIndex = 2
         End Select
 
@@ -711,7 +711,7 @@ Partial Public Class Form1
             ' Row 0 (Import) never starts a fast scan. For rows 1 to 3 the row index becomes the
             ' fast scan mode, which is kept apart from the 10 used by favourites. A row with an
             ' empty ImageKey does nothing.
-            If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And LV_Print_and_Email.SelectedItems(0).ImageKey <> "" And LV_Print_and_Email.SelectedItems(0).Index <> 0 And CamControl1.GetConnectionStatus() = 3 And m_iCamArmStatus = 0 Then
+            If m_MultiDok.IsFastActionOK(strFastActionDocIdentifier) And LV_Print_and_Email.SelectedItems(0).ImageKey <> "" And LV_Print_and_Email.SelectedItems(0).Index <> 0 And CamControl1.GetConnectionStatus() = SC_MVCAM1Lib.SCConnectionStatus.ccConnected And m_iCamArmStatus = 0 Then
                 m_strFastScan_DocIdentifier = strFastActionDocIdentifier
                 m_iFastScan_Mode = LV_Print_and_Email.SelectedItems(0).Index
                 Me.Cursor = Cursors.WaitCursor

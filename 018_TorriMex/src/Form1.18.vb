@@ -928,8 +928,8 @@ Partial Public Class Form1
         LV_Favourites.ShowItemToolTips = True
 
         ' Both lists get the same message and value so their layout matches.
-        SendMessage(LV_Favourites.Handle, &H1035, 0, 5111913)
-        SendMessage(LV_Print_and_Email.Handle, &H1035, 0, 5111913)
+        SendMessage(LV_Favourites.Handle, LVM_SETICONSPACING, 0, 5111913)
+        SendMessage(LV_Print_and_Email.Handle, LVM_SETICONSPACING, 0, 5111913)
 
         LV_Print_and_Email.Items.Add("Open").ImageKey = "import_48.png"
         LV_Print_and_Email.Items.Add("Save as").ImageKey = "save_48.png"
