@@ -2702,67 +2702,55 @@ Public Class MultiDok
     End Function
 
     Public Function RotatePage(strDocIdentifier As String, ByVal iPageIndex As String, ByVal strPageIdentifier As String, iRotationAngleDelta As Integer) As Integer
-        Return CInt(m_toolboxHelper.SetRotation(strDocIdentifier, CInt(iPageIndex), strPageIdentifier, iRotationAngleDelta))
+        Return m_toolboxHelper.SetRotation(strDocIdentifier, CInt(iPageIndex), strPageIdentifier, iRotationAngleDelta)
     End Function
 
     Public Function BorderRemovalInc(ByVal strPageIdentifier As String)
-        Dim iSetting As Integer = m_toolboxHelper.BorderRemovalInc(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.BorderRemovalInc(strPageIdentifier))
     End Function
 
     Public Function BorderRemovalDec(ByVal strPageIdentifier As String)
-        Dim iSetting As Integer = m_toolboxHelper.BorderRemovalDec(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.BorderRemovalDec(strPageIdentifier))
     End Function
 
     Public Function SaturationInc(ByVal strPageIdentifier As String)
-        Dim iSetting As Integer = m_toolboxHelper.SaturationInc(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.SaturationInc(strPageIdentifier))
     End Function
 
     Public Function SaturationDec(ByVal strPageIdentifier As String)
-        Dim iSetting As Integer = m_toolboxHelper.SaturationDec(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.SaturationDec(strPageIdentifier))
     End Function
 
     Public Function BorderRemovalGet(ByVal strPageIdentifier As String) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.BorderRemovalGet(m_MultiDokType, strPageIdentifier)
-        Return iSetting
+        Return m_toolboxHelper.BorderRemovalGet(m_MultiDokType, strPageIdentifier)
     End Function
 
     Public Function BorderRemovalSet(ByVal strPageIdentifier As String, ByVal iValue As Integer) As Integer
-        Dim iResult As Integer = m_toolboxHelper.BorderRemovalSet(strPageIdentifier, iValue)
-        Return iResult
+        Return m_toolboxHelper.BorderRemovalSet(strPageIdentifier, iValue)
     End Function
 
     Public Function SaturationGet(ByVal strPageIdentifier As String) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.SaturationGet(m_MultiDokType, strPageIdentifier)
-        Return iSetting
+        Return m_toolboxHelper.SaturationGet(m_MultiDokType, strPageIdentifier)
     End Function
 
     Public Function SaturationSet(ByVal strPageIdentifier As String, ByVal iValue As Integer) As Integer
-        Dim iResult As Integer = m_toolboxHelper.SaturationSet(strPageIdentifier, iValue)
-        Return iResult
+        Return m_toolboxHelper.SaturationSet(strPageIdentifier, iValue)
     End Function
 
     Public Function GammaCorrectionInc(ByVal strPageIdentifier As String) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.GammaCorrectionInc(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.GammaCorrectionInc(strPageIdentifier))
     End Function
 
     Public Function GammaCorrectionDec(ByVal strPageIdentifier As String) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.GammaCorrectionDec(strPageIdentifier)
-        Return CInt(iSetting)
+        Return CInt(m_toolboxHelper.GammaCorrectionDec(strPageIdentifier))
     End Function
 
     Public Function GammaCorrectionGet(ByVal strPageIdentifier As String) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.GammaCorrectionGet(m_MultiDokType, strPageIdentifier)
-        Return iSetting
+        Return m_toolboxHelper.GammaCorrectionGet(m_MultiDokType, strPageIdentifier)
     End Function
 
     Public Function GammaCorrectionSet(ByVal strPageIdentifier As String, ByVal iValue As Integer) As Integer
-        Dim iSetting As Integer = m_toolboxHelper.GammaCorrectionSet(strPageIdentifier, iValue)
-        Return iSetting
+        Return m_toolboxHelper.GammaCorrectionSet(strPageIdentifier, iValue)
     End Function
 
     Public Function BorderRemovalReset(ByVal strPageIdentifier As String)
@@ -3349,12 +3337,12 @@ Public Class MultiDok
                     ' Progress runs from 0 to 1000 and the bar from 0 to 100. For example, 455
                     ' becomes 45.5, which CInt rounds to 46. Values of 1000 or more are capped at
                     ' 100.
-                    m_LastSelectedItem.ProgressBar1.Value = CInt(Math.Min(100, CDbl(CDbl(iProgress) / CDbl(10))))
+                    m_LastSelectedItem.ProgressBar1.Value = CInt(Math.Min(100, iProgress / 10))
                     m_LastSelectedItem.ProgressBar1.Refresh()
                 Else
-                    m_LastSelectedItem.ProgressBar1.Value = CInt(Math.Min(100, CDbl(CDbl(iProgress) / CDbl(10))))
+                    m_LastSelectedItem.ProgressBar1.Value = CInt(Math.Min(100, iProgress / 10))
                     m_LastSelectedItem.ProgressBar1.Refresh()
-                    m_LastSelectedItem.ProgressBar2.Value = CInt(Math.Min(100, CDbl(CDbl(iProgress) / CDbl(10))))
+                    m_LastSelectedItem.ProgressBar2.Value = CInt(Math.Min(100, iProgress / 10))
                     m_LastSelectedItem.ProgressBar2.Refresh()
                 End If
 
@@ -3416,8 +3404,8 @@ Public Class MultiDok
 
     Private Sub SetButtonResizeText(ByRef aButton As Button, ByVal iResizePercent As Integer, ByVal w As Integer, ByVal h As Integer, ByVal w_in As Double, ByVal h_in As Double)
         ' 2.54 cm per inch. "F1" formats with the current culture's decimal separator.
-        Dim w_cm As Double = CDbl(w_in * CDbl(2.54))
-        Dim h_cm As Double = CDbl(h_in * CDbl(2.54))
+        Dim w_cm As Double = w_in * 2.54
+        Dim h_cm As Double = h_in * 2.54
         Dim oStr As StringBuilder = New StringBuilder()
         oStr.AppendLine(iResizePercent & " %")
         oStr.AppendLine("")

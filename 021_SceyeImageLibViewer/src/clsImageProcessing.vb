@@ -52,7 +52,7 @@ Friend Class clsImageProcessing
 
         Dim iPages As Integer = 0
         If m_wrapper.SplitTiffFile(strInputFilename, iPages, strUniqueTempPath) >= 0 Then
-            iPageCount = CInt(iPages)
+            iPageCount = iPages
             iRetValue = 0
         End If
 
