@@ -102,8 +102,8 @@ Public Class SaveTargetControlList
 
 
     Public Sub UpdateFileCounts()
-            ' An error on one folder leaves only that tile at its previous count.
-            For Each tar As SaveTargetControl In TargetList
+        ' An error on one folder leaves only that tile at its previous count.
+        For Each tar As SaveTargetControl In TargetList
             Try
                 Dim _path As String = tar.GetTargetPath()
 
@@ -135,7 +135,7 @@ Public Class SaveTargetControlList
             Catch ex As Exception
                 System.Diagnostics.Trace.WriteLine("UpdateFileCounts: " & ex.ToString())
             End Try
-            Next
+        Next
     End Sub
 
 
