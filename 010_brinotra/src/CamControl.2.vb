@@ -225,12 +225,12 @@ Partial Public Class CamControl
 
         ' GetLastFrameExt sets the save parameter again from a copy of the settings, so the value
         ' set here does not reach the capture call.
-        Dim objLocalSettings As CamMenuSettings = New CamMenuSettings()
+        Dim iFilter As Integer
         SyncLock m_objSyncLockCamMenuUserSettings
-            m_CamMenuUserSettings.CloneTo(objLocalSettings)
+            iFilter = m_CamMenuUserSettings.Filter
         End SyncLock
         SyncLock m_objSyncLockOCXCall
-            AxCamera.SetSaveAddParam(&H17 + objLocalSettings.Filter * 32)
+            AxCamera.SetSaveAddParam(&H17 + iFilter * 32)
         End SyncLock
 
         Return GetLastFrameExt(strFilename, iCaptureMode)

@@ -501,7 +501,8 @@ Partial Public Class Form1
                 ' Delete marked pages
                 ' allowed when performing auto cut
 
-                If FindFocussedControl(Me) IsNot Nothing AndAlso FindFocussedControl(Me).GetType().ToString.Contains("ListView") AndAlso Not e.Control AndAlso Not e.Alt AndAlso Not e.Shift AndAlso (Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Docs Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Sceye Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Pages) Then
+                Dim aFocussedControl As Control = FindFocussedControl(Me)
+                If aFocussedControl IsNot Nothing AndAlso aFocussedControl.GetType().ToString.Contains("ListView") AndAlso Not e.Control AndAlso Not e.Alt AndAlso Not e.Shift AndAlso (Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Docs Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Sceye Or Me.MyAutoscanRibbon1.GetCurrentTab() = MyAutoscanRibbon.AutoscanRibbonTab.Pages) Then
                     m_MultiDok.DeleteCurrentlySelectedPages()
                     Return
                 End If

@@ -205,11 +205,8 @@ Public Class clsFavManager
                             ' The comparison is case-sensitive, so ".ICO" goes through the Bitmap
                             ' branch.
                             If aFavData.FavIconPath.EndsWith(".ico") Then
-                                Using anIcon As System.Drawing.Icon = New System.Drawing.Icon(aFavData.FavIconPath) 'Create an icon passing the path to the file as a parameter
-                                    Dim anIconBitmap As System.Drawing.Bitmap = anIcon.ToBitmap()
-                                    Dim aScaledImage As System.Drawing.Image = ScaleImage(anIconBitmap, 48, 48)
-                                    m_ImgList.Images.Add(aFavData.FavIconPath, aScaledImage) ' Add the icon to the ImageList
-                                    If aScaledImage IsNot anIconBitmap Then anIconBitmap.Dispose()
+                                Using anIcon As System.Drawing.Icon = New System.Drawing.Icon(aFavData.FavIconPath), anIconBitmap As System.Drawing.Bitmap = anIcon.ToBitmap() 'Create an icon passing the path to the file as a parameter
+                                    m_ImgList.Images.Add(aFavData.FavIconPath, ScaleImage(anIconBitmap, 48, 48)) ' Add the icon to the ImageList
                                 End Using
                             Else
                                 Using aBitmap As New System.Drawing.Bitmap(aFavData.FavIconPath)
