@@ -535,8 +535,9 @@ Public Class ToolboxHelper
     ''' <summary>
     ''' Turns every page into its own document named "&lt;name&gt;_NNN" with the 1-based page
     ''' number. Example: page index 2 becomes "&lt;name&gt;_003". The original document is deleted
-    ''' only after the loop, once each page has been placed in a new document. callback must not be
-    ''' Nothing, because it is called without a check.
+    ''' only after the loop, once each page has been placed in a new document; if one could not be,
+    ''' the original stays and -1 is returned. callback must not be Nothing, because it is called
+    ''' without a check.
     ''' </summary>
     Public Function SplitDocumentToSinglePages(ByVal strDocID As String, ByVal iSelectedPosition As Integer, _
                                              ByVal callback As Action(Of Integer)) As Integer
@@ -575,11 +576,12 @@ Public Class ToolboxHelper
                     iProgress += 1
 
                 End If
+                If iResult < 0 Then iReturnValue = (-1)
             End SyncLock
 
         Next
 
-        DeleteDocument(strDocID)
+        If iReturnValue = 0 Then DeleteDocument(strDocID)
         callback(-1)
         Return iReturnValue
     End Function
@@ -616,7 +618,7 @@ Public Class ToolboxHelper
 
         SyncLock m_objLock
 
-            Dim iResult1 As Integer = m_toolbox.WSUpdate_Begin(1, iSelectedPosition)
+            Dim iResult1 As Integer = m_toolbox.WSUpdate_Begin(1, iIndex)
             If iResult1 >= 0 Then
                 m_toolbox.WSUpdate_SetDocInfo(strDocID, "1", "sceye", modGlobals.SerializeToBase64(strDocName, strUseBase64), "", "")
 
@@ -1904,6 +1906,11 @@ Public Class ToolboxHelper
 
             iReturnValue = m_toolbox.WSUpdate_Commit(strDocIdentifier_New)
         End If
+
+        ' The temporary documents go; their pages stay in the target document.
+        For Each strTempDoc As String In aTempDocList
+            DeleteDocument(strTempDoc)
+        Next
 
         Return iReturnValue
     End Function

@@ -303,12 +303,11 @@ static int doc_copy(const char *from, const char *to, const char *id, char *newi
 /* removes a document from a store; with_pages also removes its page files */
 static int doc_remove(const char *dir, const char *id, int with_pages) {
     xnode *db = db_load(dir);
-    int i = db_find(db, id);
-    if (i < 0) { x_free(db); return TB_ENOTFOUND; }
-    x_remove(x_path(db, "Documents", 0), i);
-    int rc = db_save(dir, db);
-    x_free(db);
+    int i = db_find(db, id), rc = TB_OK;
     xnode *doc = doc_load(dir, id);
+    if (i < 0 && !doc) { x_free(db); return TB_ENOTFOUND; }   /* an unlisted (pasted) document has only its file */
+    if (i >= 0) { x_remove(x_path(db, "Documents", 0), i); rc = db_save(dir, db); }
+    x_free(db);
     if (doc && with_pages) for (int k = 0; k < doc_npages(doc); k++) page_delete(dir, doc_page(doc, k));
     x_free(doc);
     char p[4300]; sprintf(p, "%s/%s.xml", dir, id); unlink(p);

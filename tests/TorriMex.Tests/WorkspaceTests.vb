@@ -254,6 +254,9 @@ Public Class WorkspaceTests
         Ribbon(Btn.ButtonPagesPaste)
         Assert.Equal(2, TB.GetPageCount_Archive(a))
         Assert.Equal(2, Item(a).ListView1.Items.Count)
+        ' no temporary pasted document is left in the archive: its files are the listed documents, Settings and Database
+        Dim archive As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "TorriMex", "Archive_000")
+        Assert.Equal(DocIds().Count + 2, Directory.GetFiles(archive, "*.xml").Length)
     End Sub
 
     <Fact>
