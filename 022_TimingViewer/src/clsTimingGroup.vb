@@ -72,9 +72,8 @@ Public Class clsTimingGroups
             If NewGroup.GroupID Mod 100 > 0 Then NewGroup.GroupSubItem = True
 
             'Determine the pen to use for this group
-            Select Case CInt((NewGroup.GroupID / 100))
-                ' CInt rounds to the nearest whole number with halves to even: 910/100 gives 9,
-                ' 250/100 gives 2, and 950/100 gives 10, which falls to Case Else.
+            Select Case NewGroup.GroupID \ 100
+                ' The whole hundreds give the parent group: 910 and 950 give 9, 250 gives 2.
                 Case 1
                     NewGroup.Pen = Pens.Black
                     NewGroup.Brush = Brushes.Black

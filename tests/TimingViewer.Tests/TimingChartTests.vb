@@ -74,6 +74,9 @@ Public Class TimingChartTests
         Assert.Contains("777", ListedGroups())
         Assert.Contains("778", ListedGroups())
         Assert.Contains(CStr(CInt(clsTimingRegistryManager.enumStartEntries.mainLoadImage)), ListedGroups())
+        ' a sub item has the colour of its hundred: 777 is drawn like 700
+        Dim groups = CType(GetType(TimingChart).GetField("TGroups", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Chart), clsTimingGroups)
+        Assert.Equal(Color.DarkOrange, CType(groups.GetGroup(777).Brush, SolidBrush).Color)
     End Sub
 
     <Fact>
