@@ -196,8 +196,8 @@ Public Class SceyeILViewer
 
         Me.Cursor = Cursors.Default
 
-        ' Cleared whatever Save returns.
-        m_bDirty = False
+        ' Cleared only when the save succeeded.
+        If iRetVal >= 0 Then m_bDirty = False
 
         Return iRetVal
 
@@ -682,11 +682,12 @@ Public Class SceyeILViewer
         If ListView1.SelectedItems.Count = 1 Then
             ' The index is captured before DeletePage changes the list.
             Dim iPageIndex As Integer = ListView1.SelectedIndices(0)
-            CopySelectedPageToClipboard()
-            Dim iRetVal As Integer = m_clsImageProcessing.DeletePage(iPageIndex, ListView1, ImageList1)
-            If iRetVal >= 0 Then
-                m_bDirty = True
-                SelectNextPageAfterDelete(iPageIndex)
+            If CopySelectedPageToClipboard() >= 0 Then
+                Dim iRetVal As Integer = m_clsImageProcessing.DeletePage(iPageIndex, ListView1, ImageList1)
+                If iRetVal >= 0 Then
+                    m_bDirty = True
+                    SelectNextPageAfterDelete(iPageIndex)
+                End If
             End If
         End If
 

@@ -92,6 +92,9 @@ Public Class SceyeILViewerTests
             Assert.True(IsBlack(b.GetPixel(1590, 10)), "the black top-left corner went to the top right")
             Assert.False(IsBlack(b.GetPixel(10, 10)))
         End Using
+        ' a save that fails leaves the change marked unsaved
+        Assert.True(v.Save(Path.Combine(m_folder, "missing", "out.tif"), "tif||manual|||mode_lzw") < 0)
+        Assert.True(v.IsDirty)
 
         ' turning and cancelling leaves the page as it was
         v.RotatePageToolStripMenuItem.PerformClick()
@@ -198,6 +201,17 @@ Public Class SceyeILViewerTests
         Assert.Equal(New Size(1000, 700), PageSize(0))
         Assert.Equal(New Size(1200, 1600), PageSize(1))
         Assert.Equal(0, v.ListView1.SelectedIndices(0))
+
+        ' a cut whose copy to the page clipboard fails keeps the page
+        Dim clip As String = Path.Combine(Environment.GetEnvironmentVariable("TEMP"), "LandatorImageLib_clipboard.tif")
+        File.Delete(clip)
+        Directory.CreateDirectory(clip)
+        Try
+            v.CutToolstripMenuItem.PerformClick()
+            Assert.Equal(3, v.PageCount)
+        Finally
+            Directory.Delete(clip)
+        End Try
     End Sub
 
     <Fact>
