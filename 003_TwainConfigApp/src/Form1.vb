@@ -230,19 +230,25 @@ Public Class Form1
 
         ' Only the first existing file is offered, in the order user, shared, driver folder.
         ' Declining does not offer the next one.
-        If File.Exists(path_appdata) = True Then
-            If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_appdata & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
-                ReadXmlFile(path_appdata)
+        Try
+            If File.Exists(path_appdata) = True Then
+                If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_appdata & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
+                    ReadXmlFile(path_appdata)
+                End If
+            ElseIf File.Exists(path_programdata) = True Then
+                If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_programdata & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
+                    ReadXmlFile(path_programdata)
+                End If
+            ElseIf File.Exists(path_twainfolder) = True Then
+                If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_twainfolder & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
+                    ReadXmlFile(path_twainfolder)
+                End If
             End If
-        ElseIf File.Exists(path_programdata) = True Then
-            If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_programdata & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
-                ReadXmlFile(path_programdata)
-            End If
-        ElseIf File.Exists(path_twainfolder) = True Then
-            If MsgBox("Eine Konfigurationsdatei wurde gefunden: " & Chr(13) & Chr(10) & path_twainfolder & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Möchten Sie die Werte übernehmen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Konfiguration gefunden") = MsgBoxResult.Yes Then
-                ReadXmlFile(path_twainfolder)
-            End If
-        End If
+        Catch ex As Exception
+            ' A value out of range, not a number or malformed XML: the values read so far stay, as loaded.
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fehler")
+            m_bDirty = False
+        End Try
     End Sub
 
     Private Sub CB_ManualSelectionEnabled_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles CB_ManualSelectionEnabled.SelectedIndexChanged

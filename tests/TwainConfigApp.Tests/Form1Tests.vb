@@ -69,6 +69,19 @@ Public Class Form1Tests
         Dim f As Form1 = Open()
         Assert.Equal(0, f.CB_Light.SelectedIndex)
         f.Close()
+
+        ' a hand-edited file with a value out of range: the error is shown and what came before it is taken
+        File.WriteAllText(UserFile, "<TwainConfiguration><Light>1</Light><NoiseRemoval>99</NoiseRemoval></TwainConfiguration>")
+        Dim errors As List(Of String) = Nothing
+        AnswerNextWindow("", Sub(d)
+                                 errors = AnswerNextWindow("OK")
+                                 AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                             End Sub)
+        Dim g As Form1 = Open()
+        Assert.Contains("Fehler", errors)
+        Assert.Equal(2, g.CB_Light.SelectedIndex)
+        g.Close()
+        Assert.True(g.IsDisposed, "nothing was changed after loading")
     End Sub
 
     <Fact>
