@@ -644,7 +644,7 @@ Public Class MainForm
 
     Private mMultipageScanCounter As Integer
 
-    Private Sub ExportFilesAsFileTypeToTargetpath(ByVal _source_path As String, ByVal _target_path As String, ByVal format As System.Drawing.Imaging.ImageFormat, ByVal strEnding As String, ByVal copy As Boolean, ByVal base_name As String)
+    Private Function ExportFilesAsFileTypeToTargetpath(ByVal _source_path As String, ByVal _target_path As String, ByVal format As System.Drawing.Imaging.ImageFormat, ByVal strEnding As String, ByVal copy As Boolean, ByVal base_name As String) As Boolean
         Dim name2 As String = ""
 
         If base_name Is Nothing Then
@@ -674,17 +674,19 @@ Public Class MainForm
                 Else
                     ' Read through a stream: GDI+ itself would take a "\" in the path literally under Mono.
                     Dim bmp As New Bitmap(New MemoryStream(File.ReadAllBytes(filename)))
-                    SaveBmpWithQuality(bmp, filepath, format, mCurrentScanTargetConfig.quality)
+                    ' The inner save throws, so a failed page ends the export with one message.
+                    SaveBmpWithQualityIntern(bmp, filepath, format, mCurrentScanTargetConfig.quality)
                     bmp.Dispose()
                     bmp = Nothing
                 End If
             Next
         Catch ex As Exception
             SaveFileErrorMsg(filepath)
+            Return False
         End Try
 
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub CleanTempPath(ByVal strPath As Object)
         EnableFileSystemWatcher(False)
@@ -804,7 +806,13 @@ Public Class MainForm
                     Select Case target.filetype
                         Case "PDF"
 
-                            GeneratePDfFromTempFolderAndCopy(foldername)
+                            ' A failed PDF job is shown as a save error and keeps the buffer.
+                            Try
+                                GeneratePDfFromTempFolderAndCopy(foldername)
+                            Catch ex As Exception
+                                SaveFileErrorMsg(foldername)
+                                Exit Select
+                            End Try
 
                             If target.autoname = 0 Then
                                 Dim target_path As String = CreateScanTargePathWithName(target, customfilename)
@@ -820,23 +828,20 @@ Public Class MainForm
                             ' JPG, PNG and TIFF exports need only the folder. The file names come
                             ' from ExportFilesAsFileTypeToTargetpath.
                             foldername = CreateScanTargePathIntern(target, False, False)
-                            ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Jpeg, ".jpg", False, customfilename)
                             ' ExportFilesAsFileTypeToTargetpath reports its own errors and does
-                            ' not throw, so the buffer is cleared after every export attempt.
-                            CleanTempPath(mTempFolderPath)
+                            ' not throw; the buffer is cleared only after an export that succeeded.
+                            If ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Jpeg, ".jpg", False, customfilename) Then CleanTempPath(mTempFolderPath)
 
                         Case "PNG"
                             foldername = CreateScanTargePathIntern(target, False, False)
-                            ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Png, ".png", False, customfilename)
-                            CleanTempPath(mTempFolderPath)
+                            If ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Png, ".png", False, customfilename) Then CleanTempPath(mTempFolderPath)
 
                         Case "TIFF"
                             foldername = CreateScanTargePathIntern(target, False, False)
                             ' The buffer always holds TIFF files, because ScanToBuffer forces
                             ' "TIFF". With copy set to True the files are copied byte for byte,
                             ' and the format argument is not used.
-                            ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Jpeg, ".tiff", True, customfilename)
-                            CleanTempPath(mTempFolderPath)
+                            If ExportFilesAsFileTypeToTargetpath(mTempFolderPath, foldername, System.Drawing.Imaging.ImageFormat.Jpeg, ".tiff", True, customfilename) Then CleanTempPath(mTempFolderPath)
                     End Select
                     Me.Cursor = oldCursor
                     EnableFileSystemWatcher(True)
