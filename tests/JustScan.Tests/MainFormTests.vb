@@ -91,14 +91,7 @@ Public Class MainFormTests
             r.Form.NameTile.PerformClick()
             Assert.True(WaitFor(Function() BufferCount(r) = 2))
             Assert.Contains(Grey(Directory.GetFiles(r.Form.TextBox1.Text)(0)), {20, 40})   ' a grey TIFF page (was 8 bytes)
-            ' with the target folder gone the PDF job fails: the error is shown and the buffer kept
-            Directory.Delete(r.Target2)
-            Dim seen = AnswerNextWindow("OK")
-            r.Key(Keys.Enter)
-            Assert.True(WaitFor(Function() seen.Count > 0, 20000))
-            Assert.Contains(seen, Function(t) t.Contains("the scan can't be saved to:"))
-            Assert.Equal(2, BufferCount(r))
-            Directory.CreateDirectory(r.Target2)
+            EnterWithoutTheTargetFolder_ShowsTheErrorAndKeepsTheBuffer(r, 2)
             r.Key(Keys.Enter)                                       ' export the buffer to the space target
             Assert.True(WaitFor(Function() Directory.GetFiles(r.Target2, "*.pdf").Length = 1, 20000))
             Dim pdf As String = File.ReadAllText(Directory.GetFiles(r.Target2, "*.pdf")(0), Text.Encoding.ASCII)
@@ -119,14 +112,7 @@ Public Class MainFormTests
                 Dim n As Integer = i
                 Assert.True(WaitFor(Function() BufferCount(r) = n))
             Next
-            ' with the target folder gone the export fails: the error is shown and the buffer kept
-            Directory.Delete(r.Target2)
-            Dim seen = AnswerNextWindow("OK")
-            r.Key(Keys.Enter)
-            Assert.True(WaitFor(Function() seen.Count > 0, 20000))
-            Assert.Contains(seen, Function(t) t.Contains("the scan can't be saved to:"))
-            Assert.Equal(11, BufferCount(r))
-            Directory.CreateDirectory(r.Target2)
+            EnterWithoutTheTargetFolder_ShowsTheErrorAndKeepsTheBuffer(r, 11)
             r.Key(Keys.Enter)
             Assert.True(WaitFor(Function() Directory.GetFiles(r.Target2).Length = 11, 20000))
             Dim pages = JustScanRun.Files(r.Target2).OrderBy(Function(f) CInt(Path.GetFileNameWithoutExtension(f).Split("_"c).Last())).ToList()
@@ -280,6 +266,17 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>Pages in the page buffer (the window's TextBox1 names its folder).</summary>
+    ''' <summary>Enter with the space target's folder gone: the export fails with one error and keeps the buffer; then the folder is back.</summary>
+    Private Shared Sub EnterWithoutTheTargetFolder_ShowsTheErrorAndKeepsTheBuffer(r As JustScanRun, pages As Integer)
+        Directory.Delete(r.Target2)
+        Dim seen = AnswerNextWindow("OK")
+        r.Key(Keys.Enter)
+        Assert.True(WaitFor(Function() seen.Count > 0, 20000))
+        Assert.Contains(seen, Function(t) t.Contains("the scan can't be saved to:"))
+        Assert.Equal(pages, BufferCount(r))
+        Directory.CreateDirectory(r.Target2)
+    End Sub
+
     Private Shared Function BufferCount(r As JustScanRun) As Integer
         Dim folder As String = r.Form.TextBox1.Text
         If folder.Length = 0 OrElse Not Directory.Exists(folder) Then Return 0
